@@ -1,0 +1,88 @@
+Imports Ralletor.Runtime.InteropServices
+
+''' <summary>
+''' Tilts the wheel left by one notch of 120, the standard wheel delta, with any held modifier
+''' keys sent around the tilt.
+''' </summary>
+Public Class MouseWheelLeft
+    Inherits CommandBase
+
+    Private Shared ReadOnly commandImage As Bitmap _
+            = My.Resources.MouseWheelLeft
+
+#Region "Interface"
+    Public Overrides ReadOnly Property Name() As String
+        Get
+            Return "ホイールを左へ傾ける"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Description() As String
+        Get
+            Return "マウスのホイールを左へ傾けます。"
+        End Get
+    End Property
+
+
+    Public Overrides ReadOnly Property Category() As String
+        Get
+            Return "マウス"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property SortIndex() As Integer
+        Get
+            Return 6
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Image(ByVal param As System.Collections.Generic.Dictionary(Of String, String)) As Drawing.Image
+        Get
+            Return commandImage
+        End Get
+    End Property
+
+
+    Public Overrides ReadOnly Property IconPackName(ByVal param As System.Collections.Generic.Dictionary(Of String, String)) As String
+        Get
+            Return MouseHelper.IconPackName
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property IconIndex(ByVal param As System.Collections.Generic.Dictionary(Of String, String)) As Integer
+        Get
+            Return 7
+        End Get
+    End Property
+
+    Public Overrides Sub Execute(ByVal param As System.Collections.Generic.Dictionary(Of String, String))
+
+        ' Read the modifier state once, so the end sequence matches the start sequence even if
+        ' keys change meanwhile.
+        Dim modifiersKeyState As ModifiersKeyState = MouseHelper.GetModiriersKeyState()
+        Dim keyDataList As New List(Of NativeMethodManaged.SendKeyData)()
+
+        MouseHelper.AddSendKeyDataStart(keyDataList, modifiersKeyState)
+        ' The list is empty when no modifier is held, and SendKey is then skipped.
+        If keyDataList.Count > 0 Then NativeMethodManaged.SendKey(keyDataList.ToArray())
+
+        ' A negative horizontal delta tilts left. MouseWheelRight sends +120.
+        NativeMethodManaged.SendMouseHWheel(-120)
+
+        ' Clearing the list keeps the start entries from being sent a second time.
+        keyDataList.Clear()
+        MouseHelper.AddSendKeyDataEnd(keyDataList, modifiersKeyState)
+        If keyDataList.Count > 0 Then NativeMethodManaged.SendKey(keyDataList.ToArray())
+
+        MyBase.OnExecuted(ExecutedEventArgs.Empty)
+
+    End Sub
+    Public Overrides ReadOnly Property IsWindowExecuted(ByVal param As System.Collections.Generic.Dictionary(Of String, String)) As Boolean
+        Get
+            Return True
+        End Get
+    End Property
+
+#End Region
+
+End Class

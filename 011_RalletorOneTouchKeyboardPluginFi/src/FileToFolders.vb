@@ -1,0 +1,2 @@
+Public Class FileToFolders
+End Class

@@ -1,0 +1,71 @@
+Partial Public Class WindowResidentSettingControl
+    Inherits ResidentSettingControl
+
+    Friend WithEvents TcmbUp As System.Windows.Forms.ComboBox
+
+    Friend WithEvents BchkEnable As System.Windows.Forms.CheckBox
+    Friend WithEvents DchkEnable As System.Windows.Forms.CheckBox
+
+    Friend WithEvents TcmbShiftRight As System.Windows.Forms.ComboBox
+    Friend WithEvents TcmbShiftLeft As System.Windows.Forms.ComboBox
+    Friend WithEvents TcmbShiftDown As System.Windows.Forms.ComboBox
+    Friend WithEvents TcmbShiftUp As System.Windows.Forms.ComboBox
+    Friend WithEvents TchkEnable As System.Windows.Forms.CheckBox
+    Friend WithEvents DcmbShiftCaption As System.Windows.Forms.ComboBox
+    Friend WithEvents DlblCaption As System.Windows.Forms.Label
+    Friend WithEvents DcmbCaption As System.Windows.Forms.ComboBox
+    Friend WithEvents DlblShiftCaption As System.Windows.Forms.Label
+    Friend WithEvents pnlCustom As System.Windows.Forms.Panel
+    Friend WithEvents ClblMainMessage As System.Windows.Forms.Label
+    Friend WithEvents CcmbCustomNo As System.Windows.Forms.ComboBox
+    Friend WithEvents CbtnWindowRect As System.Windows.Forms.Button
+    Friend WithEvents ClblLastWindowText As System.Windows.Forms.Label
+    Friend WithEvents ClblLastWindowSize As System.Windows.Forms.Label
+    Friend WithEvents ClblLastWindow As System.Windows.Forms.Label
+    Friend WithEvents ClblLeft As System.Windows.Forms.Label
+    Friend WithEvents ClblTop As System.Windows.Forms.Label
+    Friend WithEvents CcmbScreen As System.Windows.Forms.ComboBox
+    Friend WithEvents lblScreen As System.Windows.Forms.Label
+    Friend WithEvents CcmbWindowState As System.Windows.Forms.ComboBox
+    Friend WithEvents lblWindowState As System.Windows.Forms.Label
+    Friend WithEvents ClblHeight As System.Windows.Forms.Label
+    Friend WithEvents ClblWidth As System.Windows.Forms.Label
+    Friend WithEvents ClblPosition As System.Windows.Forms.Label
+    Friend WithEvents CcmbPosition As System.Windows.Forms.ComboBox
+    Friend WithEvents timWindow As System.Windows.Forms.Timer
+    Friend WithEvents CnudLeft As System.Windows.Forms.NumericUpDown
+    Friend WithEvents CnudWidth As System.Windows.Forms.NumericUpDown
+    Friend WithEvents CnudTop As System.Windows.Forms.NumericUpDown
+    Friend WithEvents CnudHeight As System.Windows.Forms.NumericUpDown
+    Friend WithEvents CchkRestore As System.Windows.Forms.CheckBox
+    Friend WithEvents lblScrool As System.Windows.Forms.Label
+    Friend WithEvents pnlMove As System.Windows.Forms.Panel
+    Friend WithEvents MlblMainMessage As System.Windows.Forms.Label
+    Friend WithEvents MlblShift As System.Windows.Forms.Label
+    Friend WithEvents MchkEnable As System.Windows.Forms.CheckBox
+    Friend WithEvents MTrbAlpha As System.Windows.Forms.TrackBar
+    Friend WithEvents MlblAlpha As System.Windows.Forms.Label
+    Friend WithEvents MlblRight As System.Windows.Forms.Label
+    Friend WithEvents MlblLeft As System.Windows.Forms.Label
+    Friend WithEvents MlblShiftAlpha As System.Windows.Forms.Label
+    Friend WithEvents MlblShiftRight As System.Windows.Forms.Label
+    Friend WithEvents MlblShiftLeft As System.Windows.Forms.Label
+    Friend WithEvents MchkShiftEnable As System.Windows.Forms.CheckBox
+    Friend WithEvents MtrbShiftAlpha As System.Windows.Forms.TrackBar
+    Friend WithEvents DpicShiftControlButton As System.Windows.Forms.PictureBox
+    Friend WithEvents DpicControlButton As System.Windows.Forms.PictureBox
+    Friend WithEvents TpicWheel As System.Windows.Forms.PictureBox
+    Friend WithEvents TpicShiftWheel As System.Windows.Forms.PictureBox
+    Friend WithEvents TlblShiftLine As System.Windows.Forms.Label
+    Friend WithEvents MlblShiftLine As System.Windows.Forms.Label
+    Friend WithEvents DlblShiftLine As System.Windows.Forms.Label
+    Friend WithEvents BlblShiftLine As System.Windows.Forms.Label
+    Friend WithEvents SlblShiftLine As System.Windows.Forms.Label
+    Friend WithEvents TTableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents SbtnDefault As System.Windows.Forms.Button
+    Friend WithEvents TbtnDefault As System.Windows.Forms.Button
+    Friend WithEvents DbtnDefault As System.Windows.Forms.Button
+    Friend WithEvents BbtnDefault As System.Windows.Forms.Button
+    Friend WithEvents DbtnCopyToTop As System.Windows.Forms.Button
+End Class
