@@ -1,0 +1,36 @@
+/* Stand-in for Windows on this machine (no Windows here): shared declarations of the
+   C library libwin32stand.so that Mono maps user32, shell32, gdi32, winmm, imm32, powrprof,
+   advapi32 and kernel32 to. It acts on the X display named by $DISPLAY. */
+#ifndef STAND_H
+#define STAND_H
+#include <X11/Xlib.h>
+#include <stdint.h>
+#include <stddef.h>
+
+typedef int32_t BOOL;
+typedef uint32_t UINT;
+typedef uint32_t DWORD;
+typedef intptr_t LPARAM;
+typedef uintptr_t WPARAM;
+typedef intptr_t LRESULT;
+typedef uintptr_t HWND; /* an X window id */
+typedef uint16_t WCHAR;
+typedef struct { int32_t left, top, right, bottom; } RECT;
+typedef struct { int32_t x, y; } POINT;
+
+/* The one X connection of the stand-in (opened on first use, XInitThreads done, guarded by stand_lock). */
+Display *stand_display(void);
+void stand_lock(void);
+void stand_unlock(void);
+/* Appends one line to the file named by WIN32STAND_LOG (nothing when unset), printf style. */
+void stand_log(const char *fmt, ...);
+/* The top-level window (child of the root) that holds w, or w itself. */
+Window stand_toplevel(Window w);
+/* Delivers a window message to a window of a Mono process: a ClientMessage of type
+   _SWF_PostMessageAtom, format 32, data.l = {hwnd, msg, wParam, lParam}. */
+int stand_post(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam);
+/* UTF-16 helpers for the W entry points. */
+size_t stand_wcslen(const WCHAR *s);
+char *stand_utf8(const WCHAR *s);            /* malloc'd UTF-8 copy, NULL for NULL */
+int stand_to_utf16(const char *s, WCHAR *out, int max); /* characters written, 0-terminated */
+#endif
