@@ -7,6 +7,9 @@
 #include <stdint.h>
 #include <stddef.h>
 
+/* The helpers below are internal: the library exports only the Windows entry points. */
+#pragma GCC visibility push(hidden)
+
 typedef int32_t BOOL;
 typedef uint32_t UINT;
 typedef uint32_t DWORD;
@@ -33,4 +36,5 @@ int stand_post(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam);
 size_t stand_wcslen(const WCHAR *s);
 char *stand_utf8(const WCHAR *s);            /* malloc'd UTF-8 copy, NULL for NULL */
 int stand_to_utf16(const char *s, WCHAR *out, int max); /* characters written, 0-terminated */
+#pragma GCC visibility pop
 #endif

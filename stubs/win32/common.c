@@ -1,0 +1,184 @@
+/* Stand-in for Windows on this machine (no Windows here): the common part of libwin32stand.so,
+   the X connection, the lock, the log, top-level lookup, message posting to Mono windows, UTF-16. */
+#define _GNU_SOURCE
+#include "stand.h"
+#include <X11/Xutil.h>
+#include <pthread.h>
+#include <stdarg.h>
+#include <stdio.h>
+#include <stdlib.h>
+#include <string.h>
+#include <sys/time.h>
+#include <time.h>
+#include <unistd.h>
+
+static pthread_mutex_t stand_mutex = PTHREAD_RECURSIVE_MUTEX_INITIALIZER_NP;
+static pthread_mutex_t log_mutex = PTHREAD_MUTEX_INITIALIZER;
+static pthread_once_t display_once = PTHREAD_ONCE_INIT;
+static Display *display;
+
+static int stand_xerror(Display *d, XErrorEvent *e)
+{
+    /* A window that went away between lookup and use is no fault of the caller. */
+    char text[128];
+    XGetErrorText(d, e->error_code, text, sizeof text);
+    stand_log("X error: %s (request %d, resource 0x%lx)", text, e->request_code, e->resourceid);
+    return 0;
+}
+
+static void open_display(void)
+{
+    XInitThreads();
+    display = XOpenDisplay(NULL);
+    if (display) {
+        XSetErrorHandler(stand_xerror);
+        stand_log("display %s opened", DisplayString(display));
+    } else
+        stand_log("display %s could not be opened", getenv("DISPLAY") ? getenv("DISPLAY") : "(unset)");
+}
+
+Display *stand_display(void)
+{
+    pthread_once(&display_once, open_display);
+    return display;
+}
+
+void stand_lock(void) { pthread_mutex_lock(&stand_mutex); }
+void stand_unlock(void) { pthread_mutex_unlock(&stand_mutex); }
+
+void stand_log(const char *fmt, ...)
+{
+    const char *path = getenv("WIN32STAND_LOG");
+    if (!path || !*path)
+        return;
+    pthread_mutex_lock(&log_mutex);
+    FILE *f = fopen(path, "a");
+    if (f) {
+        struct timeval tv;
+        struct tm tm;
+        gettimeofday(&tv, NULL);
+        localtime_r(&tv.tv_sec, &tm);
+        fprintf(f, "%02d:%02d:%02d.%03ld [%d] ", tm.tm_hour, tm.tm_min, tm.tm_sec, (long)tv.tv_usec / 1000, (int)getpid());
+        va_list ap;
+        va_start(ap, fmt);
+        vfprintf(f, fmt, ap);
+        va_end(ap);
+        fputc('\n', f);
+        fclose(f);
+    }
+    pthread_mutex_unlock(&log_mutex);
+}
+
+Window stand_toplevel(Window w)
+{
+    Display *d = stand_display();
+    if (!d || !w)
+        return w;
+    stand_lock();
+    Window root = DefaultRootWindow(d), cur = w;
+    for (;;) {
+        Window r, parent, *kids = NULL;
+        unsigned int n;
+        if (!XQueryTree(d, cur, &r, &parent, &kids, &n)) {
+            cur = w;
+            break;
+        }
+        if (kids)
+            XFree(kids);
+        if (parent == root || parent == 0)
+            break;
+        cur = parent;
+    }
+    stand_unlock();
+    return cur;
+}
+
+int stand_post(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam)
+{
+    Display *d = stand_display();
+    if (!d || !hwnd)
+        return 0;
+    stand_lock();
+    XEvent ev;
+    memset(&ev, 0, sizeof ev);
+    ev.xclient.type = ClientMessage;
+    ev.xclient.display = d;
+    ev.xclient.window = (Window)hwnd;
+    ev.xclient.message_type = XInternAtom(d, "_SWF_PostMessageAtom", False);
+    ev.xclient.format = 32;
+    ev.xclient.data.l[0] = (long)hwnd;
+    ev.xclient.data.l[1] = (long)msg;
+    ev.xclient.data.l[2] = (long)wparam;
+    ev.xclient.data.l[3] = (long)lparam;
+    Status ok = XSendEvent(d, (Window)hwnd, False, NoEventMask, &ev);
+    XFlush(d);
+    stand_unlock();
+    return ok != 0;
+}
+
+size_t stand_wcslen(const WCHAR *s)
+{
+    size_t n = 0;
+    if (s)
+        while (s[n])
+            n++;
+    return n;
+}
+
+char *stand_utf8(const WCHAR *s)
+{
+    if (!s)
+        return NULL;
+    size_t n = stand_wcslen(s);
+    char *out = malloc(n * 3 + 1), *p = out;
+    for (size_t i = 0; i < n; i++) {
+        uint32_t c = s[i];
+        if (c >= 0xD800 && c < 0xDC00 && i + 1 < n && s[i + 1] >= 0xDC00 && s[i + 1] < 0xE000) {
+            c = 0x10000 + ((c - 0xD800) << 10) + (s[i + 1] - 0xDC00);
+            i++;
+        }
+        if (c < 0x80)
+            *p++ = (char)c;
+        else if (c < 0x800) {
+            *p++ = (char)(0xC0 | (c >> 6));
+            *p++ = (char)(0x80 | (c & 0x3F));
+        } else if (c < 0x10000) {
+            *p++ = (char)(0xE0 | (c >> 12));
+            *p++ = (char)(0x80 | ((c >> 6) & 0x3F));
+            *p++ = (char)(0x80 | (c & 0x3F));
+        } else {
+            *p++ = (char)(0xF0 | (c >> 18));
+            *p++ = (char)(0x80 | ((c >> 12) & 0x3F));
+            *p++ = (char)(0x80 | ((c >> 6) & 0x3F));
+            *p++ = (char)(0x80 | (c & 0x3F));
+        }
+    }
+    *p = 0;
+    return out;
+}
+
+int stand_to_utf16(const char *s, WCHAR *out, int max)
+{
+    int n = 0;
+    if (!out || max <= 0)
+        return 0;
+    const unsigned char *p = (const unsigned char *)(s ? s : "");
+    while (*p && n < max - 1) {
+        uint32_t c = *p++;
+        int extra = c >= 0xF0 ? 3 : c >= 0xE0 ? 2 : c >= 0xC0 ? 1 : 0;
+        if (extra)
+            c &= (0x3F >> extra);
+        for (; extra && (*p & 0xC0) == 0x80; extra--)
+            c = (c << 6) | (*p++ & 0x3F);
+        if (c >= 0x10000) {
+            if (n + 2 > max - 1)
+                break;
+            c -= 0x10000;
+            out[n++] = (WCHAR)(0xD800 + (c >> 10));
+            out[n++] = (WCHAR)(0xDC00 + (c & 0x3FF));
+        } else
+            out[n++] = (WCHAR)c;
+    }
+    out[n] = 0;
+    return n;
+}
