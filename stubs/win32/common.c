@@ -93,7 +93,10 @@ Window stand_toplevel(Window w)
     return cur;
 }
 
-int stand_post(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam)
+/* W32B's events.c feeds WH_GETMESSAGE (sent = 0) and WH_CALLWNDPROC (sent = 1) hooks from here. */
+extern void stand_hook_message(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam, int sent) __attribute__((weak));
+
+int stand_deliver(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam, int sent)
 {
     Display *d = stand_display();
     if (!d || !hwnd)
@@ -113,7 +116,14 @@ int stand_post(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam)
     Status ok = XSendEvent(d, (Window)hwnd, False, NoEventMask, &ev);
     XFlush(d);
     stand_unlock();
+    if (ok && stand_hook_message)
+        stand_hook_message(hwnd, msg, wparam, lparam, sent);
     return ok != 0;
+}
+
+int stand_post(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam)
+{
+    return stand_deliver(hwnd, msg, wparam, lparam, 0);
 }
 
 size_t stand_wcslen(const WCHAR *s)

@@ -32,9 +32,16 @@ Window stand_toplevel(Window w);
 /* Delivers a window message to a window of a Mono process: a ClientMessage of type
    _SWF_PostMessageAtom, format 32, data.l = {hwnd, msg, wParam, lParam}. */
 int stand_post(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam);
+/* The same, then the message hooks see it as posted (sent = 0) or sent (sent = 1). Call both
+   without holding stand_lock: the hooks run managed code. */
+int stand_deliver(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam, int sent);
 /* UTF-16 helpers for the W entry points. */
 size_t stand_wcslen(const WCHAR *s);
 char *stand_utf8(const WCHAR *s);            /* malloc'd UTF-8 copy, NULL for NULL */
 int stand_to_utf16(const char *s, WCHAR *out, int max); /* characters written, 0-terminated */
+/* The work area: the screen less the app bars registered through SHAppBarMessage (appbar.c). */
+void stand_work_area(RECT *r);
+/* Adds extended-style bits (WS_EX_*) to the state kept for a top-level window (windows.c). */
+void stand_add_exstyle(HWND h, long bits);
 #pragma GCC visibility pop
 #endif
