@@ -43,5 +43,7 @@ int stand_to_utf16(const char *s, WCHAR *out, int max); /* characters written, 0
 void stand_work_area(RECT *r);
 /* Adds extended-style bits (WS_EX_*) to the state kept for a top-level window (windows.c). */
 void stand_add_exstyle(HWND h, long bits);
+/* The X keysym of a Windows virtual-key code, NoSymbol (0) for none (input.c). */
+KeySym stand_vk_keysym(UINT vk);
 #pragma GCC visibility pop
 #endif
