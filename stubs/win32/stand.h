@@ -45,5 +45,8 @@ void stand_work_area(RECT *r);
 void stand_add_exstyle(HWND h, long bits);
 /* The X keysym of a Windows virtual-key code, NoSymbol (0) for none (input.c). */
 KeySym stand_vk_keysym(UINT vk);
+/* Moves and/or sizes the top-level window top of HWND h so that h's window rectangle becomes
+   (x, y, w, h); for a Mono form the frame Mono assumes is kept (windows.c). */
+void stand_place(HWND h, Window top, int x, int y, int w, int hh, int move, int size);
 #pragma GCC visibility pop
 #endif

@@ -268,6 +268,11 @@ static void place(HWND h, Window top, int x, int y, int w, int hh, int move, int
         XResizeWindow(d, top, nw, nh);
 }
 
+void stand_place(HWND h, Window top, int x, int y, int w, int hh, int move, int size)
+{
+    place(norm(h), top, x, y, w, hh, move, size);
+}
+
 static void raise_topmost(void)
 {
     Display *d = stand_display();
