@@ -474,7 +474,7 @@ Friend NotInheritable Class WindowHelper
     ''' resized, and callers cannot tell the two apart.
     ''' </summary>
     Public Shared Function GetSizeChangeableForegroundWindow() As IntPtr
-        Dim handle As IntPtr = GetForegroundWindow()
+        Dim handle As IntPtr = NativeMethodManaged.GetForegroundWindow()
         If handle = IntPtr.Zero Then
             Return IntPtr.Zero
         End If
