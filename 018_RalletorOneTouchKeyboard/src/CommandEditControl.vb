@@ -162,6 +162,8 @@ Public Class CommandEditControl
                 If ci.ParameterControl.GetType Is GetType(Plugin.BookmarkMenuParameterControl) Then
                     Dim bmContextMenu As Plugin.BookmarkMenuParameterControl = DirectCast(ci.ParameterControl, Plugin.BookmarkMenuParameterControl)
                     ci.Source.BookmarkParameter = bmContextMenu.BookmarkParameter
+                ElseIf ci.ParameterControl.GetType Is GetType(Plugin.MultiCommandParameterControl) Then
+                    ci.Source.BookmarkParameter = DirectCast(ci.ParameterControl, Plugin.MultiCommandParameterControl).BookmarkParameter
                 End If
 
 

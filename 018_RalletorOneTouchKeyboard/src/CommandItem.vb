@@ -44,6 +44,9 @@ Public Class CommandItem
        Dim bookmarkParameterControl As Plugin.BookmarkMenuParameterControl
        bookmarkParameterControl = DirectCast(Me._ParameterControl, Plugin.BookmarkMenuParameterControl)
 			bookmarkParameterControl.BookmarkParameter = source.BookmarkParameter
+		ElseIf Me._ParameterControl.GetType() Is GetType(Plugin.MultiCommandParameterControl) AndAlso source.BookmarkParameter IsNot Nothing Then
+			' MultiCommand keeps its nested command list in BookmarkParameter as well.
+			DirectCast(Me._ParameterControl, Plugin.MultiCommandParameterControl).BookmarkParameter = source.BookmarkParameter
 	  End If
    End Sub
 

@@ -831,4 +831,16 @@ Public Class EasyAddCommandForm
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
     End Sub
+    Private Sub lvwCommand_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        ' A left press records where a drag may start; CanDragCommand measures from here.
+        If e.Button = System.Windows.Forms.MouseButtons.Left Then
+            Me.dragPosition = e.Location
+        End If
+    End Sub
+
+    Private Sub EasyAddCommandForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+        ' 描画用フォントを開放する
+        If Me.listViewFont IsNot Nothing Then Me.listViewFont.Dispose()
+    End Sub
+
 End Class

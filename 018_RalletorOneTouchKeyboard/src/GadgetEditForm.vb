@@ -153,4 +153,9 @@ Partial Public Class GadgetEditForm
         Me.Close()
     End Sub
 
+    Private Sub ResidentSettingForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+        ' 設定コントロールを開放する
+        If Me.SettingControl IsNot Nothing Then Me.SettingControl.Dispose()
+    End Sub
+
 End Class

@@ -390,9 +390,9 @@ Partial Public Class HotComboBox
             Case IMENonconvertKey
                 Return Keys.IMENonconvert
             Case KatakanaKey
-                Return Keys.Kana
+                Return Keys.KanaMode
             Case HiraganaKey
-                Return Keys.Kana
+                Return Keys.KanaMode
             Case Else
                 Return Keys.None
         End Select
@@ -459,6 +459,26 @@ Partial Public Class HotComboBox
             Return
         End If
         MyBase.WndProc(m)
+    End Sub
+
+    ''' <summary>
+    ''' 現在のホットキーを渡してホットキーのドロップダウンを表示します。
+    ''' </summary>
+    Private Sub ShowDropDown()
+        _DropDownControl.KeyboardType = Me.KeyboardType
+        _DropDownControl.HotKey = Me.HotKey
+        _DropDownControl.HotKeyWin = Me.HotKeyWin
+        _DropDownControl.HotDoubleKey = Me.HotDoubleKey
+        _DropDownControl.HotSpot = Me.HotSpot
+        _DropDownControl.HotMouseButton = Me.HotMouseButton
+        _DropDownControl.HotScreenLineMouseWheel = Me.HotScreenLineMouseWheel
+        _DropDownControl.HotScreenLineMouseButton = Me.HotScreenLineMouseButton
+        _DropDownControl.HotScreenLine = Me.HotScreenLine
+        _DropDownControl.HotJoyNum = Me.HotJoyNum
+        _DropDownControl.HotJoyPos = Me.HotJoyPos
+        _DropDownControl.HotJoyState = Me.HotJoyState
+        _DropDownControl.InitDropDown()
+        _DropDownControl.Show(Me, 0, Me.Height)
     End Sub
 
 #End Region ' ウィンドウメッセージアクション

@@ -52,6 +52,11 @@ Partial Public Class OneTouchBarSettingForm
     Private textFont As Font
 
     ''' <summary>
+    ''' 背景画像を読み込むためのデザイン。
+    ''' </summary>
+    Private ReadOnly backImageDesign As New OneTouchKeyboardDesign()
+
+    ''' <summary>
     ''' デザインの色。
     ''' </summary>
     Private itemColors As Color()
@@ -681,6 +686,12 @@ Partial Public Class OneTouchBarSettingForm
     Private Sub OneTouchBarSettingForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Me.Icon = My.Resources.OneTouchKeyboard
         defaultDesign = New Plugin.OneTouchBarDesign()
+        itemColors = New Color(21) {}
+        transparentColorImage = My.Resources.Transparent64
+        transparentColorImageSize = transparentColorImage.Size
+        transparentKeyboardImage = My.Resources.Transparent400
+        transparentKeyboardImageSize = transparentKeyboardImage.Size
+        textFont = New Font(Me.Font.FontFamily, 12.0F)
         ' The minimum size is taken as the outer size matching a 368 x 155 client area, before
         ' the real client size is applied. Setting the minimum after the final size would lock
         ' the dialog at full size.
@@ -1266,6 +1277,10 @@ Partial Public Class OneTouchBarSettingForm
 #Region " BackImage Design "
 
     Private Sub txtBackImagePath_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtBackImagePath.TextChanged
+        ' The preview shows the image at the path, or the transparent pattern when it cannot be read.
+        backImageDesign.BackImagePath = txtBackImagePath.Text
+        oneTouchKeyboardImage = If(backImageDesign.BackImage, transparentColorImage)
+        oneTouchKeyboardImageSize = oneTouchKeyboardImage.Size
         cmbItem.Invalidate()
         picPreview.Invalidate()
     End Sub

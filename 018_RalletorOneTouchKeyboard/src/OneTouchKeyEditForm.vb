@@ -509,4 +509,9 @@ Public Class OneTouchKeyEditForm
     Me.Close()
   End Sub
 
+  Private Sub OneTouchKeyEditForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+    ' 描画用フォントを開放する
+    If Me.listViewFont IsNot Nothing Then Me.listViewFont.Dispose()
+  End Sub
+
 End Class

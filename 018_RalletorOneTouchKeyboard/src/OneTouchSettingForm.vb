@@ -2349,4 +2349,9 @@ Public Partial Class OneTouchSettingForm
     End Sub
 #End Region
 
+    Private Sub OneTouchSettingForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+        ' 描画用フォントを開放する
+        If Me.listViewFont IsNot Nothing Then Me.listViewFont.Dispose()
+    End Sub
+
 End Class

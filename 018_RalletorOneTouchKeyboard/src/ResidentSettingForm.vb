@@ -135,4 +135,9 @@ Public Class ResidentSettingForm
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
+    Private Sub ResidentSettingForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+        ' 設定コントロールを開放する
+        If Me.SettingControl IsNot Nothing Then Me.SettingControl.Dispose()
+    End Sub
+
 End Class

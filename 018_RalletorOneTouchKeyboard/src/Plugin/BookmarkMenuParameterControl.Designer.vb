@@ -1,7 +1,7 @@
 Namespace Plugin
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class BookmarkMenuParameterControl
-    Inherits Ralletor.OneTouchKeyboard.CommandParameterControl
+    Inherits Ralletor.OneTouchKeyboard.Plugin.CommandParameterControl
 
     'UserControl1 はコンポーネント一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

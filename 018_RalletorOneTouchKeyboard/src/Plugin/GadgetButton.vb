@@ -18,6 +18,33 @@ Partial Public Class GadgetButton
 
 #End Region
 
+    ''' <summary>
+    ''' 設定からボタンの一覧、ボタンサイズ、表示方法を読み込みます。
+    ''' </summary>
+    Private Sub GadgetButton_Load(ByVal sender As Object, ByVal e As EventArgs)
+        lastOverButton = -1
+        toolTipButton = -1
+
+        If Setting.ContainsKey(GadgetButtonSettingKey.ButtonSize) Then
+            SetButtonSize(Integer.Parse(Setting(GadgetButtonSettingKey.ButtonSize)))
+        Else
+            SetButtonSize(ButtonSizeM)
+        End If
+        If Setting.ContainsKey(GadgetButtonSettingKey.ShowButtonName) Then
+            SetButtonName(Boolean.Parse(Setting(GadgetButtonSettingKey.ShowButtonName)))
+        Else
+            SetButtonName(False)
+        End If
+        If Setting.ContainsKey(GadgetButtonSettingKey.ShowParameterOnly) Then
+            SetParameterOnly(Boolean.Parse(Setting(GadgetButtonSettingKey.ShowParameterOnly)))
+        Else
+            SetParameterOnly(False)
+        End If
+
+        UpdateSetting()
+        RenderGadget()
+    End Sub
+
 #Region "定数"
 
     'パディングマージン(数値)
@@ -36,14 +63,14 @@ Partial Public Class GadgetButton
 #Region "メンバー"
 
     'ワンタッチ ボタンの設定
-    Dim gadgetButtonSettings As List(Of GadgetButtonSetting)
+    Dim gadgetButtonSettings As New List(Of GadgetButtonSetting)
 
     'ボタンサイズ
     Dim buttonSize As Integer
     Dim buttonImageSize As Integer
 
     'ボタンの表示位置
-    Dim buttonBounds As List(Of Rectangle)
+    Dim buttonBounds As New List(Of Rectangle)
 
     'ボタン名を表示
     Dim showButtonName As Boolean

@@ -10,6 +10,36 @@ Partial Public Class GadgetButtonSettingControl
     AddHandler Me.Load, AddressOf GadgetButtonSettingControl_Load
   End Sub
 
+  ''' <summary>
+  ''' コマンドの編集コントロールを配置します。SettingKey があるときは、そのボタンのコマンドを編集します。
+  ''' </summary>
+  Private Sub GadgetButtonSettingControl_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Me.commandControl = New CommandEditControl()
+    Me.commandControl.Location = New Point(0, 24)
+    Me.commandControl.Size = New Size(Me.ClientSize.Width, Me.ClientSize.Height - 24)
+    Me.commandControl.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+
+    If Me.SettingKey IsNot Nothing Then
+      Me.settingKeyData = DirectCast(Me.SettingKey, GadgetButtonSettingKeyData)
+      Dim list As List(Of GadgetButtonSetting) = CommandHelper.FromBase64(Of List(Of GadgetButtonSetting))(Me.Setting.Item(GadgetButtonSettingKey.GadgetButtonSetting))
+      Dim commands As List(Of CommandSetting) = list(Me.settingKeyData.Index).CommandSettings
+      App.PluginManager.SetToCommandSettings(commands)
+      Me.commandControl.CommandSettings.AddRange(commands.ToArray())
+
+      ' The edit, execute and delete choices sit in the editor's left margin.
+      Me.lblMainMessage.Text = "ワンタッチ ボタンを編集します。"
+      Me.commandControl.MarginLeft = 70
+      Me.rdbEdit.Visible = True
+      Me.rdbExecute.Visible = True
+      Me.rdbDelete.Visible = True
+    End If
+
+    Me.Controls.Add(Me.commandControl)
+    Me.rdbEdit.BringToFront()
+    Me.rdbExecute.BringToFront()
+    Me.rdbDelete.BringToFront()
+  End Sub
+
   Public Overrides Sub UpdateParameter()
     Me.commandControl.UpdateCommand()
 

@@ -132,6 +132,8 @@ Partial Public Class MultiCommandParameterControl
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub MultiCommandParameterControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' The owner-drawn colour list paints its text with this 9 pt font.
+        Me.listViewFont = New Font(Me.cmbIconColor.Font.Name, 9, FontStyle.Regular, GraphicsUnit.Point)
 
         ' ブックマークパラメータ設定
         If Me.BookmarkParameter Is Nothing Then

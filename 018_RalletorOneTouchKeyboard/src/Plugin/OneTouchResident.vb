@@ -31,7 +31,7 @@ Partial Public Class OneTouchResident
     Private spotTopPoints, spotBottomPoints As Dictionary(Of Rectangle, Integer)
     Private lastShowPosition As Point
 
-    Private defaultDesign As OneTouchKeyboardDesign
+    Private defaultDesign As New OneTouchKeyboardDesign
 
     ''' <summary>
     ''' One instance is created when the type is first used and shared through Instance.
@@ -286,6 +286,69 @@ Partial Public Class OneTouchResident
             _NotifyValue = value
         End Set
     End Property
+
+    ''' <summary>
+    ''' 画面の構成から、画面全体と各画面の範囲、画面の隅、画面の端を求めます。
+    ''' 他の画面に接している隅と端は含みません。
+    ''' </summary>
+    Public Sub UpdateScreenBounds()
+        Dim bounds As New List(Of Rectangle)
+        For Each currentScreen In Screen.AllScreens
+            bounds.Add(currentScreen.Bounds)
+        Next currentScreen
+
+        Dim all As Rectangle = bounds(0)
+        For Each r In bounds
+            all = Rectangle.Union(all, r)
+        Next r
+
+        Dim cornerPoints As New Dictionary(Of Point, MouseCorner)
+        Dim pointCorners As New Dictionary(Of MouseCorner, List(Of Point))
+        For Each corner In New MouseCorner() {MouseCorner.TopLeft, MouseCorner.TopRight, MouseCorner.BottomLeft, MouseCorner.BottomRight}
+            pointCorners(corner) = New List(Of Point)
+        Next corner
+
+        spotLeftPoints = New Dictionary(Of Rectangle, Integer)
+        spotRightPoints = New Dictionary(Of Rectangle, Integer)
+        spotTopPoints = New Dictionary(Of Rectangle, Integer)
+        spotBottomPoints = New Dictionary(Of Rectangle, Integer)
+
+        For Each r In bounds
+            Dim left As Integer = r.Left
+            Dim right As Integer = r.Right - 1
+            Dim top As Integer = r.Top
+            Dim bottom As Integer = r.Bottom - 1
+
+            ' Each corner pixel counts only when the three pixels outside it lie on no screen.
+            AddCorner(cornerPoints, pointCorners, MouseCorner.TopLeft, New Point(left, top), New Point(left - 1, top), New Point(left, top - 1), New Point(left - 1, top - 1))
+            AddCorner(cornerPoints, pointCorners, MouseCorner.TopRight, New Point(right, top), New Point(right + 1, top), New Point(right, top - 1), New Point(right + 1, top - 1))
+            AddCorner(cornerPoints, pointCorners, MouseCorner.BottomLeft, New Point(left, bottom), New Point(left - 1, bottom), New Point(left, bottom + 1), New Point(left - 1, bottom + 1))
+            AddCorner(cornerPoints, pointCorners, MouseCorner.BottomRight, New Point(right, bottom), New Point(right + 1, bottom), New Point(right, bottom + 1), New Point(right + 1, bottom + 1))
+
+            ' An edge counts only when no other screen lies just beyond it.
+            If Not IsTouching(bounds, New Rectangle(left - 1, r.Top, 1, r.Height)) Then spotLeftPoints(r) = left
+            If Not IsTouching(bounds, New Rectangle(right + 1, r.Top, 1, r.Height)) Then spotRightPoints(r) = right
+            If Not IsTouching(bounds, New Rectangle(r.Left, top - 1, r.Width, 1)) Then spotTopPoints(r) = top
+            If Not IsTouching(bounds, New Rectangle(r.Left, bottom + 1, r.Width, 1)) Then spotBottomPoints(r) = bottom
+        Next r
+
+        Me.AllScreenBounds = all
+        Me.ScreensBounds = bounds
+        Me.ScreenCornerPoints = cornerPoints
+        Me.ScreenPointCorners = pointCorners
+    End Sub
+
+    Private Sub AddCorner(ByVal cornerPoints As Dictionary(Of Point, MouseCorner), ByVal pointCorners As Dictionary(Of MouseCorner, List(Of Point)), _
+                          ByVal corner As MouseCorner, ByVal p As Point, ByVal px As Point, ByVal py As Point, ByVal pxy As Point)
+        If IsCornerPoint(px, py, pxy) AndAlso Not cornerPoints.ContainsKey(p) Then
+            cornerPoints(p) = corner
+            pointCorners(corner).Add(p)
+        End If
+    End Sub
+
+    Private Shared Function IsTouching(ByVal bounds As List(Of Rectangle), ByVal strip As Rectangle) As Boolean
+        Return bounds.Any(Function(b) b.IntersectsWith(strip))
+    End Function
 
     ''' <summary>
     ''' Returns True only when none of the three points lies inside any screen's bounds.

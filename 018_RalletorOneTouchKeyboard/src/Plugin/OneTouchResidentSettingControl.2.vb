@@ -309,8 +309,14 @@ Partial Public Class OneTouchResidentSettingControl
 #End Region
 
 #Region "各コントロールイベント"
-	Private Sub OneTouchResidentSettingControl_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub OneTouchResidentSettingControl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 		defaultDesign = New OneTouchKeyboardDesign()
+		itemColors = New Color(15) {}
+		transparentColorImage = My.Resources.Transparent64
+		transparentColorImageSize = transparentColorImage.Size
+		transparentKeyboardImage = My.Resources.Transparent400
+		transparentKeyboardImageSize = transparentKeyboardImage.Size
+		textFont = New Font(Me.Font.FontFamily, 12.0F)
 
 		If Setting.ContainsKey(OneTouchResidentSettingKey.SpotLeft) Then
 			chkSpotLeft.Checked = Boolean.Parse(Setting(OneTouchResidentSettingKey.SpotLeft))

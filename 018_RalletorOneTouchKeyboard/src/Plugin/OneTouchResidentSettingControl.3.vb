@@ -232,7 +232,16 @@ Namespace Plugin
 
 #Region "EditImage"
 
+		''' <summary>
+		''' 背景画像を読み込むためのデザイン。
+		''' </summary>
+		Private ReadOnly backImageDesign As New OneTouchKeyboardDesign()
+
 		Private Sub txtBackImagePath_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtBackImagePath.TextChanged
+			' The preview shows the image at the path, or the transparent pattern when it cannot be read.
+			backImageDesign.BackImagePath = txtBackImagePath.Text
+			oneTouchKeyboardImage = If(backImageDesign.BackImage, transparentColorImage)
+			oneTouchKeyboardImageSize = oneTouchKeyboardImage.Size
 			cmbItem.Invalidate()
 			picPreview.Invalidate()
 		End Sub
