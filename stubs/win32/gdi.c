@@ -30,14 +30,31 @@ static struct {
     int loaded;
 } gp;
 
+static void *gdiplus_lib(void)
+{
+    static void *lib;
+    if (!lib)
+        lib = dlopen("libgdiplus.so.0", RTLD_NOW | RTLD_NOLOAD);
+    if (!lib)
+        lib = dlopen("libgdiplus.so.0", RTLD_NOW);
+    if (!lib)
+        lib = dlopen("libgdiplus.so", RTLD_NOW);
+    return lib;
+}
+
+void *stand_gdip(const char *name)
+{
+    void *lib = gdiplus_lib();
+    void *f = lib ? dlsym(lib, name) : NULL;
+    if (!f)
+        stand_log("libgdiplus: %s not found", name);
+    return f;
+}
+
 static int gdiplus(void)
 {
     if (!gp.loaded) {
-        void *lib = dlopen("libgdiplus.so.0", RTLD_NOW | RTLD_NOLOAD);
-        if (!lib)
-            lib = dlopen("libgdiplus.so.0", RTLD_NOW);
-        if (!lib)
-            lib = dlopen("libgdiplus.so", RTLD_NOW);
+        void *lib = gdiplus_lib();
         if (lib) {
             gp.width = dlsym(lib, "GdipGetImageWidth");
             gp.height = dlsym(lib, "GdipGetImageHeight");

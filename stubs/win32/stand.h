@@ -48,5 +48,11 @@ KeySym stand_vk_keysym(UINT vk);
 /* Moves and/or sizes the top-level window top of HWND h so that h's window rectangle becomes
    (x, y, w, h); for a Mono form the frame Mono assumes is kept (windows.c). */
 void stand_place(HWND h, Window top, int x, int y, int w, int hh, int move, int size);
+/* A function of libgdiplus.so.0 (Mono's System.Drawing: an HBITMAP or HICON here is a GpBitmap), NULL if missing (gdi.c). */
+void *stand_gdip(const char *name);
+/* The small (or big) icon of a window as an HICON (a GpBitmap), from its _NET_WM_ICON; NULL if none (shell.c). */
+void *stand_window_icon(HWND h, int small);
+/* WM_IME_CONTROL sent to the IME window of h: the IME state kept per top-level window (system.c). */
+intptr_t stand_ime_control(HWND h, WPARAM command, LPARAM value);
 #pragma GCC visibility pop
 #endif

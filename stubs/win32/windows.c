@@ -341,6 +341,8 @@ HWND GetDesktopWindow(void)
     return r;
 }
 
+static char *window_name(Window w);
+
 static HWND foreground(void)
 {
     Display *d = stand_display();
@@ -352,12 +354,23 @@ static HWND foreground(void)
     long active;
     if (get_cardinals(root, "_NET_ACTIVE_WINDOW", &active, 1) == 1 && active && is_window(active) && is_viewable(active))
         return hwnd_of_top(stand_toplevel(active));
-    /* Focus follows the pointer: the top-level under it has the keyboard. */
-    Window rr, child = 0;
-    int rx, ry, wx, wy;
-    unsigned int mask;
-    XQueryPointer(d, root, &rr, &child, &rx, &ry, &wx, &wy, &mask);
-    return child ? hwnd_of_top(child) : 0;
+    /* No window manager activates anything here: the uppermost visible titled window that is
+       neither topmost nor a tool window stands for the one activated last. */
+    Window r, p, *kids = NULL;
+    unsigned int n = 0;
+    HWND found = 0;
+    if (XQueryTree(d, root, &r, &p, &kids, &n))
+        for (int i = (int)n - 1; i >= 0 && !found; i--) {
+            if (!is_viewable(kids[i]) || topmost_of(kids[i]) || has_atom(kids[i], "_NET_WM_STATE", "_NET_WM_STATE_SKIP_TASKBAR"))
+                continue;
+            char *name = window_name(kids[i]);
+            if (*name)
+                found = hwnd_of_top(kids[i]);
+            free(name);
+        }
+    if (kids)
+        XFree(kids);
+    return found;
 }
 
 HWND GetForegroundWindow(void)
@@ -1315,8 +1328,51 @@ static int deliver(HWND h, UINT msg, WPARAM w, LPARAM l, const char *how, int se
     return stand_deliver(target, msg, w, l, sent);
 }
 
+#define WM_GETICON 0x7F
+#define WM_SYSCOMMAND 0x112
+#define SC_SCREENSAVE 0xF140
+#define WM_IME_CONTROL 0x283
+
+/* Messages a stand-in window answers itself: the icon of any window, the IME window's
+   WM_IME_CONTROL, and the screen saver started through the desktop window. */
+static int answer(HWND h, UINT msg, WPARAM w, LPARAM l, LRESULT *r)
+{
+    Display *d = stand_display();
+    if (msg == WM_GETICON) {
+        *r = (LRESULT)stand_window_icon(h, (int)w != 1);
+        stand_log("SendMessageW(0x%lx, WM_GETICON, %lu, 0) -> %p", (unsigned long)h, (unsigned long)w, (void *)*r);
+        return 1;
+    }
+    if (msg == WM_IME_CONTROL) {
+        *r = stand_ime_control(h, w, l);
+        return 1;
+    }
+    if (msg == WM_SYSCOMMAND && (w & 0xFFF0) == SC_SCREENSAVE && d) {
+        stand_lock();
+        XActivateScreenSaver(d);
+        XFlush(d);
+        stand_unlock();
+        *r = 0;
+        stand_log("SendMessageW(0x%lx, WM_SYSCOMMAND, SC_SCREENSAVE) -> 0 (X screen saver activated)", (unsigned long)h);
+        return 1;
+    }
+    return 0;
+}
+
+intptr_t GetClassLongPtrW(HWND h, int index)
+{
+    intptr_t r = 0;
+    if (index == -14 || index == -34) /* GCLP_HICON, GCLP_HICONSM */
+        r = (intptr_t)stand_window_icon(h, index == -34);
+    stand_log("GetClassLongPtrW(0x%lx, %d) -> 0x%lx", (unsigned long)h, index, (long)r);
+    return r;
+}
+
 BOOL PostMessageW(HWND h, UINT msg, WPARAM w, LPARAM l)
 {
+    LRESULT ignored;
+    if (msg == WM_SYSCOMMAND && answer(h, msg, w, l, &ignored))
+        return 1;
     int ok = deliver(h, msg, w, l, "PostMessageW", 0);
     stand_log("PostMessageW(0x%lx, 0x%x, 0x%lx, 0x%lx) -> %d", (unsigned long)h, msg, (unsigned long)w, (long)l, ok);
     return ok;
@@ -1326,6 +1382,9 @@ BOOL PostMessageW(HWND h, UINT msg, WPARAM w, LPARAM l)
    own WndProc runs on its message loop. It returns 0. */
 LRESULT SendMessageW(HWND h, UINT msg, WPARAM w, LPARAM l)
 {
+    LRESULT answered;
+    if (answer(h, msg, w, l, &answered))
+        return answered;
     LPARAM sent = l;
     if (msg == WM_COPYDATA)
         sent = copy_to_area((const COPYDATASTRUCT *)l);
