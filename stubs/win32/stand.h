@@ -54,5 +54,9 @@ void *stand_gdip(const char *name);
 void *stand_window_icon(HWND h, int small);
 /* WM_IME_CONTROL sent to the IME window of h: the IME state kept per top-level window (system.c). */
 intptr_t stand_ime_control(HWND h, WPARAM command, LPARAM value);
+/* The HWND of an X top-level window: the client window (the form's Handle) of a Mono form, else the window (windows.c). */
+HWND stand_hwnd_of_top(Window top);
+/* GetForegroundWindow without its log line (windows.c). */
+HWND stand_foreground(void);
 #pragma GCC visibility pop
 #endif

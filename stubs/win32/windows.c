@@ -310,6 +310,18 @@ static int top_hwnds(HWND **out)
     return m;
 }
 
+static HWND foreground(void);
+
+HWND stand_hwnd_of_top(Window top) { return hwnd_of_top(top); }
+
+HWND stand_foreground(void)
+{
+    stand_lock();
+    HWND r = stand_display() ? foreground() : 0;
+    stand_unlock();
+    return r;
+}
+
 BOOL EnumWindows(WNDENUMPROC proc, LPARAM lparam)
 {
     HWND *list;
