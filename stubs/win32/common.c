@@ -33,6 +33,7 @@ static void open_display(void)
     if (display) {
         XSetErrorHandler(stand_xerror);
         stand_log("display %s opened", DisplayString(display));
+        stand_watch_start();
     } else
         stand_log("display %s could not be opened", getenv("DISPLAY") ? getenv("DISPLAY") : "(unset)");
 }

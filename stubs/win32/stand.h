@@ -58,5 +58,7 @@ intptr_t stand_ime_control(HWND h, WPARAM command, LPARAM value);
 HWND stand_hwnd_of_top(Window top);
 /* GetForegroundWindow without its log line (windows.c). */
 HWND stand_foreground(void);
+/* Starts the thread that keeps topmost windows on top (windows.c); stand_display does. */
+void stand_watch_start(void);
 #pragma GCC visibility pop
 #endif

@@ -14,6 +14,7 @@
 #include <fcntl.h>
 #include <unistd.h>
 #include <sys/mman.h>
+#include <pthread.h>
 
 #define HWND_TOP ((HWND)0)
 #define HWND_BOTTOM ((HWND)1)
@@ -273,6 +274,7 @@ void stand_place(HWND h, Window top, int x, int y, int w, int hh, int move, int 
     place(norm(h), top, x, y, w, hh, move, size);
 }
 
+/* Raises the topmost windows when a window that is not topmost lies above one of them. */
 static void raise_topmost(void)
 {
     Display *d = stand_display();
@@ -280,11 +282,64 @@ static void raise_topmost(void)
     unsigned int n = 0;
     if (!XQueryTree(d, DefaultRootWindow(d), &r, &p, &kids, &n))
         return;
-    for (unsigned int i = 0; i < n; i++)
+    int seen_topmost = 0, covered = 0;
+    for (unsigned int i = 0; i < n; i++) {
+        int top = topmost_of(kids[i]);
+        if (top)
+            seen_topmost = 1;
+        else if (seen_topmost && is_viewable(kids[i]))
+            covered = 1;
+    }
+    for (unsigned int i = 0; i < n && covered; i++)
         if (topmost_of(kids[i]))
             XRaiseWindow(d, kids[i]);
     if (kids)
         XFree(kids);
+}
+
+/* No window manager runs here, so a thread of the stand-in keeps topmost windows above the others
+   whoever raises them, and takes a window's _NET_WM_STATE_ABOVE request (Mono's Form.TopMost,
+   meant for a window manager) as HWND_TOPMOST. */
+static void *watch(void *unused)
+{
+    Display *w = XOpenDisplay(NULL);
+    if (!w)
+        return NULL;
+    Atom state = XInternAtom(w, "_NET_WM_STATE", False), above = XInternAtom(w, "_NET_WM_STATE_ABOVE", False);
+    XSelectInput(w, DefaultRootWindow(w), SubstructureNotifyMask);
+    for (;;) {
+        XEvent ev;
+        XNextEvent(w, &ev);
+        if (ev.type == ClientMessage && ev.xclient.message_type == state &&
+            ((Atom)ev.xclient.data.l[1] == above || (Atom)ev.xclient.data.l[2] == above)) {
+            stand_lock();
+            Window top = stand_toplevel(ev.xclient.window);
+            wstate s;
+            state_get(top, &s);
+            long action = ev.xclient.data.l[0];
+            s.topmost = action == 2 ? !s.topmost : action == 1;
+            state_set(top, &s);
+            if (s.topmost)
+                XRaiseWindow(stand_display(), top);
+            XFlush(stand_display());
+            stand_unlock();
+            stand_log("_NET_WM_STATE_ABOVE %s for 0x%lx: topmost %ld", action == 1 ? "added" : action == 0 ? "removed" : "toggled",
+                      (unsigned long)top, s.topmost);
+        } else if (ev.type == MapNotify || ev.type == ConfigureNotify) {
+            stand_lock();
+            raise_topmost();
+            XFlush(stand_display());
+            stand_unlock();
+        }
+    }
+    return NULL;
+}
+
+void stand_watch_start(void)
+{
+    pthread_t t;
+    if (pthread_create(&t, NULL, watch, NULL) == 0)
+        pthread_detach(t);
 }
 
 /* ---- EnumWindows and friends ---- */
