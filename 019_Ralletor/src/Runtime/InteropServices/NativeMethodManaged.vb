@@ -62,13 +62,19 @@ Namespace Runtime.InteropServices
             End Property
         End Class
 
+        ''' <summary>One key going down or up, or a text typed character by character.</summary>
         Public Structure SendKeyData
             Public Key As NativeMethod.VirtualKeyStates
             Public IsDown As Boolean
+            Public Text As String
 
             Public Sub New(ByVal key As NativeMethod.VirtualKeyStates, ByVal isDown As Boolean)
                 Me.Key = key
                 Me.IsDown = isDown
+            End Sub
+
+            Public Sub New(ByVal text As String)
+                Me.Text = text
             End Sub
         End Structure
 
@@ -127,6 +133,7 @@ Namespace Runtime.InteropServices
         Private Const INPUT_KEYBOARD As Integer = 1
         Private Const KEYEVENTF_EXTENDEDKEY As Integer = &H1
         Private Const KEYEVENTF_KEYUP As Integer = &H2
+        Private Const KEYEVENTF_UNICODE As Integer = &H4
         Private Const MOUSEEVENTF_MOVE As Integer = &H1
         Private Const MOUSEEVENTF_RIGHTDOWN As Integer = &H8
         Private Const MOUSEEVENTF_RIGHTUP As Integer = &H10
@@ -289,6 +296,11 @@ Namespace Runtime.InteropServices
             NativeMethod.SetWindowPlacement(hWnd, wp)
         End Sub
 
+        ''' <summary>Sets the restore bounds and keeps the show state.</summary>
+        Public Shared Sub SetWindowRestoreBounds(ByVal hWnd As IntPtr, ByVal bounds As Rectangle)
+            SetWindowRestoreBounds(hWnd, bounds, GetWindowPlacement(hWnd).showCmd)
+        End Sub
+
         ''' <summary>Shows the window in the normal state at the given bounds.</summary>
         Public Shared Sub ShowWindowRestoreBounds(ByVal hWnd As IntPtr, ByVal bounds As Rectangle)
             SetWindowRestoreBounds(hWnd, bounds, NativeMethod.SW.SW_SHOWNORMAL)
@@ -436,17 +448,33 @@ Namespace Runtime.InteropServices
             Return False
         End Function
 
+        Private Shared Function KeyInput(ByVal vk As Integer, ByVal scan As Integer, ByVal flags As Integer) As INPUT
+            Dim input As New INPUT()
+            input.type = INPUT_KEYBOARD
+            input.u.ki.wVk = CUShort(vk)
+            input.u.ki.wScan = CUShort(scan)
+            input.u.ki.dwFlags = flags
+            Return input
+        End Function
+
+        ''' <summary>Sends the keys in order; a text is typed as Unicode characters (down and up each).</summary>
         Public Shared Sub SendKey(ByVal keys As SendKeyData())
             If keys Is Nothing OrElse keys.Length = 0 Then Return
-            Dim inputs(keys.Length - 1) As INPUT
-            For i As Integer = 0 To keys.Length - 1
-                Dim flags As Integer = If(keys(i).IsDown, 0, KEYEVENTF_KEYUP)
-                If IsExtendedKey(keys(i).Key) Then flags = flags Or KEYEVENTF_EXTENDEDKEY
-                inputs(i).type = INPUT_KEYBOARD
-                inputs(i).u.ki.wVk = CUShort(keys(i).Key)
-                inputs(i).u.ki.dwFlags = flags
+            Dim inputs As New List(Of INPUT)
+            For Each data As SendKeyData In keys
+                If data.Text IsNot Nothing Then
+                    For Each c As Char In data.Text
+                        inputs.Add(KeyInput(0, AscW(c), KEYEVENTF_UNICODE))
+                        inputs.Add(KeyInput(0, AscW(c), KEYEVENTF_UNICODE Or KEYEVENTF_KEYUP))
+                    Next
+                    Continue For
+                End If
+                Dim flags As Integer = If(data.IsDown, 0, KEYEVENTF_KEYUP)
+                If IsExtendedKey(data.Key) Then flags = flags Or KEYEVENTF_EXTENDEDKEY
+                inputs.Add(KeyInput(data.Key, 0, flags))
             Next
-            SendInput(inputs.Length, inputs, Marshal.SizeOf(GetType(INPUT)))
+            If inputs.Count = 0 Then Return
+            SendInput(inputs.Count, inputs.ToArray(), Marshal.SizeOf(GetType(INPUT)))
         End Sub
 
         Private Shared Sub SendCtrlKey(ByVal key As Keys)
