@@ -120,13 +120,6 @@ void *GetDC(HWND h)
     return p;
 }
 
-void *GetWindowDC(HWND h)
-{
-    dc *p = new_dc(h);
-    stand_log("GetWindowDC(0x%lx) -> %p", (unsigned long)h, (void *)p);
-    return p;
-}
-
 int ReleaseDC(HWND h, void *hdc)
 {
     dc *p = as_dc(hdc);

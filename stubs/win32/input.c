@@ -167,45 +167,6 @@ UINT SendInput(UINT count, const unsigned char *inputs, int size)
     return done;
 }
 
-void keybd_event(unsigned char vk, unsigned char scan, DWORD flags, uintptr_t extra)
-{
-    stand_lock();
-    Display *d = stand_display();
-    if (d) {
-        key(d, vk, !(flags & KEYEVENTF_KEYUP));
-        XFlush(d);
-    }
-    stand_unlock();
-    stand_log("keybd_event(0x%x, 0x%x, 0x%x)", vk, scan, flags);
-}
-
-void mouse_event(DWORD flags, DWORD dx, DWORD dy, DWORD data, uintptr_t extra)
-{
-    stand_lock();
-    Display *d = stand_display();
-    if (d) {
-        mouse(d, flags, (int32_t)dx, (int32_t)dy, (int32_t)data);
-        XFlush(d);
-    }
-    stand_unlock();
-    stand_log("mouse_event(0x%x, %d, %d, %d)", flags, (int32_t)dx, (int32_t)dy, (int32_t)data);
-}
-
-BOOL SetCursorPos(int x, int y)
-{
-    int ok = 0;
-    stand_lock();
-    Display *d = stand_display();
-    if (d) {
-        XTestFakeMotionEvent(d, -1, x, y, CurrentTime);
-        XFlush(d);
-        ok = 1;
-    }
-    stand_unlock();
-    stand_log("SetCursorPos(%d, %d) -> %d", x, y, ok);
-    return ok;
-}
-
 static int pointer(POINT *p, unsigned int *mask)
 {
     Display *d = stand_display();
@@ -219,15 +180,6 @@ static int pointer(POINT *p, unsigned int *mask)
     }
     if (mask)
         *mask = m;
-    return ok;
-}
-
-BOOL GetCursorPos(POINT *p)
-{
-    stand_lock();
-    int ok = pointer(p, NULL);
-    stand_unlock();
-    stand_log("GetCursorPos() -> %d {%d,%d}", ok, p ? p->x : 0, p ? p->y : 0);
     return ok;
 }
 

@@ -60,5 +60,10 @@ HWND stand_hwnd_of_top(Window top);
 HWND stand_foreground(void);
 /* Starts the thread that keeps topmost windows on top (windows.c); stand_display does. */
 void stand_watch_start(void);
+/* Runs the WH_GETMESSAGE (sent = 0) or WH_CALLWNDPROC (sent = 1) hook procedures for a message the
+   stand-in delivered; no lock may be held (events.c). */
+void stand_hook_message(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam, int sent);
+/* The window with the X input focus, 0 for none (windows.c). */
+HWND stand_focus(void);
 #pragma GCC visibility pop
 #endif

@@ -453,16 +453,13 @@ typedef struct {
     RECT rcCaret;
 } GUITHREADINFO;
 
-HWND GetForegroundWindow(void);
-HWND GetFocus(void);
-
 /* The X server knows no caret: hwndCaret stays 0. The focus is the X input focus when it lies in
    the active window, else the active window. */
 BOOL GetGUIThreadInfo(DWORD thread, GUITHREADINFO *info)
 {
     if (!info)
         return 0;
-    HWND active = GetForegroundWindow(), focus = GetFocus();
+    HWND active = stand_foreground(), focus = stand_focus();
     if (!focus || stand_toplevel(focus) != stand_toplevel(active))
         focus = active;
     DWORD size = info->cbSize;

@@ -521,22 +521,6 @@ BOOL GetWindowRect(HWND h, RECT *r)
     return ok;
 }
 
-BOOL GetClientRect(HWND h, RECT *r)
-{
-    int ok = 0;
-    XWindowAttributes a;
-    stand_lock();
-    if (stand_display() && XGetWindowAttributes(stand_display(), norm(h), &a)) {
-        r->left = r->top = 0;
-        r->right = a.width;
-        r->bottom = a.height;
-        ok = 1;
-    }
-    stand_unlock();
-    stand_log("GetClientRect(0x%lx) -> %d {0,0,%d,%d}", (unsigned long)h, ok, ok ? r->right : 0, ok ? r->bottom : 0);
-    return ok;
-}
-
 BOOL ClientToScreen(HWND h, POINT *p)
 {
     int ok = 0;
@@ -857,7 +841,8 @@ BOOL SetWindowPlacement(HWND h, const WINDOWPLACEMENT *p)
             s.show = ST_MAX; /* so that show_window restores s.x/y/w/h */
             s.restore_max = 0;
             state_set(top, &s);
-            show_window(h, top, cmd == 0 ? 1 : cmd);
+            /* SW_SHOW / SW_SHOWNA / SW_HIDE place the window like SW_SHOWNORMAL / SW_SHOWNOACTIVATE. */
+            show_window(h, top, cmd == 5 ? 1 : (cmd == 8 || cmd == 0) ? 4 : cmd);
             if (cmd == 0)
                 XUnmapWindow(stand_display(), top);
         }
@@ -1107,46 +1092,6 @@ HWND GetWindow(HWND h, UINT cmd)
     return r;
 }
 
-HWND GetAncestor(HWND h, UINT flags)
-{
-    HWND r = 0;
-    stand_lock();
-    if (stand_display() && is_window(h)) {
-        Window top = stand_toplevel(norm(h));
-        if (flags == 1) { /* GA_PARENT */
-            Window p = parent_of(norm(h), NULL, NULL);
-            r = (p == top) ? hwnd_of_top(top) : p;
-            if ((Window)norm(h) == (Window)hwnd_of_top(top))
-                r = DefaultRootWindow(stand_display());
-        } else
-            r = hwnd_of_top(top);
-    }
-    stand_unlock();
-    stand_log("GetAncestor(0x%lx, %u) -> 0x%lx", (unsigned long)h, flags, (unsigned long)r);
-    return r;
-}
-
-HWND GetParent(HWND h)
-{
-    HWND r = 0;
-    stand_lock();
-    if (stand_display() && is_window(h)) {
-        Window top;
-        h = norm(h);
-        if (is_top_hwnd(h, &top)) {
-            Window owner = 0;
-            if (XGetTransientForHint(stand_display(), top, &owner) && owner)
-                r = hwnd_of_top(stand_toplevel(owner));
-        } else {
-            Window p = parent_of(h, NULL, NULL);
-            r = p == top ? hwnd_of_top(top) : p;
-        }
-    }
-    stand_unlock();
-    stand_log("GetParent(0x%lx) -> 0x%lx", (unsigned long)h, (unsigned long)r);
-    return r;
-}
-
 HWND WindowFromPoint(POINT pt)
 {
     HWND r = 0;
@@ -1227,11 +1172,6 @@ HWND FindWindowExW(HWND parent, HWND after, const WCHAR *cls, const WCHAR *title
     return r;
 }
 
-HWND FindWindowW(const WCHAR *cls, const WCHAR *title)
-{
-    return FindWindowExW(0, 0, cls, title);
-}
-
 /* Processes and threads: a window's process is its _NET_WM_PID (Mono sets it on its leader
    window only, so the top-level's client leader is asked too). Thread ids are process ids. */
 DWORD GetWindowThreadProcessId(HWND h, DWORD *pid)
@@ -1259,7 +1199,8 @@ BOOL AttachThreadInput(DWORD from, DWORD to, BOOL attach)
     return 1;
 }
 
-HWND GetFocus(void)
+/* The window with the X input focus, 0 for none. */
+HWND stand_focus(void)
 {
     Window focus = 0;
     int revert;
@@ -1269,7 +1210,6 @@ HWND GetFocus(void)
     stand_unlock();
     if (focus <= PointerRoot)
         focus = 0;
-    stand_log("GetFocus() -> 0x%lx", (unsigned long)focus);
     return focus;
 }
 
