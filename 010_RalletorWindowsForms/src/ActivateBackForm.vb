@@ -16,6 +16,16 @@ Partial Friend Class ActivateBackForm
     Private Shared allScreenBounds As Rectangle
     Private Shared constLocation As Point
 
+    ''' <summary>
+    ''' The location lies above and left of every screen, so the form is never seen.
+    ''' </summary>
+    Shared Sub New()
+        For Each s As Screen In Screen.AllScreens
+            allScreenBounds = Rectangle.Union(allScreenBounds, s.Bounds)
+        Next
+        constLocation = New Point(allScreenBounds.Left - 100, allScreenBounds.Top - 100)
+    End Sub
+
     Public Shadows Sub Show()
         ' Hides Form.Show: the shared location is applied before MyBase.Show, so the form appears
         ' at that point.

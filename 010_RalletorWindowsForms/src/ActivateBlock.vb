@@ -3,7 +3,7 @@ Imports Ralletor.Runtime.InteropServices
 ''' <summary>
 ''' Shows two invisible forms so one of them can take the foreground; Dispose closes both.
 ''' </summary>
-Public Structure ActivateBlock
+Public Class ActivateBlock
     Implements IDisposable
 
 #Region "フィールド"
@@ -12,6 +12,10 @@ Public Structure ActivateBlock
 #End Region
 
 #Region "コンストラクタ"
+    Public Sub New()
+        Me.New(True)
+    End Sub
+
     Public Sub New(ByVal activate As Boolean)
         ' NOTE : 作成時点から、フォーカスを得る
         fore = New ActivateBackForm
@@ -37,4 +41,4 @@ Public Structure ActivateBlock
 
     End Sub
 
-End Structure
+End Class

@@ -66,6 +66,28 @@ Public Class HotKey : Implements IDisposable
 #End Region
 
     '----------------------------------------------------------------------' 
+    '                               Constructor                            '
+    ' ---------------------------------------------------------------------'
+#Region "Constructor"
+    ''' <summary>
+    ''' keys holds the key code and the Alt, Control and Shift bits; win adds the Windows key.
+    ''' The ID is unique per combination, and lParam is the one WM_HOTKEY carries for it: the
+    ''' modifiers in the low word and the virtual key in the high word.
+    ''' </summary>
+    Public Sub New(ByVal hWnd As IntPtr, ByVal keys As Keys, ByVal win As Boolean)
+        _Handle = hWnd
+        _Key = keys And Keys.KeyCode
+        If (keys And Keys.Alt) = Keys.Alt Then _Modifiers = _Modifiers Or HotkeyModifiers.Alt
+        If (keys And Keys.Control) = Keys.Control Then _Modifiers = _Modifiers Or HotkeyModifiers.Control
+        If (keys And Keys.Shift) = Keys.Shift Then _Modifiers = _Modifiers Or HotkeyModifiers.Shift
+        If win Then _Modifiers = _Modifiers Or HotkeyModifiers.Win
+        _WinModifier = win
+        _ID = (CInt(_Modifiers) << 8) Or CInt(_Key)
+        _lParam = New IntPtr((CInt(_Key) << 16) Or CInt(_Modifiers))
+    End Sub
+#End Region
+
+    '----------------------------------------------------------------------' 
     '                               Public Method                          '
     ' ---------------------------------------------------------------------'
 #Region "Public Method"

@@ -59,7 +59,7 @@ Public Class ToolStripDelayImageMenuItem
         Try
             fontsPath = String.Empty
             If ToolStripDelayImageMenuItem.isWindows7Over Then
-                Using ShellItem As New Runtime.InteropServices.ShellItem(Runtime.InteropServices.NativeMethod.CSIDL.Fonts)
+                Using ShellItem As New Runtime.InteropServices.ShellItem(Runtime.InteropServices.NativeMethod.CSIDL.CSIDL_FONTS)
                     fontsPath = ShellItem.Path.ToUpper
                 End Using
             End If
