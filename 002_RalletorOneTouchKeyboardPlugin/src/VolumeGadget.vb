@@ -96,7 +96,7 @@ Partial Public Class VolumeGadget
     End Get
   End Property
 
-  Public Overrides Function CreateSettingControl() As Gadgets.GadgetSettingControl
+  Public Overrides Function CreateSettingControl() As GadgetSettingControl
     Return Nothing
   End Function
 

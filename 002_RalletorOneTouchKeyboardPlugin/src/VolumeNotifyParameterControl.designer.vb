@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class VolumeNotifyParameterControl
-    Inherits Ralletor.OneTouchKeyboard.CommandParameterControl
+    Inherits Ralletor.OneTouchKeyboard.Plugin.CommandParameterControl
 
     'Control overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

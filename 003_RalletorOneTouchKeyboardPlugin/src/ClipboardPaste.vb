@@ -148,7 +148,7 @@ Public Class ClipboardPaste
         End Get
     End Property
 
-    Public Overloads Overrides Function CreateParameterControl() As Utility.CommandParameterControl
+    Public Overloads Overrides Function CreateParameterControl() As CommandParameterControl
         Return New ClipboardPasteParameterControl()
     End Function
 End Class

@@ -168,7 +168,7 @@ Public Class ClipboardPasteSecondHistory
         End Get
     End Property
 
-    Public Overloads Overrides Function CreateParameterControl() As Utility.CommandParameterControl
+    Public Overloads Overrides Function CreateParameterControl() As CommandParameterControl
         Return New ClipboardPasteSecondHistoryParameterControl()
     End Function
 End Class

@@ -99,7 +99,7 @@ Public Class Notepad
     End Property
 
     Public Overrides Function CreateParameterControl() As CommandParameterControl
-        Return New AccssoryPlugin.ArgumentParameterControl
+        Return New ArgumentParameterControl
     End Function
     #End Region
 End Class

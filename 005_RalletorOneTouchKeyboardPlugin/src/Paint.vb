@@ -106,7 +106,7 @@ Public Class Paint
     End Property
 
     Public Overrides Function CreateParameterControl() As CommandParameterControl
-        Return New AccssoryPlugin.ArgumentParameterControl
+        Return New ArgumentParameterControl
     End Function
     #End Region
 End Class

@@ -107,7 +107,7 @@ Public Class Wordpad
 
     Public Overrides Function CreateParameterControl() As CommandParameterControl
         ' Supplies the control through which text reaches ArgumentParameterKey.Argument.
-        Return New AccssoryPlugin.ArgumentParameterControl
+        Return New ArgumentParameterControl
     End Function
     #End Region
 End Class

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class MouseDualPointerParameterControl
-    Inherits Ralletor.OneTouchKeyboard.CommandParameterControl
+    Inherits Ralletor.OneTouchKeyboard.Plugin.CommandParameterControl
 
     'UserControl はコンポーネント一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -90,7 +90,7 @@ Public Class MouseResident
         If handled Then
             Return
         End If
-        If lParam.ActionType = MouseActionType.ScrollWheel Then
+        If lParam.ActionType = MouseActionType.Wheel Then
             ' With neither feature on, the vertical wheel passes through untouched.
             If Not scrollEnabled AndAlso Not vtoHScroll Then
                 Return
@@ -128,7 +128,7 @@ Public Class MouseResident
             End If
             handled = True
         End If
-        If lParam.ActionType = MouseActionType.HScrollWheel Then
+        If lParam.ActionType = MouseActionType.HWheel Then
             If Not scrollEnabled AndAlso Not hWheelToHScroll Then
                 Return
             End If

@@ -87,7 +87,7 @@ Public Class WindowsMediaPlayer
     End Property
 
     Public Overrides Function CreateParameterControl() As CommandParameterControl
-        Return New ProgramPlugin.ArgumentParameterControl()
+        Return New ArgumentParameterControl()
     End Function
 End Class
 
@@ -448,6 +448,6 @@ Public Class Regedit
     End Property
 
     Public Overrides Function CreateParameterControl() As CommandParameterControl
-        Return New ProgramPlugin.ArgumentParameterControl()
+        Return New ArgumentParameterControl()
     End Function
 End Class

@@ -101,6 +101,6 @@ Public Class Explorer
     ''' This control edits the same Argument key that Execute reads.
     ''' </summary>
     Public Overrides Function CreateParameterControl() As CommandParameterControl
-        Return New ExplorerPlugin.ArgumentParameterControl()
+        Return New ArgumentParameterControl()
     End Function
 End Class

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ExplorerHistoryGadget
-    Inherits Ralletor.OneTouchKeyboard.OneTouchGadget
+    Inherits Ralletor.OneTouchKeyboard.Plugin.OneTouchGadget
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

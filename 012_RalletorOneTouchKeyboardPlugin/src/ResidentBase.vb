@@ -42,6 +42,13 @@ Public MustInherit Class ResidentBase
 	Private Shared showResidentSetting As Action(Of ResidentBase, ResidentSettingControl)
 
 	''' <summary>
+	'''設定画面を表示するプログラムの処理を登録する （プログラムが起動時に呼ぶ）
+	''' </summary>
+	Public Shared Sub RegisterShowSetting(ByVal handler As Action(Of ResidentBase, ResidentSettingControl))
+		showResidentSetting = handler
+	End Sub
+
+	''' <summary>
 	'''既定の設定を作成するメソッド（必要な場合のみオーバーライドする）
 	''' </summary>
 	''' <value></value>

@@ -70,7 +70,8 @@ Public NotInheritable Class RijndaelHelper
             Using memoryStream As MemoryStream = New MemoryStream(buffer)
                 Using cryptoStream As CryptoStream = New CryptoStream(memoryStream, decryptor, CryptoStreamMode.Read)
                     Dim streamReader As StreamReader = New StreamReader(cryptoStream)
-                    plainText = streamReader.ReadToEnd
+                    ' Zero padding leaves NUL characters after the text; they are not part of it.
+                    plainText = streamReader.ReadToEnd.TrimEnd(ChrW(0))
                     cryptoStream.Close()
                     memoryStream.Close()
                 End Using

@@ -1,4 +1,3 @@
-Namespace ExplorerPlugin
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ArgumentParameterControl
     Inherits Ralletor.OneTouchKeyboard.Plugin.CommandParameterControl
@@ -73,4 +72,3 @@ Partial Class ArgumentParameterControl
     Friend WithEvents lblArgment As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
 End Class
-End Namespace

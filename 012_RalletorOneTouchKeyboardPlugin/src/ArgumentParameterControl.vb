@@ -1,4 +1,3 @@
-Namespace ExplorerPlugin
 Public Class ArgumentParameterControl
 
     Public Overrides Sub UpdateParameter()
@@ -22,4 +21,3 @@ Public Class ArgumentParameterControl
     End Sub
 
 End Class
-End Namespace
