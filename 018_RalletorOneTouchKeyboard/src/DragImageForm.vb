@@ -85,6 +85,10 @@ Public Class DragImageForm
     Public Sub ShowLayeredWindow(ByVal bmp As Bitmap, ByVal location As Point, ByVal diffPosition As Size)
         dragPosition = location
         diffMousePosition = diffPosition
+        ' The markers are drawn at the size of their images.
+        moveImageSize = My.Resources.DragMove.Size
+        linkImageSize = My.Resources.DragLink.Size
+        linkWithShowEditImageSize = My.Resources.DragLinkWithShowEdit.Size
         Me.nomalImage = CreateDragImage(bmp, Me.KeyboardType, DragImageMode.Nomal)
         Me.moveImage = CreateDragImage(bmp, Me.KeyboardType, DragImageMode.Move)
         Me.linkImage = CreateDragImage(bmp, Me.KeyboardType, DragImageMode.Link)
@@ -151,7 +155,7 @@ Public Class DragImageForm
         Me.Location = New Point(location.X + diffMousePosition.Width, location.Y + diffMousePosition.Height)
     End Sub
 
-    Private Sub DragIconForm_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub DragIconForm_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Images that were never built are skipped.
         If nomalImage IsNot Nothing Then
             nomalImage.Dispose()

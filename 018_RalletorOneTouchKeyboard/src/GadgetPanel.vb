@@ -27,6 +27,15 @@ Public Class GadgetPanel
     End Sub
 
     ''' <summary>
+    ''' The strips keep the sizes the designer gives them as the margins the Set methods show.
+    ''' </summary>
+    Public Sub New(ByVal gadget As OneTouchGadget)
+        InitializeComponent()
+        movePanelMargin = New Padding(Me.pnlLeft.Width, Me.pnlTop.Height, Me.pnlRight.Width, Me.pnlBottom.Height)
+        SetGadget(gadget)
+    End Sub
+
+    ''' <summary>
     ''' Calling this again adds the new gadget beside the old one and does not remove it; only the
     ''' newest one is kept in Gadget. A null gadget fails at the Dock line.
     ''' </summary>

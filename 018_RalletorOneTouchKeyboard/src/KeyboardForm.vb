@@ -706,6 +706,35 @@ Public Class KeyboardForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' A left press on a border starts a resize, on a key it is remembered for a drag, and elsewhere
+    ''' outside the buttons it moves the keyboard. The buttons act on MouseUp.
+    ''' </summary>
+    Private Sub KeyboardForm_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button <> System.Windows.Forms.MouseButtons.Left Then
+            Return
+        End If
+        If KeyHelper.ContainsCloseButton(e.Location) OrElse _
+            KeyHelper.ContainsNomalSizeButton(e.Location) OrElse _
+            KeyHelper.ContainsPinButton(e.Location) Then
+            Return
+        End If
+
+        If Me.sizeChanger.GetBorderCursor(e.Location) IsNot Cursors.Default Then
+            Me.KeyboardToolTip.Hide(Me)
+            Me.sizeChanger.SizeChange(e.Location)
+            Return
+        End If
+
+        If KeyHelper.ContainsKeyItem(e.Location, Me.settingKeySets, Me.noSettingKeySets) IsNot Nothing Then
+            Me.dragPosition = e.Location
+            Return
+        End If
+
+        Me.KeyboardToolTip.Hide(Me)
+        Dim mover As New FormMover(Me)
+    End Sub
+
     Private Sub KeyboardForm_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
             Me.dragPosition = Point.Empty

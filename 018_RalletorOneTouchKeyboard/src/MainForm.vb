@@ -738,6 +738,120 @@ Public Class MainForm
 #Region " アプリケーションの開始/終了時 "
 
     ''' <summary>
+    ''' 起動時の処理
+    ''' </summary>
+    ''' <remarks>
+    ''' Each step needs the ones before it: the plug-in folder before the three loaders, the loaded commands
+    ''' before the saved keys are linked to them, the design before the residents set its colours, the gadget
+    ''' types before the saved bars are rebuilt, and the key list before the hot keys and hooks can run a key.
+    ''' </remarks>
+    Private Sub Startup()
+        App.MainForm = Me
+        App.LowLevelHookMainFormMessage = NativeMethod.RegisterWindowMessage("OneTouchKeyboardLowLevelHookMainFormMessage")
+        App.OneTouchKeyboard32MainFormMessage = NativeMethod.RegisterWindowMessage("OneTouchKeyboard32MainFormMessage")
+
+        'プラグインを読み込む
+        If String.IsNullOrEmpty(App.Settings.PluginSetting.PluginFolder) Then
+            App.Settings.PluginSetting.PluginFolder = App.DefaultPluginFolderPath
+        End If
+        App.PluginManager = New PluginManager
+        App.PluginManager.PluginSetting = App.Settings.PluginSetting
+        App.PluginManager.LoadPlugins()
+        App.PluginResidentManager = New PluginResidentManager
+        App.PluginResidentManager.LoadPlugins()
+        App.PluginGadgetManager = New PluginGadgetManager
+        App.PluginGadgetManager.LoadPlugins()
+
+        'キーとコマンド設定
+        Me.keyItems = KeyHelper.KeyAllItems
+        Me.oneTouchSettings = App.Settings.KeyboardSetting.OneTouchSettings
+        App.PluginManager.SetToOneTouchSettings(Me.oneTouchSettings)
+        App.Design = New OneTouchKeyboardDesign
+        App.OneTouchEditHelper = New OneTouchEditHelper With {.KeyItems = Me.keyItems, _
+                                                             .KeyboardType = App.Settings.KeyboardSetting.KeyboardType, _
+                                                             .OneTouchSettings = Me.oneTouchSettings}
+
+        '常駐プラグインを実行する
+        ResidentBase.RegisterShowSetting(AddressOf Me.ShowResidentSetting)
+        CommandHelper.RegisterShowNotifyState(AddressOf Me.ShowNotifyState)
+        BalloonTip.Register(AddressOf Me.MainNotifyIcon.ShowBalloonTip)
+        Me.touchResident = OneTouchResident.Instance
+        App.PluginResidentManager.SetToResidentSettings(App.Settings.ResidentSettings)
+        App.PluginResidentManager.Run(App.Settings.ResidentSettings)
+        Dim menuIndex As Integer = Me.MainContextMenu.Items.IndexOf(Me.プラグインの管理ToolStripMenuItem) + 1
+        For Each residentMenu As ToolStripItem In App.PluginResidentManager.GetRootMenusDescending()
+            Me.MainContextMenu.Items.Insert(menuIndex, residentMenu)
+        Next
+        Me.SystemEvents_DisplaySettingsChanged(Me, EventArgs.Empty)
+
+        'ワンタッチバーを復元する
+        App.OneTouchBarManager = New OneTouchBarManager
+        App.PluginGadgetManager.SetToGadgetSettings(App.Settings.OneTouchBarSettings)
+        For Each barSetting As OneTouchBarSetting In App.Settings.OneTouchBarSettings
+            Dim bar As New OneTouchBar
+            barSetting.OneTouchBar = bar
+            bar.Setting = barSetting
+            bar.Show()
+            App.OneTouchBarManager.AddOneTouchBarOnly(bar)
+        Next
+        App.OneTouchBarManager.UpdateOneTouchBarBounds()
+        Me.BottomOneTouchBar()
+
+        'ホットキーを登録する
+        App.HotkeyManager = New HotkeyManager
+        Dim hotKeyFailed As Boolean = False
+        If App.Settings.KeyboardSetting.HotKey <> Keys.None Then
+            hotKeyFailed = Not App.HotkeyManager.Register(New HotKey(App.HotkeyHandle, App.Settings.KeyboardSetting.HotKey, App.Settings.KeyboardSetting.HotKeyWin))
+        End If
+        For Each setting As OneTouchSetting In Me.oneTouchSettings
+            If setting.HotKey = Keys.None Then Continue For
+            If Not App.HotkeyManager.Register(New HotKey(App.HotkeyHandle, setting.HotKey, setting.HotKeyWin)) Then hotKeyFailed = True
+        Next
+
+        'フックを開始する
+        LowLevelKeyboardProcHooker.AddProc(AddressOf Me.LowLevelKeyboardHookProc)
+        LowLevelMouseProcHooker.AddProc(AddressOf Me.LowLevelMouseHookProc)
+        Dim residentSetting As ResidentSetting = App.Settings.ResidentSettings.FirstOrDefault(Function(s) s.Resident Is Me.touchResident)
+        ' Without the hook GlobalHooker.CanHook stays False, so a resume does not install it either.
+        If Not (residentSetting IsNot Nothing AndAlso _
+            residentSetting.Setting.ContainsKey(OneTouchResidentSettingKey.HookDisabled) AndAlso _
+            Boolean.Parse(residentSetting.Setting(OneTouchResidentSettingKey.HookDisabled))) Then
+            GlobalHooker.Install()
+        End If
+        AddHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf SystemEvents_DisplaySettingsChanged
+        AddHandler Microsoft.Win32.SystemEvents.PowerModeChanged, AddressOf SystemEvents_PowerModeChanged
+        Me.BeginJoyDevice()
+
+        'バージョンを確認する
+        AddHandler VersionChecker.VersionChecked, AddressOf VersionChecker_VersionChecked
+        AddHandler PluginVersionChecker.VersionChecked, AddressOf PluginVersionChecker_VersionChecked
+        AddHandler Upgrader.Upgrading, AddressOf Upgrader_Upgrading
+        AddHandler Upgrader.Upgraded, AddressOf Upgrader_Upgraded
+        AddHandler Upgrader.UpgradeCancel, AddressOf Upgrader_UpgradeCancel
+        Me.versionCheckTimer = New System.Windows.Forms.Timer With {.Interval = 30000}
+        Me.versionCheckTimer.Start()
+
+        'タスクトレイに表示する
+        Me.MainNotifyIcon.Icon = My.Resources.OneTouchKeyboard16
+        Me.MainNotifyIcon.Text = My.Application.Info.ProductName
+        Me.MainNotifyIcon.Visible = True
+        If hotKeyFailed Then
+            Me.MainNotifyIcon.Tag = "ホットキー"
+            Me.MainNotifyIcon.ShowBalloonTip(5000, "ホットキーを登録できませんでした。", "ホットキーを変更する場合は、ここをクリックします。", ToolTipIcon.Warning)
+        End If
+
+        '初回起動時は既定のキーを作成する
+        App.FirstRun = App.Settings.FirstRun
+        If App.FirstRun Then
+            App.Settings.FirstRun = False
+            Me.FirstRun()
+        End If
+
+        '起動時のコマンドラインを実行する
+        Me.RunCommandLine(My.Application.CommandLineArgs)
+    End Sub
+
+    ''' <summary>
     ''' 終了時の処理
     ''' </summary>
     ''' <remarks></remarks>
@@ -1089,7 +1203,7 @@ Public Class MainForm
     ''' <param name="handled"></param>
     ''' <remarks></remarks>
     Private Function HotMouseButtonAction(ByVal wParam As IntPtr, ByRef lParam As MouseLowLevelHookStructure, ByRef handled As Boolean) As Boolean
-        If lParam.ActionType = MouseActionType.MouseDown OrElse lParam.ActionType = MouseActionType.MouseDoubleClick Then
+        If lParam.ActionType = MouseActionType.Down OrElse lParam.ActionType = MouseActionType.DoubleClick Then
             Dim sButton As MouseButtons = System.Windows.Forms.MouseButtons.None
 
             ' Only XButton1 and XButton2 are handled here. Other buttons fall through to the
@@ -1119,7 +1233,7 @@ Public Class MainForm
             End If
         End If
 
-        If lParam.ActionType = MouseActionType.MouseUp Then
+        If lParam.ActionType = MouseActionType.Up Then
             Dim sButton As MouseButtons = System.Windows.Forms.MouseButtons.None
 
             If lParam.Button = System.Windows.Forms.MouseButtons.XButton1 Then
@@ -1161,7 +1275,7 @@ Public Class MainForm
     ''' <param name="handled"></param>
     ''' <remarks></remarks>
     Private Function HotSpotAction(ByVal wParam As IntPtr, ByRef lParam As MouseLowLevelHookStructure, ByRef handled As Boolean) As Boolean
-        If lParam.ActionType = MouseActionType.MouseMove Then
+        If lParam.ActionType = MouseActionType.Move Then
             Dim sCorner As MouseCorner = Me.CornerFromPoint(lParam.Location)
             ' Throttled to one trigger per 100 ms while the cursor moves inside a corner. Example:
             ' moves at 1000 and 1050 ms fire once; a move at 1100 ms fires again. The timestamp
@@ -1267,7 +1381,7 @@ Public Class MainForm
 
 #Region " マウスボタンが押された場合の処理 "
 
-        If lParam.ActionType = MouseActionType.MouseDown OrElse lParam.ActionType = MouseActionType.MouseDoubleClick Then
+        If lParam.ActionType = MouseActionType.Down OrElse lParam.ActionType = MouseActionType.DoubleClick Then
             ' Any button can be configured here, including Left. When it matches, the press is
             ' swallowed and remembered, and the action runs only on the release.
             Dim sButton As MouseButtons = lParam.Button
@@ -1309,7 +1423,7 @@ Public Class MainForm
 
         ' A release counts only if its press was captured above, so an edge release after a press
         ' made elsewhere is ignored. MouseDoubleClick is accepted as a release too.
-        If lParam.ActionType = MouseActionType.MouseUp OrElse lParam.ActionType = MouseActionType.MouseDoubleClick Then
+        If lParam.ActionType = MouseActionType.Up OrElse lParam.ActionType = MouseActionType.DoubleClick Then
             Dim sButton As MouseButtons = lParam.Button
             Dim mButtonDown As Boolean = False
 
@@ -1363,7 +1477,7 @@ Public Class MainForm
     Private Function IsMouseScreenLineDown(ByVal at As MouseActionType, ByVal b As MouseButtons) As Boolean
         ' Returns True only on the release of a button whose press was captured, and clears that
         ' button's flag. Other releases return False.
-        If at = MouseActionType.MouseUp Then
+        If at = MouseActionType.Up Then
             If b = System.Windows.Forms.MouseButtons.Left AndAlso Me.lastMouseLeftHandled Then
                 Me.lastMouseLeftHandled = False
                 Return True
@@ -1389,7 +1503,7 @@ Public Class MainForm
     ''' <remarks></remarks>
     Private Function GetMouseWheelDirection(ByVal at As MouseActionType, ByVal delta As Integer) As MouseWheelDirection
         ' A positive delta maps to Top or Right. Zero and negative map to Bottom or Left.
-        If at = MouseActionType.MouseWheel Then
+        If at = MouseActionType.Wheel Then
             If delta > 0 Then
                 Return MouseWheelDirection.Top
             Else
@@ -1397,7 +1511,7 @@ Public Class MainForm
             End If
         End If
 
-        If at = MouseActionType.MouseHWheel Then
+        If at = MouseActionType.HWheel Then
             If delta > 0 Then
                 Return MouseWheelDirection.Right
             Else

@@ -2236,7 +2236,7 @@ Partial Public Class OneTouchBar
     Public Sub ExecuteCommandGadget(ByVal commandSets As List(Of CommandSet),
                                     ByVal position As Point,
                                     ByVal fileDropBase64 As String) _
-                                    Implements IOneTouchBar.ExecuteCommand
+                                    Implements IOneTouchBar.ExecuteCommandGadget
         If initializing = True Then
             Return
         End If
@@ -2250,10 +2250,10 @@ Partial Public Class OneTouchBar
         Dim ce As CommandExecuter
         Dim ots As New OneTouchSetting
         ots.CommandSettings = New List(Of CommandSetting)
-        For Each command In commandSets
-            ots.CommandSettings.Add(New CommandSetting With {.Command = command.Command,
-                                                             .Parameter = command.Param,
-                                                             .BookmarkParameter = command.BookmarkParameter,
+        For Each commandSet In commandSets
+            ots.CommandSettings.Add(New CommandSetting With {.Command = commandSet.Command,
+                                                             .Parameter = commandSet.Param,
+                                                             .BookmarkParameter = commandSet.BookmarkParameter,
                                                              .Enabled = True})
         Next
 

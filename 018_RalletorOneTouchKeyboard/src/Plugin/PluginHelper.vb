@@ -415,18 +415,18 @@ Namespace Plugin
                     arg = GetArgument(param)
                 End If
 
-                name = IO.Path.GetFileName(filePath)
+                name = System.IO.Path.GetFileName(filePath)
 
                 'ファイル名が存在しない(NAVI等、ディレクトリ)ならディレクトリ名を取得する
                 If name = String.Empty Then
                     ' A path ending in a separator, such as "C:\Tools\", has no file name, so the
                     ' last folder "Tools" is used.
-                    name = IO.Path.GetFileName(IO.Path.GetDirectoryName(filePath))
+                    name = System.IO.Path.GetFileName(System.IO.Path.GetDirectoryName(filePath))
                 End If
 
                 'ディレクトリ名も存在しない(ドライブ直下)ならドライブを表示する
-                If name = String.Empty AndAlso IO.Path.GetPathRoot(param) = IO.Path.GetFullPath(filePath) Then
-                    name = IO.Path.GetPathRoot(filePath)
+                If name = String.Empty AndAlso System.IO.Path.GetPathRoot(param) = System.IO.Path.GetFullPath(filePath) Then
+                    name = System.IO.Path.GetPathRoot(filePath)
                 End If
                 If name = String.Empty Then
                     name = filePath
