@@ -5,9 +5,9 @@ Namespace IO
     ''' <summary>
     ''' A Windows shortcut (.lnk) file, read and written in the Shell Link binary format: the
     ''' header, the optional LinkInfo, the strings (description, relative path, working folder,
-    ''' arguments, icon file) and the extra data blocks. The target is written as an environment
-    ''' variable data block (the "expandable string" target) and read from there, from LinkInfo's
-    ''' local path or from the relative path.
+    ''' arguments, icon file) and the extra data blocks. The target is written as LinkInfo's local
+    ''' path and as an environment variable data block (the Unicode "expandable string" target);
+    ''' it is read from the latter, else from LinkInfo or the relative path.
     ''' </summary>
     Public Class ShortcutFile
         Implements IDisposable
@@ -48,7 +48,7 @@ Namespace IO
         Public Property IconLocation As IconLocation
 
         Public Sub Save(ByVal path As String)
-            Dim flags As Integer = IsUnicode Or HasExpString
+            Dim flags As Integer = IsUnicode Or HasExpString Or HasLinkInfo
             If Description <> String.Empty Then flags = flags Or HasName
             If WorkingDirectory <> String.Empty Then flags = flags Or HasWorkingDir
             If Arguments <> String.Empty Then flags = flags Or HasArguments
@@ -72,6 +72,7 @@ Namespace IO
                     writer.Write(0)
                     writer.Write(0)
 
+                    WriteLinkInfo(writer, TargetPath)
                     If (flags And HasName) <> 0 Then WriteString(writer, Description)
                     If (flags And HasWorkingDir) <> 0 Then WriteString(writer, WorkingDirectory)
                     If (flags And HasArguments) <> 0 Then WriteString(writer, Arguments)
@@ -134,6 +135,33 @@ Namespace IO
             End Using
         End Sub
 
+        ''' <summary>
+        ''' LinkInfo with a local base path: the header (0x1C bytes), a VolumeID of a fixed drive
+        ''' with an empty label, the path in the ANSI code page and an empty common path suffix.
+        ''' </summary>
+        Private Shared Sub WriteLinkInfo(ByVal writer As System.IO.BinaryWriter, ByVal target As String)
+            Const InfoHeaderSize As Integer = &H1C
+            Const VolumeIdSize As Integer = &H11
+            Dim basePath As Byte() = Encoding.Default.GetBytes(target)
+            Dim basePathOffset As Integer = InfoHeaderSize + VolumeIdSize
+            Dim suffixOffset As Integer = basePathOffset + basePath.Length + 1
+            writer.Write(suffixOffset + 1)             ' LinkInfoSize
+            writer.Write(InfoHeaderSize)
+            writer.Write(1)                            ' VolumeIDAndLocalBasePath
+            writer.Write(InfoHeaderSize)               ' VolumeIDOffset
+            writer.Write(basePathOffset)
+            writer.Write(0)                            ' CommonNetworkRelativeLinkOffset
+            writer.Write(suffixOffset)
+            writer.Write(VolumeIdSize)
+            writer.Write(3)                            ' DRIVE_FIXED
+            writer.Write(0)                            ' serial number
+            writer.Write(&H10)                         ' VolumeLabelOffset
+            writer.Write(CByte(0))                     ' empty label
+            writer.Write(basePath)
+            writer.Write(CByte(0))
+            writer.Write(CByte(0))                     ' empty suffix
+        End Sub
+
         ''' <summary>The local path of a LinkInfo structure (base path and suffix), or String.Empty.</summary>
         Private Shared Function ReadLinkInfo(ByVal reader As System.IO.BinaryReader) As String
             Dim size As Integer = reader.ReadInt32()
@@ -144,8 +172,8 @@ Namespace IO
             If (infoFlags And 1) = 0 Then Return String.Empty
             Dim basePath, suffix As String
             If headerSize >= &H24 Then
-                basePath = ReadUnicodeZ(info, BitConverter.ToInt32(info, 28) - 4)
-                suffix = ReadUnicodeZ(info, BitConverter.ToInt32(info, 32) - 4)
+                basePath = ReadUnicodeZ(info, BitConverter.ToInt32(info, 24) - 4)
+                suffix = ReadUnicodeZ(info, BitConverter.ToInt32(info, 28) - 4)
             Else
                 basePath = ReadAnsiZ(info, BitConverter.ToInt32(info, 12) - 4)
                 suffix = ReadAnsiZ(info, BitConverter.ToInt32(info, 20) - 4)
