@@ -77,7 +77,7 @@ Public Class CommandEditControl
             (From t In App.PluginManager.PluginCommands _
                 Order By t.Category, t.SortIndex, t.Name)
         ' PluginCommand一覧からToolStripMenuItemに登録
-        For Each command In commands
+        For Each command As Plugin.CommandBase In commands
             ' A command whose menu item fails to build is skipped, and the rest are still added.
             Try
                 Dim parentMenu = _
@@ -329,7 +329,7 @@ Public Class CommandEditControl
 
         '  コマンド一覧の表示
         If Me.CommandSettings IsNot Nothing Then
-            For Each command In Me.CommandSettings
+            For Each command As CommandSetting In Me.CommandSettings
                 Call AddCommand(command)
             Next
             If Me.lvwCommand.Items.Count > 0 Then

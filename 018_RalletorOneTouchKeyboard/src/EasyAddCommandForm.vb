@@ -660,7 +660,7 @@ Public Class EasyAddCommandForm
 
     Private Sub lvwCommand_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvwCommand.MouseUp
         'ドラッグ移動を確認
-        If e.Button <> Windows.Forms.MouseButtons.Left Then
+        If e.Button <> System.Windows.Forms.MouseButtons.Left Then
             Exit Sub
         End If
         ' Only a left-button release clears the recorded press; releasing another button leaves it
@@ -678,7 +678,7 @@ Public Class EasyAddCommandForm
         If Me.dragPosition = Point.Empty Then
             Return False
         End If
-        If mouseButton <> Windows.Forms.MouseButtons.Left Then
+        If mouseButton <> System.Windows.Forms.MouseButtons.Left Then
             Return False
         End If
 

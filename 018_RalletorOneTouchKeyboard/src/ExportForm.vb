@@ -233,7 +233,7 @@ Public Class ExportForm
                 ' "C:\" yields Nothing. Directory.Exists returns False for both, so both are
                 ' reported as a missing directory.
                 Dim directoryName As String = System.IO.Path.GetDirectoryName(Me.txtPath.Text)
-                If Not IO.Directory.Exists(directoryName) Then
+                If Not System.IO.Directory.Exists(directoryName) Then
                     sbMge.AppendLine("・パスのディレクトリが存在していません。")
                 End If
             Catch ex As Exception
@@ -940,20 +940,20 @@ Public Class ExportForm
 
         Dim layoutSize As Size = KeyHelper.GetLayoutSize(preferredSize, Me.picBarPreview.ClientSize.Width, Me.picBarPreview.ClientSize.Height)
 
-        ' TopScreen and BottomLeftScreen pin the image to the top-left corner. BottomScreen pins
-        ' it to the bottom-left corner, and any other dock style pins it to the top-right corner.
+        ' TopFill and LeftFill pin the image to the top-left corner. BottomFill pins it to the
+        ' bottom-left corner, and any other dock style pins it to the top-right corner.
         Select Case otbs.ScreenDock
-            Case Windows.Forms.ScreenDockStyle.TopScreen
+            Case Windows.Forms.ScreenDockStyle.TopFill
                 e.Graphics.DrawImage(otbs.OneTouchBar.LayeredBitmap, 0, 0, layoutSize.Width, layoutSize.Height)
 
-            Case Windows.Forms.ScreenDockStyle.BottomScreen
+            Case Windows.Forms.ScreenDockStyle.BottomFill
                 e.Graphics.DrawImage(otbs.OneTouchBar.LayeredBitmap, 0, Me.picBarPreview.ClientSize.Height - layoutSize.Height, _
                                      layoutSize.Width, layoutSize.Height)
 
-            Case Windows.Forms.ScreenDockStyle.BottomLeftScreen
+            Case Windows.Forms.ScreenDockStyle.LeftFill
                 e.Graphics.DrawImage(otbs.OneTouchBar.LayeredBitmap, 0, 0, layoutSize.Width, layoutSize.Height)
 
-            Case Else 'Windows.Forms.ScreenDockStyle.BottomRightScreen
+            Case Else 'Windows.Forms.ScreenDockStyle.RightFill
                 e.Graphics.DrawImage(otbs.OneTouchBar.LayeredBitmap, Me.picBarPreview.ClientSize.Width - layoutSize.Width, _
                                      0, layoutSize.Width, layoutSize.Height)
 

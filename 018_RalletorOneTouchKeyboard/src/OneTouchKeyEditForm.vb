@@ -449,7 +449,7 @@ Public Class OneTouchKeyEditForm
                                                      " キーは既に登録されています。", _
                                                      " キーに上書きしますか？")
         If MessageBox.Show(confirmText, Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = _
-           Windows.Forms.DialogResult.Cancel Then
+           System.Windows.Forms.DialogResult.Cancel Then
           Return False
         End If
       End If
@@ -477,7 +477,7 @@ Public Class OneTouchKeyEditForm
     Me.OneTouchSetting.HotJoyPos = Me.cmbHotKey.HotJoyPos
     Me.OneTouchSetting.HotJoyState = Me.cmbHotKey.HotJoyState
 
-    Me.DialogResult = Windows.Forms.DialogResult.OK
+    Me.DialogResult = System.Windows.Forms.DialogResult.OK
     Return True
   End Function
 
@@ -485,7 +485,7 @@ Public Class OneTouchKeyEditForm
   ''' Cancel does not cause validation, so the dialog can be cancelled with invalid input.
   ''' </summary>
   Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
-    Me.DialogResult = Windows.Forms.DialogResult.Cancel
+    Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     If Me.CommandMode Then Me.Close()
   End Sub
 
@@ -505,7 +505,7 @@ Public Class OneTouchKeyEditForm
     ' Delete also returns OK, so the caller must check IsDelete before treating the result as a
     ' save. Edits on the form are not written to the setting.
     Me._IsDelete = True
-    Me.DialogResult = Windows.Forms.DialogResult.OK
+    Me.DialogResult = System.Windows.Forms.DialogResult.OK
     Me.Close()
   End Sub
 

@@ -10,7 +10,7 @@ Public Class SingleHotComboBox
 	Public Sub New()
 		' IME off so key presses are not turned into IME composition while a key is being
 		' captured.
-		Me.ImeMode = Windows.Forms.ImeMode.Off
+		Me.ImeMode = System.Windows.Forms.ImeMode.Off
 	End Sub
 
 	''' <summary>

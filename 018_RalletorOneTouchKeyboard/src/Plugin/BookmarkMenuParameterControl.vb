@@ -344,7 +344,7 @@ Public Class BookmarkMenuParameterControl
         Dim root As ToolStripMenuItem = New ToolStripMenuItem()
         Dim commands = From t In App.PluginManager.PluginCommands
                        Order By t.Category, t.SortIndex, t.Name
-        For Each command In commands
+        For Each command As CommandBase In commands
             ' A command whose menu item fails to build is left out, so one plugin cannot stop the
             ' menu from being built.
             Try
