@@ -91,7 +91,6 @@ Namespace Runtime.InteropServices
 
         <Flags()>
         Public Enum ExitWindowsOption As Integer
-            None = 0
             Force = EWX_FORCE
         End Enum
 #End Region
