@@ -281,6 +281,28 @@ Partial Public Class VolumeGadget
     End If
   End Sub
 
+  ''' <summary>
+  ''' Horizontal layout for a bar of the given width: the 24 px mute button, then the track; the
+  ''' thumb's leading edge sits at volume of the free travel, as GetVolumeFromPoint reads it.
+  ''' </summary>
+  Private Sub SetHBounds(ByVal gadgetWidth As Integer)
+    muteBounds = New Rectangle(0, 0, 24, 24)
+    trackBounds = New Rectangle(muteBounds.Right, 0, Math.Max(gadgetWidth - muteBounds.Right, 24), 24)
+    thumbBounds = New Rectangle(trackBounds.X + CInt(volume * (trackBounds.Width - 10)), 3, 10, 18)
+    trackDrawBounds = New Rectangle(trackBounds.X + 5, 5, trackBounds.Width - 10, 14)
+  End Sub
+
+  ''' <summary>
+  ''' Vertical layout for a bar of the given height: the mute button on top, the track below it;
+  ''' the top of the track means full volume.
+  ''' </summary>
+  Private Sub SetVBounds(ByVal gadgetHeight As Integer)
+    muteBounds = New Rectangle(0, 0, 24, 24)
+    trackBounds = New Rectangle(0, muteBounds.Bottom, 24, Math.Max(gadgetHeight - muteBounds.Bottom, 24))
+    thumbBounds = New Rectangle(3, trackBounds.Y + CInt((1 - volume) * (trackBounds.Height - 10)), 18, 10)
+    trackDrawBounds = New Rectangle(5, trackBounds.Y + 5, 14, trackBounds.Height - 10)
+  End Sub
+
   Private Function GetOverGadget() As Rectangle
     Dim pos As Point = btnGadget.PointToClient(MousePosition)
     If muteBounds.Contains(pos) Then
