@@ -49,35 +49,48 @@ KeySym stand_vk_keysym(UINT vk)
     return NoSymbol;
 }
 
-/* The keycode for a keysym; a keysym the keyboard map lacks is put on a free keycode. */
+/* The keycode for a keysym, 0 when the keyboard map has none. The map is not changed: Mono 6.8
+   translates keys through a table it builds at start, and a changed map can crash its input method. */
 static KeyCode keycode_of(Display *d, KeySym sym)
 {
-    KeyCode code = XKeysymToKeycode(d, sym);
-    if (code || sym == NoSymbol)
-        return code;
-    int min, max, per;
-    XDisplayKeycodes(d, &min, &max);
-    KeySym *map = XGetKeyboardMapping(d, min, max - min + 1, &per);
-    for (int k = max; k >= min && !code; k--) {
-        int empty = 1;
-        for (int j = 0; j < per; j++)
-            empty &= map[(k - min) * per + j] == NoSymbol;
-        if (empty) {
-            KeySym syms[2] = {sym, sym};
-            XChangeKeyboardMapping(d, k, 2, syms, 1);
-            XSync(d, False);
-            code = (KeyCode)k;
-        }
-    }
-    XFree(map);
-    return code;
+    return sym == NoSymbol ? 0 : XKeysymToKeycode(d, sym);
 }
 
-static void key(Display *d, UINT vk, int down)
+#define WM_CHAR 0x102
+
+/* A UTF-16 unit typed as its character (KEYEVENTF_UNICODE): through its key, with Shift when it
+   is the shifted symbol; a character no key gives is posted as WM_CHAR to the window with the X
+   input focus (a Mono control then takes it as typed). Returns how it went, for the log. */
+static const char *unicode_key(Display *d, unsigned int ch, int down)
+{
+    KeySym sym = ch == '\r' || ch == '\n' ? XK_Return : ch == '\t' ? XK_Tab : ch == '\b' ? XK_BackSpace
+               : ch < 0x100 ? (KeySym)ch : (KeySym)(0x1000000 | ch);
+    KeyCode code = keycode_of(d, sym);
+    if (!code) {
+        HWND focus = stand_focus();
+        if (!down || !focus)
+            return down ? "no key, no focus" : "no key";
+        stand_unlock();
+        stand_post(focus, WM_CHAR, ch, 1);
+        stand_lock();
+        return "no key: WM_CHAR posted to the focus window";
+    }
+    int shifted = XkbKeycodeToKeysym(d, code, 0, 0) != sym && XkbKeycodeToKeysym(d, code, 0, 1) == sym;
+    KeyCode shift = XKeysymToKeycode(d, XK_Shift_L);
+    if (down && shifted)
+        XTestFakeKeyEvent(d, shift, True, CurrentTime);
+    XTestFakeKeyEvent(d, code, down, CurrentTime);
+    if (!down && shifted)
+        XTestFakeKeyEvent(d, shift, False, CurrentTime);
+    return shifted ? "key with Shift" : "key";
+}
+
+static int key(Display *d, UINT vk, int down)
 {
     KeyCode code = keycode_of(d, stand_vk_keysym(vk));
     if (code)
         XTestFakeKeyEvent(d, code, down, CurrentTime);
+    return code != 0;
 }
 
 /* ---- mouse ---- */
@@ -154,9 +167,12 @@ UINT SendInput(UINT count, const unsigned char *inputs, int size)
             memcpy(&vk, p + 8, 2);
             memcpy(&scan, p + 10, 2);
             memcpy(&flags, p + 12, 4);
-            if (!(flags & KEYEVENTF_UNICODE))
-                key(d, vk, !(flags & KEYEVENTF_KEYUP));
-            stand_log("SendInput[%u] key {vk 0x%x, scan 0x%x, flags 0x%x}", i, vk, scan, flags);
+            const char *how = "key";
+            if (flags & KEYEVENTF_UNICODE)
+                how = unicode_key(d, scan, !(flags & KEYEVENTF_KEYUP));
+            else if (!key(d, vk, !(flags & KEYEVENTF_KEYUP)))
+                how = "no key for this virtual-key code";
+            stand_log("SendInput[%u] key {vk 0x%x, scan 0x%x, flags 0x%x} (%s)", i, vk, scan, flags, how);
         }
         done++;
     }
