@@ -121,7 +121,9 @@ static const virtual_folder virtuals[] = {
     {"::{F02C1A0D-BE21-4350-88B0-7367FC96EF3C}", "ネットワーク", "network-workgroup", 0x12},
     {"::{645FF040-5081-101B-9F08-00AA002F954E}", "ごみ箱", "user-trash", 0x0A},
     {"::{2227A280-3AEA-1069-A2DE-08002B30309D}", "プリンター", "printer", 0x04},
-    {"::{21EC2020-3AEA-1069-A2DD-08002B30309D}", "コントロール パネル", "preferences-system", 0x03},
+    {"::{21EC2020-3AEA-1069-A2DD-08002B30309D}", "コントロール パネル", "applications-system-symbolic.symbolic", 0x03},
+    {"::{26EE0668-A00A-44D7-9371-BEB064C98683}", "コントロール パネル", "applications-system-symbolic.symbolic", -1},
+    {"::{031E4825-7B94-4DC3-B131-E946B44C8DD5}", "ライブラリ", "folder-documents", -1},
 };
 #define NVIRTUAL (sizeof virtuals / sizeof virtuals[0])
 
@@ -388,7 +390,7 @@ static void *theme_icon(const char *name, int size)
         if (access(file, R_OK) == 0)
             return icon_from_file(file);
     }
-    return NULL;
+    return strcmp(name, "folder") ? theme_icon("folder", size) : NULL;
 }
 
 static const char *type_icon(const char *path, int directory)
