@@ -78,7 +78,7 @@ typedef struct { uintptr_t handle; int type; HOOKPROC proc; } hook;
 static hook *hooks;
 static int nhooks, hook_count[WH_MOUSE_LL + 1];
 static uintptr_t next_handle = 1;
-static __thread int passed_on; /* set by CallNextHookEx during a procedure */
+static volatile unsigned int passes; /* counts CallNextHookEx calls (from any thread, as a procedure may hand on) */
 
 typedef struct { HWND hwnd; int id; UINT mods, vk; KeyCode code; unsigned int xmods; } hotkey;
 static hotkey *hotkeys;
@@ -126,28 +126,43 @@ static int hooked(int type)
     return n;
 }
 
+static __thread int on_watcher; /* set on the watcher thread */
+
+typedef struct { hook *list; int n, k; WPARAM w; LPARAM l; LRESULT r; } chain;
+
+static void *run_chain(void *arg)
+{
+    chain *c = arg;
+    while (c->k < c->n) {
+        unsigned int before = __atomic_load_n(&passes, __ATOMIC_SEQ_CST);
+        c->r = c->list[c->k++].proc(HC_ACTION, c->w, c->l);
+        if (__atomic_load_n(&passes, __ATOMIC_SEQ_CST) == before)
+            break;
+    }
+    return NULL;
+}
+
 /* Calls the procedures of one hook type, the last installed first, with no lock held. As on
-   Windows a procedure that does not call CallNextHookEx ends the chain. */
+   Windows a procedure that does not call CallNextHookEx ends the chain. Mono attaches a thread of
+   ours that calls a managed procedure, and at exit it waits for each attached thread to come back
+   into managed code, which the watcher never does: so the watcher calls them on a thread of its
+   own that ends afterwards, and Mono lets go of it. */
 static LRESULT call_hooks(int type, WPARAM w, LPARAM l, int *called)
 {
     pthread_mutex_lock(&ev_mutex);
-    hook *list = malloc(sizeof(hook) * (nhooks ? nhooks : 1));
-    int n = 0;
+    chain c = {malloc(sizeof(hook) * (nhooks ? nhooks : 1)), 0, 0, w, l, 0};
     for (int i = nhooks - 1; i >= 0; i--)
         if (hooks[i].type == type)
-            list[n++] = hooks[i];
+            c.list[c.n++] = hooks[i];
     pthread_mutex_unlock(&ev_mutex);
-    LRESULT r = 0;
-    int k = 0;
-    while (k < n) {
-        passed_on = 0;
-        r = list[k++].proc(HC_ACTION, w, l);
-        if (!passed_on)
-            break;
-    }
-    free(list);
-    *called = k;
-    return r;
+    pthread_t t;
+    if (c.n && on_watcher && pthread_create(&t, NULL, run_chain, &c) == 0)
+        pthread_join(t, NULL);
+    else
+        run_chain(&c);
+    free(c.list);
+    *called = c.k;
+    return c.r;
 }
 
 /* ---- the message hooks ---- */
@@ -214,7 +229,7 @@ BOOL UnhookWindowsHookEx(void *hhook)
 /* The stand-in runs the rest of the chain itself once the procedure returns. */
 LRESULT CallNextHookEx(void *hhook, int code, WPARAM wparam, LPARAM lparam)
 {
-    passed_on = 1;
+    __atomic_add_fetch(&passes, 1, __ATOMIC_SEQ_CST);
     return 0;
 }
 
@@ -314,14 +329,13 @@ static void get_pointer(POINT *pt)
     }
 }
 
-static void mouse_event(UINT msg, int32_t data, DWORD flags, DWORD time)
+/* polled: the pointer position was read without an input event, so an unchanged one is no move. */
+static void mouse_event(UINT msg, int32_t data, DWORD flags, DWORD time, int polled)
 {
     MSLLHOOKSTRUCT m = {{0, 0}, (DWORD)data << 16, flags, time, 0};
     get_pointer(&m.pt);
-    if (msg == WM_MOUSEMOVE) {
-        if (m.pt.x == last_pt.x && m.pt.y == last_pt.y)
-            return;
-    }
+    if (polled && m.pt.x == last_pt.x && m.pt.y == last_pt.y)
+        return;
     last_pt = m.pt;
     int n;
     LRESULT r = call_hooks(WH_MOUSE_LL, msg, (LPARAM)&m, &n);
@@ -339,14 +353,14 @@ static void raw_button(const XIRawEvent *r, int press)
         /* Wheel (4 up, 5 down) and tilt (6 left, 7 right) come as presses only. */
         if (press)
             mouse_event(b <= 5 ? WM_MOUSEWHEEL : WM_MOUSEHWHEEL, (b == 4 || b == 7) ? WHEEL_DELTA : -WHEEL_DELTA,
-                        flags, time);
+                        flags, time, 0);
         return;
     }
     UINT down = b == 1 ? WM_LBUTTONDOWN : b == 2 ? WM_MBUTTONDOWN : b == 3 ? WM_RBUTTONDOWN : 0;
     if (b == 8 || b == 9)
         down = WM_XBUTTONDOWN;
     if (down)
-        mouse_event(press ? down : down + 1, b >= 8 ? b - 7 : 0, flags, time);
+        mouse_event(press ? down : down + 1, b >= 8 ? b - 7 : 0, flags, time, 0);
 }
 
 /* ---- hot keys ---- */
@@ -640,6 +654,7 @@ static void end_moves(void)
 
 static HWND last_focus;
 static int focus_known;
+static DWORD next_focus_poll;
 
 static void poll_focus(void)
 {
@@ -647,6 +662,9 @@ static void poll_focus(void)
         focus_known = 0;
         return;
     }
+    if ((int32_t)(tick() - next_focus_poll) < 0)
+        return;
+    next_focus_poll = tick() + 100;
     HWND now = stand_foreground();
     if (!focus_known) {
         focus_known = 1;
@@ -729,6 +747,7 @@ static int watcher_xerror(Display *d, XErrorEvent *e)
 static void *watch(void *arg)
 {
     int fd = ConnectionNumber(wd);
+    on_watcher = 1;
     for (;;) {
         while (XPending(wd)) {
             XEvent e;
@@ -743,7 +762,7 @@ static void *watch(void *arg)
                 case XI_RawButtonRelease: raw_button(r, 0); break;
                 case XI_RawMotion:
                     if (hooked(WH_MOUSE_LL))
-                        mouse_event(WM_MOUSEMOVE, 0, r->sourceid == xtest_pointer ? LLMHF_INJECTED : 0, (DWORD)r->time);
+                        mouse_event(WM_MOUSEMOVE, 0, r->sourceid == xtest_pointer ? LLMHF_INJECTED : 0, (DWORD)r->time, 0);
                     break;
                 }
                 XFreeEventData(wd, c);
@@ -767,7 +786,7 @@ static void *watch(void *arg)
         }
         /* A pointer moved by a warp (XWarpPointer, xdotool mousemove) makes no raw event. */
         if (hooked(WH_MOUSE_LL))
-            mouse_event(WM_MOUSEMOVE, 0, 0, tick());
+            mouse_event(WM_MOUSEMOVE, 0, 0, tick(), 1);
         poll_focus();
         end_moves();
         fd_set fds;
