@@ -4,7 +4,7 @@ Partial Public Class ColorBar
 
 	Public Sub New()
 		SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or _
-		  ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
+		  ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.SupportsTransparentBackColor, True)
 		' Colors and Positions are filled by SetColor in Hue mode.
 		hubColors = New ColorBlend()
 		' The checker image is drawn in tiles of its own size.
