@@ -25,6 +25,7 @@ Public Class ColorBarTests
                                                      ByVal a As Integer, ByVal r As Integer, ByVal g As Integer, ByVal b As Integer)
         Using bar As New ClickableColorBar()
             bar.Size = New Size(211, 30)
+            bar.BackColor = Color.Transparent ' as the theme editors' designers set it
             bar.BarMode = mode
             bar.Color = Color.FromArgb(51, 204, 102, 0)
             Assert.Equal(value, bar.Value, 3)
