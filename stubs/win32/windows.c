@@ -161,11 +161,9 @@ static Window mono_client(Window top)
     unsigned int n = 0;
     if (has_property(top, "WM_CLASS") || !parent_of(top, &kids, &n))
         return 0;
-    if (n == 1) {
-        XWindowAttributes a;
-        if (XGetWindowAttributes(stand_display(), kids[0], &a) && a.x == 0 && a.y == 0 && !is_layer(kids[0]))
-            client = kids[0];
-    }
+    /* Mono maps the client at Mono's frame offset first and moves it to (0,0) a moment later. */
+    if (n == 1 && !is_layer(kids[0]))
+        client = kids[0];
     if (kids)
         XFree(kids);
     return client;
