@@ -1,6 +1,6 @@
 /* Stand-in for Windows on this machine (no Windows here): user32 windows and messages.
    Top-level windows are the X server's top-level windows. A Mono form is an X top-level window
-   (Mono's "whole" window) with one child at (0,0), its "client" window, whose id is the form's
+   (Mono's "whole" window, without WM_CLASS) with one child, its "client" window, whose id is the form's
    Handle: that child is the HWND of the form here. The show state, the restore rectangle and the
    topmost flag of a window are kept as an X property on its top-level window, so every process
    sees them; the app-bar table is a property of the root window. */
