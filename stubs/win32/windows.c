@@ -420,13 +420,14 @@ static HWND foreground(void)
     if (get_cardinals(root, "_NET_ACTIVE_WINDOW", &active, 1) == 1 && active && is_window(active) && is_viewable(active))
         return hwnd_of_top(stand_toplevel(active));
     /* No window manager activates anything here: the uppermost visible titled window that is
-       neither topmost nor a tool window stands for the one activated last. */
+       neither topmost nor a tool window nor a panel stands for the one activated last. */
     Window r, p, *kids = NULL;
     unsigned int n = 0;
     HWND found = 0;
     if (XQueryTree(d, root, &r, &p, &kids, &n))
         for (int i = (int)n - 1; i >= 0 && !found; i--) {
-            if (!is_viewable(kids[i]) || topmost_of(kids[i]) || has_atom(kids[i], "_NET_WM_STATE", "_NET_WM_STATE_SKIP_TASKBAR"))
+            if (!is_viewable(kids[i]) || topmost_of(kids[i]) || has_atom(kids[i], "_NET_WM_STATE", "_NET_WM_STATE_SKIP_TASKBAR") ||
+                has_atom(kids[i], "_NET_WM_WINDOW_TYPE", "_NET_WM_WINDOW_TYPE_DOCK"))
                 continue;
             char *name = window_name(kids[i]);
             if (*name)
