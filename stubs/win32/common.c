@@ -17,8 +17,32 @@ static pthread_mutex_t log_mutex = PTHREAD_MUTEX_INITIALIZER;
 static pthread_once_t display_once = PTHREAD_ONCE_INIT;
 static Display *display;
 
+static XErrorHandler previous_handler;
+static Display *own[16];
+
+static int is_own(Display *d)
+{
+    for (int i = 0; i < 16; i++)
+        if (own[i] == d)
+            return 1;
+    return d == display;
+}
+
+Display *stand_open_display(void)
+{
+    Display *d = XOpenDisplay(NULL);
+    for (int i = 0; d && i < 16; i++)
+        if (__sync_bool_compare_and_swap(&own[i], NULL, d))
+            break;
+    return d;
+}
+
+/* Xlib has one error handler per process: errors of Mono's own connection go on to Mono's handler;
+   those of the stand-in's connections are logged. */
 static int stand_xerror(Display *d, XErrorEvent *e)
 {
+    if (!is_own(d) && previous_handler)
+        return previous_handler(d, e);
     /* A window that went away between lookup and use is no fault of the caller. */
     char text[128];
     XGetErrorText(d, e->error_code, text, sizeof text);
@@ -31,7 +55,7 @@ static void open_display(void)
     XInitThreads();
     display = XOpenDisplay(NULL);
     if (display) {
-        XSetErrorHandler(stand_xerror);
+        previous_handler = XSetErrorHandler(stand_xerror);
         stand_log("display %s opened", DisplayString(display));
         stand_watch_start();
     } else

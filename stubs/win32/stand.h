@@ -65,5 +65,8 @@ void stand_watch_start(void);
 void stand_hook_message(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam, int sent);
 /* The window with the X input focus, 0 for none (windows.c). */
 HWND stand_focus(void);
+/* XOpenDisplay(NULL) for a connection of the stand-in's own (a thread's): its X errors are logged
+   by the stand-in; errors of other connections (Mono's) go to the handler that was there before. */
+Display *stand_open_display(void);
 #pragma GCC visibility pop
 #endif

@@ -300,7 +300,7 @@ static void raise_topmost(void)
    meant for a window manager) as HWND_TOPMOST. */
 static void *watch(void *unused)
 {
-    Display *w = XOpenDisplay(NULL);
+    Display *w = stand_open_display();
     if (!w)
         return NULL;
     Atom state = XInternAtom(w, "_NET_WM_STATE", False), above = XInternAtom(w, "_NET_WM_STATE_ABOVE", False);
@@ -323,6 +323,18 @@ static void *watch(void *unused)
             stand_unlock();
             stand_log("_NET_WM_STATE_ABOVE %s for 0x%lx: topmost %ld", action == 1 ? "added" : action == 0 ? "removed" : "toggled",
                       (unsigned long)top, s.topmost);
+        } else if (ev.type == UnmapNotify || ev.type == DestroyNotify) {
+            /* As a window manager would, the active window is forgotten when it goes. */
+            Window gone = ev.type == UnmapNotify ? ev.xunmap.window : ev.xdestroywindow.window;
+            stand_lock();
+            Display *d = stand_display();
+            long active;
+            if (get_cardinals(DefaultRootWindow(d), "_NET_ACTIVE_WINDOW", &active, 1) == 1 && (Window)active == gone) {
+                active = 0;
+                XChangeProperty(d, DefaultRootWindow(d), atom("_NET_ACTIVE_WINDOW"), XA_WINDOW, 32, PropModeReplace, (unsigned char *)&active, 1);
+                XFlush(d);
+            }
+            stand_unlock();
         } else if (ev.type == MapNotify || ev.type == ConfigureNotify) {
             stand_lock();
             raise_topmost();
