@@ -65,6 +65,12 @@ static void open_display(void)
 Display *stand_display(void)
 {
     pthread_once(&display_once, open_display);
+    /* Mono sets its handler when its X code starts, which may be after this library's. */
+    if (display) {
+        XErrorHandler h = XSetErrorHandler(stand_xerror);
+        if (h != stand_xerror)
+            previous_handler = h;
+    }
     return display;
 }
 
