@@ -1,6 +1,6 @@
 /* Stand-in for Windows on this machine (no Windows here): user32 input. Key and mouse events are
-   injected through the X server's XTEST extension; the cursor position and the key states are read
-   from the X server; the mouse speed of SystemParametersInfo is kept as a property of the root
+   injected through the X server's XTEST extension; key and button states are read from the X
+   server; the mouse speed of SystemParametersInfo is kept as a property of the root
    window. Windows virtual-key codes map to X keysyms through the table below. */
 #include "stand.h"
 #include <X11/XKBlib.h>
