@@ -462,10 +462,10 @@ HWND GetForegroundWindow(void)
     return r;
 }
 
+/* Raises a window and gives it the keyboard; a hidden window stays hidden, as on Windows. */
 static void activate(HWND h, Window top)
 {
     Display *d = stand_display();
-    XMapWindow(d, top);
     XRaiseWindow(d, top);
     if (!topmost_of(top))
         raise_topmost();
