@@ -969,7 +969,9 @@ static long exstyle_of(HWND h)
     long ex = s.exstyle & ~(long)WS_EX_TOPMOST;
     if (topmost_of(top))
         ex |= WS_EX_TOPMOST;
-    if (has_atom(top, "_NET_WM_STATE", "_NET_WM_STATE_SKIP_TASKBAR") || has_atom(top, "_NET_WM_WINDOW_TYPE", "_NET_WM_WINDOW_TYPE_UTILITY"))
+    /* Tool windows, and panels as the taskbar is one on Windows. */
+    if (has_atom(top, "_NET_WM_STATE", "_NET_WM_STATE_SKIP_TASKBAR") || has_atom(top, "_NET_WM_WINDOW_TYPE", "_NET_WM_WINDOW_TYPE_UTILITY") ||
+        has_atom(top, "_NET_WM_WINDOW_TYPE", "_NET_WM_WINDOW_TYPE_DOCK"))
         ex |= WS_EX_TOOLWINDOW;
     return ex;
 }
