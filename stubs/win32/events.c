@@ -97,8 +97,7 @@ static int xtest_keyboard = -1, xtest_pointer = -1;
 static unsigned int alt_mask = Mod1Mask, win_mask = Mod4Mask, num_mask = Mod2Mask;
 static pthread_once_t watcher_once = PTHREAD_ONCE_INIT;
 static pthread_mutex_t grab_mutex = PTHREAD_MUTEX_INITIALIZER;
-static volatile int grab_failed;
-static XErrorHandler next_xerror;
+static int master_keyboard = -1;
 
 static const char *hook_name(int type)
 {
@@ -371,27 +370,25 @@ static unsigned int xmods_of(UINT mods)
            (mods & MOD_SHIFT ? ShiftMask : 0) | (mods & MOD_WIN ? win_mask : 0);
 }
 
-/* Grabs (or ungrabs) the key on the root with the CapsLock and NumLock variants of its modifiers. */
+/* Grabs (or ungrabs) the key on the root with the CapsLock and NumLock variants of its modifiers,
+   as an XInput2 passive grab: the reply says which combinations another client holds. */
 static int grab(KeyCode code, unsigned int xmods, int on)
 {
-    const unsigned int locks[4] = {0, LockMask, num_mask, LockMask | num_mask};
+    XIGrabModifiers mods[4] = {{xmods, 0}, {xmods | LockMask, 0}, {xmods | num_mask, 0}, {xmods | LockMask | num_mask, 0}};
+    unsigned char bits[XIMaskLen(XI_LASTEVENT)] = {0};
+    XIEventMask mask = {master_keyboard, sizeof bits, bits};
+    XISetMask(bits, XI_KeyPress);
+    if (master_keyboard < 0)
+        return 0;
     pthread_mutex_lock(&grab_mutex);
-    grab_failed = 0;
-    for (int i = 0; i < 4; i++) {
-        if (on)
-            XGrabKey(gd, code, xmods | locks[i], wroot, False, GrabModeAsync, GrabModeAsync);
-        else
-            XUngrabKey(gd, code, xmods | locks[i], wroot);
-    }
+    int failed = 0;
+    if (on)
+        failed = XIGrabKeycode(gd, master_keyboard, code, wroot, XIGrabModeAsync, XIGrabModeAsync, False, &mask, 4, mods);
+    if (!on || failed)
+        XIUngrabKeycode(gd, master_keyboard, code, wroot, 4, mods);
     XSync(gd, False);
-    int failed = grab_failed;
-    if (on && failed) {
-        for (int i = 0; i < 4; i++)
-            XUngrabKey(gd, code, xmods | locks[i], wroot);
-        XSync(gd, False);
-    }
     pthread_mutex_unlock(&grab_mutex);
-    return !failed;
+    return failed == 0;
 }
 
 BOOL RegisterHotKey(HWND hwnd, int id, UINT mods, UINT vk)
@@ -436,13 +433,13 @@ BOOL UnregisterHotKey(HWND hwnd, int id)
     return ok;
 }
 
-static void hot_key_pressed(const XKeyEvent *e)
+static void hot_key_pressed(const XIDeviceEvent *e)
 {
-    unsigned int state = e->state & (ShiftMask | ControlMask | alt_mask | win_mask);
+    unsigned int state = e->mods.effective & (ShiftMask | ControlMask | alt_mask | win_mask);
     pthread_mutex_lock(&ev_mutex);
     hotkey k = {0};
     for (int i = 0; i < nhotkeys; i++)
-        if (hotkeys[i].code == e->keycode && hotkeys[i].xmods == state)
+        if (hotkeys[i].code == e->detail && hotkeys[i].xmods == state)
             k = hotkeys[i];
     pthread_mutex_unlock(&ev_mutex);
     if (!k.hwnd)
@@ -734,16 +731,6 @@ static void structure_event(XEvent *e)
 
 /* ---- the watcher ---- */
 
-static int watcher_xerror(Display *d, XErrorEvent *e)
-{
-    if (d != wd && d != gd)
-        return next_xerror ? next_xerror(d, e) : 0;
-    /* A window that went away before the watcher looked at it is no fault; a refused grab is noted. */
-    if (e->error_code == BadAccess)
-        grab_failed = 1;
-    return 0;
-}
-
 static void *watch(void *arg)
 {
     int fd = ConnectionNumber(wd);
@@ -777,8 +764,12 @@ static void *watch(void *arg)
         while (XPending(gd)) {
             XEvent e;
             XNextEvent(gd, &e);
-            if (e.type == KeyPress)
-                hot_key_pressed(&e.xkey);
+            XGenericEventCookie *c = &e.xcookie;
+            if (c->type == GenericEvent && c->extension == xi_opcode && XGetEventData(gd, c)) {
+                if (c->evtype == XI_KeyPress)
+                    hot_key_pressed(c->data);
+                XFreeEventData(gd, c);
+            }
         }
         if (clipboard_due && (int32_t)(tick() - clipboard_due) >= 0) {
             clipboard_due = 0;
@@ -815,14 +806,14 @@ static unsigned int mask_of(KeySym sym)
 static void open_watcher(void)
 {
     int ev, err, major = 2, minor = 2;
-    if (!stand_display() || !(wd = XOpenDisplay(NULL)) || !(gd = XOpenDisplay(NULL))) {
+    if (!stand_display() || !(wd = stand_open_display()) || !(gd = stand_open_display())) {
         stand_log("events: no X display, no hooks, hot keys or notifications");
         return;
     }
-    next_xerror = XSetErrorHandler(watcher_xerror);
     wroot = DefaultRootWindow(wd);
-    if (!XQueryExtension(wd, "XInputExtension", &xi_opcode, &ev, &err) || XIQueryVersion(wd, &major, &minor) != Success)
-        stand_log("events: no XInput2 on the display, low-level hooks get no input");
+    if (!XQueryExtension(wd, "XInputExtension", &xi_opcode, &ev, &err) || XIQueryVersion(wd, &major, &minor) != Success ||
+        XIQueryVersion(gd, &major, &minor) != Success)
+        stand_log("events: no XInput2 on the display, low-level hooks and hot keys get no input");
     else {
         unsigned char bits[XIMaskLen(XI_LASTEVENT)] = {0};
         XIEventMask mask = {XIAllMasterDevices, sizeof bits, bits};
@@ -835,7 +826,9 @@ static void open_watcher(void)
         int n;
         XIDeviceInfo *dev = XIQueryDevice(wd, XIAllDevices, &n);
         for (int i = 0; i < n; i++)
-            if (strstr(dev[i].name, "XTEST")) {
+            if (dev[i].use == XIMasterKeyboard)
+                master_keyboard = dev[i].deviceid;
+            else if (strstr(dev[i].name, "XTEST")) {
                 if (dev[i].use == XISlaveKeyboard)
                     xtest_keyboard = dev[i].deviceid;
                 else if (dev[i].use == XISlavePointer)
