@@ -18,7 +18,7 @@ Public Class ClipboardFileItem
 
     Public Function CreateText() As String Implements IClipboardItem.CreateText
         Dim path As String = _OriginalValue(0)
-        Dim fileName As String = IO.Path.GetFileName(path)
+        Dim fileName As String = System.IO.Path.GetFileName(path)
         ' Shift_JIS byte count stands in for display width. A name over 40 is cut to its left
         ' 18 and right 18 with " ... " between them.
         If ShiftJisEncoding.GetByteCount(fileName) > 40 Then
@@ -35,7 +35,7 @@ Public Class ClipboardFileItem
         If _OriginalValue.Count >= 1 Then
             Dim path As String
             path = _OriginalValue(0)
-            Dim directory As String = IO.Path.GetDirectoryName(path)
+            Dim directory As String = System.IO.Path.GetDirectoryName(path)
             ' Long directories are cut to 48 from each end once they pass 100.
             If ShiftJisEncoding.GetByteCount(directory) > 100 Then
                 directory = String.Format("{0}...{1}", _
@@ -54,7 +54,7 @@ Public Class ClipboardFileItem
 
             Dim path As String
             path = _OriginalValue(i)
-            Dim fileName As String = IO.Path.GetFileName(path)
+            Dim fileName As String = System.IO.Path.GetFileName(path)
             If ShiftJisEncoding.GetByteCount(fileName) > 100 Then
                 fileName = String.Format("{0}...{1}", _
                     ShiftJisEncoding.LeftString(fileName, 48), _
@@ -83,8 +83,8 @@ Public Class ClipboardFileItem
         Try
             ' Only existing paths get a shell icon. Missing paths, a Nothing result or any
             ' exception give the shared fallback.
-            If IO.File.Exists(path) OrElse _
-               IO.Directory.Exists(path) Then
+            If System.IO.File.Exists(path) OrElse _
+               System.IO.Directory.Exists(path) Then
                 fileImage = Runtime.InteropServices.NativeMethodManaged.GetSmallIconBitmap(path)
             End If
         Catch ex As Exception

@@ -16,7 +16,7 @@ Public Class ClipboardTextData
     '--------------------------------------------------------------------------------
     ' メソッド
     '--------------------------------------------------------------------------------
-    Public Sub New(ByVal text As String, ByVal csv As String, ByVal html As String, ByVal htmlStream As IO.MemoryStream, ByVal rtf As String)
+    Public Sub New(ByVal text As String, ByVal csv As String, ByVal html As String, ByVal htmlStream As System.IO.MemoryStream, ByVal rtf As String)
         _Text = text
         _Csv = csv
         _Html = html

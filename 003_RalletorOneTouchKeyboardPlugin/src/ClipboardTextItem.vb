@@ -17,7 +17,7 @@ Public Class ClipboardTextItem
     '--------------------------------------------------------------------------------
     ' メソッド
     '--------------------------------------------------------------------------------
-    Public Sub New(ByVal text As String, ByVal csv As String, ByVal html As String, ByVal htmlStream As IO.MemoryStream, ByVal rtf As String)
+    Public Sub New(ByVal text As String, ByVal csv As String, ByVal html As String, ByVal htmlStream As System.IO.MemoryStream, ByVal rtf As String)
         _Value = text
         _OriginalValue = New ClipboardTextData(text, csv, html, htmlStream, rtf)
     End Sub

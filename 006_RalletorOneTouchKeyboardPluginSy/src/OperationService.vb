@@ -48,17 +48,17 @@ Public Class OperationService
     Public Overrides Sub Execute(ByVal param As Generic.Dictionary(Of String, String))
         ' サービス操作実行ファイルを書き込む
         Dim serviceData() As Byte = My.Resources.OperationServiceFile
-        Dim exePath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "OperationService.exe")
-        Using fs As New IO.FileStream(exePath, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
+        Dim exePath As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "OperationService.exe")
+        Using fs As New System.IO.FileStream(exePath, System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None)
             fs.Write(serviceData, 0, serviceData.Length)
             fs.Flush()
             fs.Close()
         End Using
         ' 起動が終わるまで実行ファイルへの書き込みと削除を禁止し、内容を確認する
-        Using lockStream As New IO.FileStream(exePath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+        Using lockStream As New System.IO.FileStream(exePath, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
             ' The stream was just opened, so reading starts at the beginning of the file.
             If Not HasContent(lockStream, serviceData) Then
-                Throw New IO.IOException("サービス操作実行ファイルの内容が一致しません。")
+                Throw New System.IO.IOException("サービス操作実行ファイルの内容が一致しません。")
             End If
             ' サービス操作ハンドラ作成
             Dim f As New OperationServiceForm(Me, param(OperationServiceParameterKey.ServiceList))
@@ -80,7 +80,7 @@ Public Class OperationService
         OnExecuted(ExecutedEventArgs.Empty)
     End Sub
 
-    Private Shared Function HasContent(ByVal stream As IO.Stream, ByVal expected() As Byte) As Boolean
+    Private Shared Function HasContent(ByVal stream As System.IO.Stream, ByVal expected() As Byte) As Boolean
         If stream.Length <> expected.Length Then
             Return False
         End If

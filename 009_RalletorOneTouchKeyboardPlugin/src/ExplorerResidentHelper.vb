@@ -28,7 +28,7 @@ Public NotInheritable Class ExplorerResidentHelper
         ' For a real folder the title is its last name, e.g. "C:\Users\x" gives "x". For a drive
         ' root such as "C:\", GetDirectoryName returns Nothing, which VB compares equal to
         ' String.Empty, so the title becomes "C:\".
-        If IO.Directory.Exists(fullPath) Then
+        If System.IO.Directory.Exists(fullPath) Then
             If System.IO.Path.GetDirectoryName(fullPath) = String.Empty Then
                 title = Path.GetPathRoot(fullPath)
             Else

@@ -191,11 +191,11 @@ Public Class FileListParameterControl
             ' Only the first dropped path is used.
             Dim files() = DirectCast(e.Data.GetData(DataFormats.FileDrop, False), String())
             If files.Length > 0 Then
-                If IO.Directory.Exists(files(0)) Then
+                If System.IO.Directory.Exists(files(0)) Then
                     txtRootFolder.Text = files(0)
                 Else
                     ' Dropping a file uses the folder that contains it.
-                    txtRootFolder.Text = IO.Path.GetDirectoryName(files(0))
+                    txtRootFolder.Text = System.IO.Path.GetDirectoryName(files(0))
                 End If
             End If
         End If
@@ -215,7 +215,7 @@ Public Class FileListParameterControl
             dlg.ShowNewFolderButton = False
             dlg.Description = "リストを作成するフォルダを選択します。"
             ' Preselects only a folder that exists.
-            If IO.Directory.Exists(txtRootFolder.Text) Then
+            If System.IO.Directory.Exists(txtRootFolder.Text) Then
                 dlg.SelectedPath = txtRootFolder.Text
             End If
             If dlg.ShowDialog(Me.ParentForm) = DialogResult.OK Then
@@ -250,8 +250,8 @@ Public Class FileListParameterControl
                 If txtSave.Text.Trim = String.Empty Then
                     dlg.FileName = "FileList"
                 Else
-                    dlg.InitialDirectory = IO.Path.GetDirectoryName(txtSave.Text)
-                    dlg.FileName = IO.Path.GetFileName(txtSave.Text)
+                    dlg.InitialDirectory = System.IO.Path.GetDirectoryName(txtSave.Text)
+                    dlg.FileName = System.IO.Path.GetFileName(txtSave.Text)
                 End If
             Catch ex As Exception
             End Try
