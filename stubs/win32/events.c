@@ -1,10 +1,11 @@
 /* Stand-in for Windows on this machine (no Windows here): user32's events, fed from the X server.
    Hooks (WH_KEYBOARD_LL, WH_MOUSE_LL, WH_CALLWNDPROC, WH_GETMESSAGE), hot keys, the clipboard-viewer
-   chain and the shell hook. A thread of the library with its own X connection watches XInput2 raw
-   input on the root window (XTest input included), the pointer position, the top-level windows
-   (SubstructureNotify on the root), the input focus and CLIPBOARD ownership (XFixes); it calls the
-   hook procedures (without holding any lock) and posts WM_HOTKEY, WM_DRAWCLIPBOARD and the
-   "SHELLHOOK" message. The viewer chain and the shell-hook windows are those of this process. */
+   chain and the shell hook. A thread of the library with X connections of its own watches XInput2
+   raw input on the root window (XTest input included), the pointer position, the top-level windows
+   (SubstructureNotify on the root), the input focus, CLIPBOARD ownership (XFixes) and the hot keys
+   (XInput2 passive grabs on the root); it calls the hook procedures (without holding any lock) and
+   posts WM_HOTKEY, WM_DRAWCLIPBOARD and the "SHELLHOOK" message. The viewer chain and the
+   shell-hook windows are those of this process. */
 #define _GNU_SOURCE
 #include "stand.h"
 #include <X11/XKBlib.h>
