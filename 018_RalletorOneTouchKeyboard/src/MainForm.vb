@@ -774,7 +774,11 @@ Public Class MainForm
         '常駐プラグインを実行する
         ResidentBase.RegisterShowSetting(AddressOf Me.ShowResidentSetting)
         CommandHelper.RegisterShowNotifyState(AddressOf Me.ShowNotifyState)
-        BalloonTip.Register(AddressOf Me.MainNotifyIcon.ShowBalloonTip)
+        BalloonTip.Register(Sub(timeout, title, text, icon)
+                                ' Like ShowCommandErrorBalloon: a click on a plug-in's balloon runs no pending action.
+                                Me.MainNotifyIcon.Tag = Nothing
+                                Me.MainNotifyIcon.ShowBalloonTip(timeout, title, text, icon)
+                            End Sub)
         Me.touchResident = OneTouchResident.Instance
         App.PluginResidentManager.SetToResidentSettings(App.Settings.ResidentSettings)
         App.PluginResidentManager.Run(App.Settings.ResidentSettings)
