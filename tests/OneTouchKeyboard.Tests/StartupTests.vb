@@ -11,7 +11,13 @@ Public Class StartedProgram
     Public ReadOnly Form As MainForm
     Public Shared ReadOnly PluginFolder As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(StartedProgram).Assembly.Location), "..", "..", "..", "..", "out", "Plugin"))
 
+    ' The settings file of this run goes to a folder of its own (Mono keeps it under $XDG_DATA_HOME).
+    Private ReadOnly dataHome As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
+    Private ReadOnly testDataHome As String = Path.Combine(Path.GetTempPath(), "OneTouchKeyboard.Tests")
+
     Public Sub New()
+        If Directory.Exists(testDataHome) Then Directory.Delete(testDataHome, True)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", testDataHome)
         App.Settings.FirstRun = False
         App.Settings.PluginSetting.PluginFolder = PluginFolder
         App.Settings.OneTouchBarSettings.Clear()
@@ -31,6 +37,7 @@ Public Class StartedProgram
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Form.Close()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", dataHome)
     End Sub
 End Class
 
