@@ -294,12 +294,16 @@ static DWORD scan_of(KeyCode code, UINT vk, int extended)
     return code >= 8 && code - 8 < 0x59 ? code - 8 : 0;
 }
 
+static void hot_key_pressed(KeyCode code);
+
 static void raw_key(const XIRawEvent *r, int press)
 {
     int extended;
     UINT vk = vk_of_key((KeyCode)r->detail, &extended);
     if (vk)
         vk_down[vk] = press;
+    if (press)
+        hot_key_pressed((KeyCode)r->detail);
     if (!hooked(WH_KEYBOARD_LL) || !vk)
         return;
     int alt = vk_down[0xA4] || vk_down[0xA5], ctrl = vk_down[0xA2] || vk_down[0xA3];
@@ -434,13 +438,18 @@ BOOL UnregisterHotKey(HWND hwnd, int id)
     return ok;
 }
 
-static void hot_key_pressed(const XIDeviceEvent *e)
+/* A hot key is told from the raw key press, with the modifiers held as the raw events left them:
+   the server delivers no key event at all for some grabbed combinations, e.g. Ctrl+Alt+F1..F12,
+   which its keymap binds to switching the virtual terminal. The grab keeps the key from the
+   focused window. */
+static void hot_key_pressed(KeyCode code)
 {
-    unsigned int state = e->mods.effective & (ShiftMask | ControlMask | alt_mask | win_mask);
+    UINT mods = (vk_down[0xA4] || vk_down[0xA5] ? MOD_ALT : 0) | (vk_down[0xA2] || vk_down[0xA3] ? MOD_CONTROL : 0) |
+                (vk_down[0xA0] || vk_down[0xA1] ? MOD_SHIFT : 0) | (vk_down[0x5B] || vk_down[0x5C] ? MOD_WIN : 0);
     pthread_mutex_lock(&ev_mutex);
     hotkey k = {0};
     for (int i = 0; i < nhotkeys; i++)
-        if (hotkeys[i].code == e->detail && hotkeys[i].xmods == state)
+        if (hotkeys[i].code == code && hotkeys[i].mods == mods)
             k = hotkeys[i];
     pthread_mutex_unlock(&ev_mutex);
     if (!k.hwnd)
@@ -765,12 +774,9 @@ static void *watch(void *arg)
         while (XPending(gd)) {
             XEvent e;
             XNextEvent(gd, &e);
-            XGenericEventCookie *c = &e.xcookie;
-            if (c->type == GenericEvent && c->extension == xi_opcode && XGetEventData(gd, c)) {
-                if (c->evtype == XI_KeyPress)
-                    hot_key_pressed(c->data);
-                XFreeEventData(gd, c);
-            }
+            /* The grabs' own key events: the raw ones told of the key already. */
+            if (XGetEventData(gd, &e.xcookie))
+                XFreeEventData(gd, &e.xcookie);
         }
         if (clipboard_due && (int32_t)(tick() - clipboard_due) >= 0) {
             clipboard_due = 0;
