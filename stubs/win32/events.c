@@ -630,9 +630,9 @@ static void seen(HWND hwnd, UINT msg, WPARAM w, LPARAM l)
 
 static void configured(top *t, int x, int y, int width, int height)
 {
-    int left = x != t->x, top_edge = y != t->y, sized = width != t->width || height != t->height;
+    int left = x != t->x, top_edge = y != t->y, wider = width != t->width, taller = height != t->height;
     t->x = x, t->y = y, t->width = width, t->height = height;
-    if (!(left || top_edge || sized) || !t->mapped || t->override || !hooked(WH_CALLWNDPROC))
+    if (!(left || top_edge || wider || taller) || !t->mapped || t->override || !hooked(WH_CALLWNDPROC))
         return;
     HWND h = hwnd_of(t->w);
     if (!t->moving) {
@@ -640,10 +640,11 @@ static void configured(top *t, int x, int y, int width, int height)
         seen(h, WM_ENTERSIZEMOVE, 0, 0);
     }
     RECT r = {x, y, x + width, y + height};
-    if (sized) {
-        /* WMSZ_*: the corner or edge that moved; the bottom-right one when the origin stayed. */
-        WPARAM edge = top_edge ? (left ? 4 : 3) : (left ? 7 : 8);
-        seen(h, WM_SIZING, edge, (LPARAM)&r);
+    if (wider || taller) {
+        /* WMSZ_*: the edge or corner that moved (an origin that moved is the left or top edge). */
+        int horizontal = left ? 1 : wider ? 2 : 0, vertical = top_edge ? 3 : taller ? 6 : 0;
+        static const WPARAM corner[3][3] = {{0, 3, 6}, {1, 4, 7}, {2, 5, 8}};
+        seen(h, WM_SIZING, corner[horizontal][vertical ? vertical / 3 : 0], (LPARAM)&r);
     } else
         seen(h, WM_MOVING, 0, (LPARAM)&r);
     t->move_end = tick() + 300;
