@@ -45,7 +45,9 @@ Public Class KeyboardForm
             ' A ClientWidth above zero is taken as a saved layout; zero or less falls through to
             ' the default size below.
             Me.Location = New Point(kh.Left, kh.Top)
-            Me.ClientSize = New Size(kh.ClientWidth, kh.ClientHeight)
+            ' The form has no frame, so its size is its client size. Setting Size keeps that true under Mono,
+            ' which adds a frame to a ClientSize set before the window exists (the keyboard grew each start).
+            Me.Size = New Size(kh.ClientWidth, kh.ClientHeight)
 
             Dim screenBounds As New Rectangle(0, 0, 0, 0)
             For Each scr As Screen In Screen.AllScreens
