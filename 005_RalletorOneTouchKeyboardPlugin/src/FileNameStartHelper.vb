@@ -22,8 +22,7 @@ Public NotInheritable Class FileNameStartHelper
         ' Any failure is swallowed and ends the loop early, so the entries built up to that
         ' point are still returned, possibly none.
         Try
-            shellAppType = Type.GetTypeFromProgID("Shell.Application")
-            shell = Activator.CreateInstance(shellAppType)
+            shell = CreateObject("Shell.Application")
             ' This CLSID opens the shell's Computer folder, whose items are the drives and
             ' places listed there.
             folder = shell.[NameSpace]("::{20D04FE0-3AEA-1069-A2D8-08002B30309D}")
@@ -76,8 +75,7 @@ Public NotInheritable Class FileNameStartHelper
         Dim folder As Object = Nothing
         Dim items As Object = Nothing
         Try
-            shellAppType = Type.GetTypeFromProgID("Shell.Application")
-            shell = Activator.CreateInstance(shellAppType)
+            shell = CreateObject("Shell.Application")
             folder = shell.[NameSpace](folderPath.ToString())
             items = folder.Items
 
@@ -114,8 +112,7 @@ Public NotInheritable Class FileNameStartHelper
         Dim folder As Object = Nothing
         Dim items As Object = Nothing
         Try
-            shellAppType = Type.GetTypeFromProgID("Shell.Application")
-            shell = Activator.CreateInstance(shellAppType)
+            shell = CreateObject("Shell.Application")
             folder = shell.[NameSpace](folderPath.ToString())
             items = folder.Items
 
@@ -161,8 +158,7 @@ Public NotInheritable Class FileNameStartHelper
         Dim folder As Object = Nothing
         Dim items As Object = Nothing
         Try
-            shellAppType = Type.GetTypeFromProgID("Shell.Application")
-            shell = Activator.CreateInstance(shellAppType)
+            shell = CreateObject("Shell.Application")
             folder = shell.[NameSpace](folderPath.ToString())
             items = folder.Items
             If items.Count >= 1 Then
