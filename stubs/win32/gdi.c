@@ -1,8 +1,8 @@
 /* Stand-in for Windows on this machine (no Windows here): gdi32 device contexts and user32 layered
    windows. A DC is a small record of this library; an HBITMAP is what Mono's Bitmap.GetHbitmap
    gives, a libgdiplus GpBitmap, read through libgdiplus.so.0. UpdateLayeredWindow paints the bitmap
-   into a child X window of the form (marked _WIN32STAND_LAYER) as its background pixmap, so the X
-   server paints it again on every Expose and the form's own painting stays below it; transparent
+   into a child X window of the form (marked _WIN32STAND_LAYER, taking no input) as its background
+   pixmap, so the X server paints it again on every Expose and the form's own painting stays below it; transparent
    pixels are cut out of the top-level window with the SHAPE extension, the others are blended on
    black, as a premultiplied bitmap shows. */
 #define _GNU_SOURCE
@@ -226,6 +226,8 @@ static Window layer_of(Display *d, Window parent, int w, int h)
         XChangeProperty(d, layer, mark, XA_CARDINAL, 32, PropModeReplace, (unsigned char *)&one, 1);
     }
     XMoveResizeWindow(d, layer, 0, 0, w, h);
+    /* It takes no input: the pointer reaches the form's child controls below it, as on Windows. */
+    XShapeCombineRectangles(d, layer, ShapeInput, 0, 0, NULL, 0, ShapeSet, Unsorted);
     XMapRaised(d, layer);
     return layer;
 }

@@ -241,11 +241,15 @@ static void state_set(Window top, const wstate *s)
     XChangeProperty(stand_display(), top, atom("_WIN32STAND_STATE"), XA_CARDINAL, 32, PropModeReplace, (unsigned char *)s, 8);
 }
 
+/* Topmost: by SetWindowPos or a _NET_WM_STATE_ABOVE request; menus and tool tips (override-redirect
+   windows) are topmost windows on Windows too. */
 static int topmost_of(Window top)
 {
     wstate s;
+    XWindowAttributes a;
     state_get(top, &s);
-    return s.topmost || has_atom(top, "_NET_WM_STATE", "_NET_WM_STATE_ABOVE");
+    return s.topmost || has_atom(top, "_NET_WM_STATE", "_NET_WM_STATE_ABOVE") ||
+           (XGetWindowAttributes(stand_display(), top, &a) && a.override_redirect);
 }
 
 /* Moves and sizes the top-level of HWND h so that h's rectangle becomes (x, y, w, h). */
@@ -1111,12 +1115,26 @@ HWND WindowFromPoint(POINT pt)
     stand_lock();
     Display *d = stand_display();
     if (d) {
-        Window root = DefaultRootWindow(d), cur = root, child = 0;
-        int x, y;
+        /* The uppermost viewable child under the point, level by level; a layered window's paint
+           child takes no input and is looked through. */
+        Window root = DefaultRootWindow(d), cur = root;
         for (;;) {
-            if (!XTranslateCoordinates(d, root, cur, pt.x, pt.y, &x, &y, &child) || !child || is_layer(child))
+            Window r0, p0, *kids = NULL, next = 0;
+            unsigned int n = 0;
+            if (!XQueryTree(d, cur, &r0, &p0, &kids, &n))
                 break;
-            cur = child;
+            for (int i = (int)n - 1; i >= 0 && !next; i--) {
+                XWindowAttributes a;
+                RECT g;
+                if (XGetWindowAttributes(d, kids[i], &a) && a.map_state == IsViewable && !is_layer(kids[i]) &&
+                    root_geometry(kids[i], &g) && pt.x >= g.left && pt.x < g.right && pt.y >= g.top && pt.y < g.bottom)
+                    next = kids[i];
+            }
+            if (kids)
+                XFree(kids);
+            if (!next)
+                break;
+            cur = next;
         }
         if (cur != root) {
             Window top = stand_toplevel(cur);
