@@ -134,6 +134,8 @@ Namespace Runtime.InteropServices
         Private Const KEYEVENTF_KEYUP As Integer = &H2
         Private Const KEYEVENTF_UNICODE As Integer = &H4
         Private Const MOUSEEVENTF_MOVE As Integer = &H1
+        Private Const MOUSEEVENTF_LEFTDOWN As Integer = &H2
+        Private Const MOUSEEVENTF_LEFTUP As Integer = &H4
         Private Const MOUSEEVENTF_RIGHTDOWN As Integer = &H8
         Private Const MOUSEEVENTF_RIGHTUP As Integer = &H10
         Private Const MOUSEEVENTF_WHEEL As Integer = &H800
@@ -525,6 +527,14 @@ Namespace Runtime.InteropServices
         Public Shared Sub SendMouseRightClick()
             SendMouse(MOUSEEVENTF_RIGHTDOWN, 0, 0, 0)
             SendMouse(MOUSEEVENTF_RIGHTUP, 0, 0, 0)
+        End Sub
+
+        ''' <summary>Drags with the left button from the current position by (dx, dy) and drops.</summary>
+        Public Shared Sub SendMouseDragAndDrop(ByVal dx As Integer, ByVal dy As Integer)
+            Dim start As Point = Cursor.Position
+            SendMouse(MOUSEEVENTF_LEFTDOWN, 0, 0, 0)
+            SendMousePosition(start.X + dx, start.Y + dy)
+            SendMouse(MOUSEEVENTF_LEFTUP, 0, 0, 0)
         End Sub
 
         Public Shared Function GetMouseSpeed() As Integer
