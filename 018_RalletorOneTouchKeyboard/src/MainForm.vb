@@ -851,8 +851,7 @@ Public Class MainForm
             Me.FirstRun()
         End If
 
-        '起動時のコマンドラインを実行する
-        Me.RunCommandLine(My.Application.CommandLineArgs)
+        '起動時のコマンドラインは表示後に実行する (MainForm_Shown)
     End Sub
 
     ''' <summary>
@@ -2089,6 +2088,9 @@ Public Class MainForm
         ' The form must load so its handle exists for hotkey and device messages. It is hidden
         ' right after, and Opacity 0 with an off-screen location keeps it unseen until then.
         Me.Hide()
+        '起動時のコマンドラインを実行する
+        ' Queued like a later instance's command line, so that "exit" closes a form whose start is complete.
+        Me.BeginInvoke(New Action(Of System.Collections.ObjectModel.ReadOnlyCollection(Of String))(AddressOf Me.RunCommandLine), My.Application.CommandLineArgs)
     End Sub
 
     ''' <summary>
