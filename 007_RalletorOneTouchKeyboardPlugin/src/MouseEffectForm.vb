@@ -1,4 +1,4 @@
-Imports Ralletor.Runtime.InteropServices
+﻿Imports Ralletor.Runtime.InteropServices
 
 Partial Public Class MouseEffectForm
 
@@ -176,6 +176,14 @@ Partial Public Class MouseEffectForm
 
         Me.timEffect.Start()
 
+    End Sub
+
+    ''' <summary>
+    ''' The ring shows for one interval of the timer, then hides until the next ShowEffect.
+    ''' </summary>
+    Private Sub timEffect_Tick(ByVal sender As Object, ByVal e As EventArgs)
+        Me.timEffect.Stop()
+        Me.Hide()
     End Sub
 
     ''' <summary>

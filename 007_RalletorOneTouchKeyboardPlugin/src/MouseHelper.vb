@@ -11,7 +11,7 @@ Imports Ralletor.Runtime.InteropServices.NativeMethodManaged
 Friend NotInheritable Class MouseHelper
     Private Sub New()
     End Sub
-    Public Shared ReadOnly IconPackName As String
+    Public Shared ReadOnly IconPackName As String = "MouseIconPack.dll"
     Public Shared BeforeMouseSpeed As Integer
     Public Shared DualPointerSwitch As Boolean
     Public Shared DualEmptyPoint As Point

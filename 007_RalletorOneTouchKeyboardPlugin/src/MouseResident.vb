@@ -1,4 +1,4 @@
-Imports Ralletor.Runtime.InteropServices
+﻿Imports Ralletor.Runtime.InteropServices
 Imports Ralletor.Runtime.InteropServices.NativeMethodManaged
 Imports Ralletor.Runtime.InteropServices.NativeMethod
 Imports Ralletor.OneTouchKeyboard.Plugin.My.Resources.Resources
@@ -71,6 +71,7 @@ Public Class MouseResident
     End Sub
 
     Public Overrides Sub Shutdown(ByVal setting As System.Collections.Generic.Dictionary(Of String, String))
+        LowLevelMouseProcHooker.RemoveProc(AddressOf LowLevelMouseHookProc)
     End Sub
 
     Public Overrides Function CreateDefaultSetting() As System.Collections.Generic.Dictionary(Of String, String)
