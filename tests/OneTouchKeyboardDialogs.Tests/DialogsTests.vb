@@ -79,7 +79,7 @@ Public Class DialogsTests
         Dim saved As New Dictionary(Of String, String)
         saved(OneTouchResidentSettingKey.BackColor1) = Color.FromArgb(200, 10, 20, 30).ToArgb().ToString()
         saved(OneTouchResidentSettingKey.KeyForeColor) = Color.Red.ToArgb().ToString()
-        saved(OneTouchResidentSettingKey.BackImageLayout) = "中央"
+        saved(OneTouchResidentSettingKey.BackImageLayout) = "右下"
 
         Dim edited As Dictionary(Of String, String) = Nothing
         Using host As New Form()
@@ -96,7 +96,7 @@ Public Class DialogsTests
         End Using
         Assert.Equal(saved(OneTouchResidentSettingKey.BackColor1), edited(OneTouchResidentSettingKey.BackColor1))
         Assert.Equal(saved(OneTouchResidentSettingKey.KeyForeColor), edited(OneTouchResidentSettingKey.KeyForeColor))
-        Assert.Equal("中央", edited(OneTouchResidentSettingKey.BackImageLayout))
+        Assert.Equal("右下", edited(OneTouchResidentSettingKey.BackImageLayout))
 
         Dim otk As String = TempFile("theme.otk")
         Dim resident As New ResidentSetting With {.ClassFullName = GetType(OneTouchResident).FullName, .Setting = saved}
