@@ -1,4 +1,4 @@
-Imports System.IO
+﻿Imports System.IO
 Imports System.Runtime.InteropServices
 Imports Ralletor.Runtime.InteropServices
 
@@ -7,6 +7,14 @@ Friend MustInherit Class ExplorerHelper
     End Sub
 
     Public Shared ReadOnly IconPackName As String = "ExplorerIconPack.dll"
+
+    ''' <summary>Indexes into the icon pack, which lists the commands in class-name order.</summary>
+    Public Enum IconIndex
+        XP_RecycleBin = 12
+        Vista_RecycleBin = 13
+        XP_SendTo = 14
+        Vista_SendTo = 15
+    End Enum
 
 
     Public Shared Function CreateArgument(ByVal lines As List(Of String)) As String

@@ -1,4 +1,4 @@
-Imports Ralletor.OneTouchKeyboard
+﻿Imports Ralletor.OneTouchKeyboard
 Imports Ralletor.Runtime.InteropServices
 Imports System.IO
 Imports Ralletor.Windows.Forms
@@ -561,6 +561,16 @@ Public Class ExplorerHistoryGadget : Inherits OneTouchGadget
     Handles 設定ToolStripMenuItem.Click
 
         Me.ShowSettingGadget(Nothing)
+
+    End Sub
+
+    ''' <summary>
+    ''' Reads the settings and follows the resident's history; Close detaches it again.
+    ''' </summary>
+    Private Sub ExplorerHistoryGadget_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        LoadSetting()
+        AddHandler ExplorerResident.Instance.ExplorerHistoryChanged, AddressOf Explorer_ExplorerHistoryChanged
 
     End Sub
 

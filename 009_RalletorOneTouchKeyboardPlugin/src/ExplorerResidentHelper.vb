@@ -18,8 +18,7 @@ Public NotInheritable Class ExplorerResidentHelper
     Private Shared objShell As Object
 
     Private Sub New()
-        typeShell = Type.GetTypeFromProgID("Shell.Application")
-        objShell = Activator.CreateInstance(typeShell)
+        objShell = CreateObject("Shell.Application")
     End Sub
 
     Friend Shared Function CreateExplorerHistoryItem(ByVal fullPath As String, ByVal handle As IntPtr) As ExplorerHistoryItem

@@ -116,7 +116,7 @@ Partial Public Class ExplorerResidentSettingControl
         ' removed before the icons are released.
         RemoveHandler ExplorerResident.Instance.ExplorerHistoryChanged, AddressOf Me.Explorer_ExplorerHistoryChanged
 
-        For Each list As ListDrawItem In From listItem As ListViewItem In lvwHistoryItem.Items Select listItem.Tag
+        For Each list As ListDrawItem In From listItem As ListViewItem In lvwHistoryItem.Items.Cast(Of ListViewItem)() Select listItem.Tag
             If list.Image IsNot Nothing Then
                 list.Image.Dispose()
             End If
@@ -173,7 +173,7 @@ Partial Public Class ExplorerResidentSettingControl
 
             ' Icons must be disposed before Clear, because afterwards their ListDrawItem tags can
             ' no longer be reached. Every row's Tag must be a ListDrawItem, or this cast fails.
-            For Each listItem As ListDrawItem In From item As ListViewItem In lvwHistoryItem.Items Select item.Tag
+            For Each listItem As ListDrawItem In From item As ListViewItem In lvwHistoryItem.Items.Cast(Of ListViewItem)() Select item.Tag
                 If listItem.Image IsNot Nothing Then
                     listItem.Image.Dispose()
                 End If

@@ -1,4 +1,4 @@
-Imports Ralletor.Runtime.InteropServices
+﻿Imports Ralletor.Runtime.InteropServices
 
 Friend Class ExplorerWatcherForm
 
@@ -55,7 +55,8 @@ Friend Class ExplorerWatcherForm
     End Sub
 
     Public Function IsExplorerHandle(ByVal h As IntPtr) As Boolean
-        Return explorerHandles.ContainsKey(h)
+        ' Nothing is watched (and the dictionary never made) while both watch modes are off.
+        Return explorerHandles IsNot Nothing AndAlso explorerHandles.ContainsKey(h)
     End Function
     Private Function CreatePathChangedEventArgs(ByVal handle As IntPtr) As PathChangedEventArgs
         ' Callers set the entry or check ContainsKey first, since indexing an absent handle
@@ -69,8 +70,10 @@ Friend Class ExplorerWatcherForm
     End Function
 
     Private Function GetPathName(ByVal path As String) As String
-
-        Return String.Empty
+        ' The shell's name of the folder: column 0 of the details of the folder's own item.
+        Dim folder As Object = CreateObject("Shell.Application").NameSpace(path)
+        If folder Is Nothing Then Return String.Empty
+        Return folder.GetDetailsOf(folder.Items.Item(), 0)
     End Function
 
     Protected Overrides Sub WndProc(ByRef m As Message)
