@@ -34,8 +34,7 @@ Public Class AccessoryTests
         Directory.CreateDirectory(Path.Combine(folder, "sub"))
         IO.File.Copy(Path.Combine(Environment.GetEnvironmentVariable("SystemRoot"), "system32", "osk.exe"), Path.Combine(folder, "tool.exe"), True)
 
-        Dim plugin = PluginReader.GetPlugins(GetType(CommandBase), Path.Combine(Root, "out", "Plugin")).Single(Function(p) Path.GetFileNameWithoutExtension(p.FilePath) = Accessory)
-        Dim command = CType(Activator.CreateInstance(plugin.Types.Single(Function(t) t.Name = "FileNameStart")), CommandBase)
+        Dim command = Create(Accessory, "FileNameStart")
         Dim param As New Dictionary(Of String, String) From {{"PathHidden", folder}, {"Z_1_CreateMenu", "メニュー表示"}}
         Assert.True(command.UseMenu(param))
         Dim selected As ToolStripItem = Nothing

@@ -7,13 +7,17 @@ Friend Module PluginRun
     Friend ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
 
     Friend Function Execute(assemblyName As String, className As String, Optional param As Dictionary(Of String, String) = Nothing) As ExecutedEventArgs
-        Dim plugin = PluginReader.GetPlugins(GetType(CommandBase), Path.Combine(Root, "out", "Plugin")).
-            Single(Function(p) Path.GetFileNameWithoutExtension(p.FilePath) = assemblyName)
-        Dim command = CType(Activator.CreateInstance(plugin.Types.Single(Function(t) t.Name = className)), CommandBase)
+        Dim command = Create(assemblyName, className)
         Dim result As ExecutedEventArgs = Nothing
         AddHandler command.Executed, Sub(sender, e) result = e
         command.Execute(If(param, New Dictionary(Of String, String)))
         Return result
+    End Function
+
+    Friend Function Create(assemblyName As String, className As String) As CommandBase
+        Dim plugin = PluginReader.GetPlugins(GetType(CommandBase), Path.Combine(Root, "out", "Plugin")).
+            Single(Function(p) Path.GetFileNameWithoutExtension(p.FilePath) = assemblyName)
+        Return CType(Activator.CreateInstance(plugin.Types.Single(Function(t) t.Name = className)), CommandBase)
     End Function
 
     ''' <summary>The lines a log gets while action runs, waiting up to 20 s for one that contains expected.</summary>
