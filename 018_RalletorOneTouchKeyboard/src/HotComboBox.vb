@@ -462,6 +462,18 @@ Partial Public Class HotComboBox
     End Sub
 
     ''' <summary>
+    ''' Mono sends no reflected CBN_DROPDOWN (see WndProc) and raises DropDown instead, so the hot key drop-down opens here
+    ''' in place of the plain list. On Windows WndProc takes the message first and this is not reached.
+    ''' </summary>
+    Protected Overrides Sub OnDropDown(ByVal e As EventArgs)
+        MyBase.OnDropDown(e)
+        Me.BeginInvoke(New MethodInvoker(Sub()
+                                             Me.DroppedDown = False
+                                             Me.ShowDropDown()
+                                         End Sub))
+    End Sub
+
+    ''' <summary>
     ''' 現在のホットキーを渡してホットキーのドロップダウンを表示します。
     ''' </summary>
     Private Sub ShowDropDown()
