@@ -9,6 +9,7 @@
 #define _GNU_SOURCE
 #include "stand.h"
 #include <X11/XKBlib.h>
+#include <X11/Xatom.h>
 #include <X11/Xutil.h>
 #include <X11/keysym.h>
 #include <X11/extensions/XInput2.h>
@@ -53,6 +54,7 @@
 #define HSHELL_WINDOWCREATED 1
 #define HSHELL_WINDOWDESTROYED 2
 #define HSHELL_WINDOWACTIVATED 4
+#define HSHELL_REDRAW 6
 #define MOD_ALT 0x1
 #define MOD_CONTROL 0x2
 #define MOD_SHIFT 0x4
@@ -568,7 +570,8 @@ static void shell_notify(int code, HWND window)
         int ok = stand_post(to[i], shell_msg, (WPARAM)code, (LPARAM)window);
         stand_log("shell hook: message 0x%x wParam %d (%s) lParam 0x%lx to 0x%lx -> %d", shell_msg, code,
                   code == HSHELL_WINDOWCREATED ? "HSHELL_WINDOWCREATED" :
-                  code == HSHELL_WINDOWDESTROYED ? "HSHELL_WINDOWDESTROYED" : "HSHELL_WINDOWACTIVATED",
+                  code == HSHELL_WINDOWDESTROYED ? "HSHELL_WINDOWDESTROYED" :
+                  code == HSHELL_REDRAW ? "HSHELL_REDRAW" : "HSHELL_WINDOWACTIVATED",
                   (unsigned long)window, (unsigned long)to[i], ok);
     }
 }
@@ -587,10 +590,11 @@ typedef struct {
     Window w;
     HWND hwnd; /* the HWND it was announced under */
     int x, y, width, height, mapped, override, announced, moving;
-    DWORD move_end;
+    DWORD move_end, renamed; /* when the move ends; when the title changed */
 } top;
 static top *tops;
 static int ntops;
+static Atom net_wm_name;
 
 static top *find_top(Window w)
 {
@@ -607,7 +611,9 @@ static top *add_top(Window w, int x, int y, int width, int height, int override,
         tops = realloc(tops, sizeof(top) * (ntops + 1));
         t = &tops[ntops++];
     }
-    *t = (top){w, 0, x, y, width, height, mapped, override, 0, 0, 0};
+    *t = (top){w, 0, x, y, width, height, mapped, override, 0, 0, 0, 0};
+    /* Title changes (HSHELL_REDRAW). */
+    XSelectInput(wd, w, PropertyChangeMask);
     return t;
 }
 
@@ -709,6 +715,15 @@ static void structure_event(XEvent *e)
                 t->hwnd = hwnd_of(t->w);
                 shell_notify(HSHELL_WINDOWCREATED, t->hwnd);
             }
+        }
+        break;
+    case PropertyNotify:
+        /* Windows redraws a window's taskbar button when its title changes; one notice when a
+           client sets both WM_NAME and _NET_WM_NAME. */
+        if ((e->xproperty.atom == XA_WM_NAME || e->xproperty.atom == net_wm_name) && (t = find_top(e->xproperty.window)) &&
+            t->mapped && !t->override && shell_watched() && tick() - t->renamed > 50) {
+            t->renamed = tick();
+            shell_notify(HSHELL_REDRAW, hwnd_of(t->w));
         }
         break;
     case UnmapNotify:
@@ -853,6 +868,7 @@ static void open_watcher(void)
         stand_log("events: no XFIXES on the display, the clipboard viewer gets no notices");
     }
     XSelectInput(wd, wroot, SubstructureNotifyMask);
+    net_wm_name = XInternAtom(wd, "_NET_WM_NAME", False);
     alt_mask = mask_of(XK_Alt_L) ? mask_of(XK_Alt_L) : Mod1Mask;
     win_mask = mask_of(XK_Super_L) ? mask_of(XK_Super_L) : Mod4Mask;
     num_mask = mask_of(XK_Num_Lock) ? mask_of(XK_Num_Lock) : Mod2Mask;
