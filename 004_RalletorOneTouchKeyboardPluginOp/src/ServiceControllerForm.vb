@@ -1,4 +1,4 @@
-Imports System.Runtime.Serialization
+﻿Imports System.Runtime.Serialization
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.ServiceProcess
 Imports System.Runtime.InteropServices
@@ -72,6 +72,15 @@ Public Class ServiceControllerForm
     ' InitializeComponent() 呼び出しの後で初期化を追加します。
     AddHandler Me.Load, AddressOf ServiceControllerForm_Load
 
+  End Sub
+
+  ''' <summary>
+  ''' The command starts this program with "&lt;handle of its window&gt; &lt;its message id&gt;".
+  ''' </summary>
+  Private Sub ServiceControllerForm_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Dim args As String() = Environment.GetCommandLineArgs()
+    commandHandle = New IntPtr(Long.Parse(args(1)))
+    operationServiceFormMessage = UInteger.Parse(args(2))
   End Sub
 
 #End Region

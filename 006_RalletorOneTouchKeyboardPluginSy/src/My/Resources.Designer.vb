@@ -1,8 +1,8 @@
-Option Strict On
+﻿Option Strict On
 Option Explicit On
 
 
-Namespace My
+Namespace My.Resources
     
     <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -39,6 +39,30 @@ Namespace My
             Get
                 Dim obj As Object = ResourceManager.GetObject("KillProcess", resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
+            End Get
+        End Property
+        Friend ReadOnly Property Delete() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Delete", resourceCulture)
+                Return CType(obj, System.Drawing.Bitmap)
+            End Get
+        End Property
+        Friend ReadOnly Property Edit() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Edit", resourceCulture)
+                Return CType(obj, System.Drawing.Bitmap)
+            End Get
+        End Property
+        Friend ReadOnly Property OperationService() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("OperationService", resourceCulture)
+                Return CType(obj, System.Drawing.Bitmap)
+            End Get
+        End Property
+        Friend ReadOnly Property OperationServiceFile() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("OperationServiceFile", resourceCulture)
+                Return CType(obj, Byte())
             End Get
         End Property
     End Module
