@@ -87,7 +87,7 @@ Public Class ClipboardDeleteHistory
 
         ' The type is compared by reference with the text item type. Every other type goes to
         ' the file branch, where Value must be a StringCollection.
-        If clipboardItem.ItemType Is ClipboardHelper.TextItemType Then
+        If clipboardItem.ItemType = ClipboardHelper.TextItemType Then
             '文字列の場合
 
             Try

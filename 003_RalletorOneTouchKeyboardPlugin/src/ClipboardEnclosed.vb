@@ -81,7 +81,7 @@ Public Class ClipboardEnclosed
         ElseIf e.Timeout Then
             OnExecuted(New ExecutedEventArgs(New Exception(ClipboardHelper.CopyTimeoutMessage)))
             RestoreClipboard()
-        ElseIf e.Item.ItemType IsNot ClipboardHelper.TextItemType Then
+        ElseIf e.Item.ItemType <> ClipboardHelper.TextItemType Then
             OnExecuted(New ExecutedEventArgs(True))
             RestoreClipboard()
         Else

@@ -96,7 +96,7 @@ Public Class ClipboardHankaku
 
         ' Non-text content is not converted: it is reported with ExecutedEventArgs(True) and
         ' the earlier item is put back.
-        If e.Item.ItemType IsNot ClipboardHelper.TextItemType Then
+        If e.Item.ItemType <> ClipboardHelper.TextItemType Then
             OnExecuted(New ExecutedEventArgs(True))
             RestoreClipboard()
             Return

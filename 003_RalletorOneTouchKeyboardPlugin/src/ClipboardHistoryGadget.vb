@@ -565,7 +565,7 @@ Partial Public Class ClipboardHistoryGadget
         Me.toolTipHistory = overHistory
     End Sub
     Private Sub btnGadget_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles btnGadget.MouseUp
-        If e.Button = Windows.Forms.MouseButtons.Left Then
+        If e.Button = System.Windows.Forms.MouseButtons.Left Then
             Dim overHistory As Integer = GetOverHistory()
             If overHistory = -1 Then
                 Return
@@ -616,6 +616,14 @@ Partial Public Class ClipboardHistoryGadget
 
     Private Sub 設定ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 設定ToolStripMenuItem.Click
         ShowSettingGadget(Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Reads the settings and follows the resident's history; Close detaches it again.
+    ''' </summary>
+    Private Sub ClipboardHistoryGadget_Load(sender As Object, e As System.EventArgs)
+        LoadSetting()
+        AddHandler ClipboardResident.Instance.ClipboardChanged, AddressOf Clipboard_ClipboardChanged
     End Sub
 
     Private Sub Clipboard_ClipboardChanged(sender As Object, e As ClipboardEventArgs)

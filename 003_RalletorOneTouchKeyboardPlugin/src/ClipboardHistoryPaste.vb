@@ -84,7 +84,7 @@ Public Class ClipboardHistoryPaste
 
         ' Text items paste OriginalValue; any other item type is treated as a file list and its
         ' Value is read as a StringCollection.
-        If Me.clipboardItem.ItemType Is ClipboardHelper.TextItemType Then
+        If Me.clipboardItem.ItemType = ClipboardHelper.TextItemType Then
             Try
                 Dim clipTextItem As ClipboardTextItem = Me.clipboardItem
                 ' ContainsItem follows CategoryPaste for the paste itself. If starting the paste

@@ -96,7 +96,7 @@ Public Class ClipboardLower
 
         ' Only text is lowercased; any other item type is reported with
         ' ExecutedEventArgs(True) and restored.
-        If e.Item.ItemType IsNot ClipboardHelper.TextItemType Then
+        If e.Item.ItemType <> ClipboardHelper.TextItemType Then
             OnExecuted(New ExecutedEventArgs(True))
             RestoreClipboard()
             Return

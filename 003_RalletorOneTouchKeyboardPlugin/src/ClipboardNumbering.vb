@@ -99,7 +99,7 @@ Public Class ClipboardNumbering
             Return
         End If
 
-        If e.Item.ItemType IsNot ClipboardHelper.TextItemType Then
+        If e.Item.ItemType <> ClipboardHelper.TextItemType Then
             OnExecuted(New ExecutedEventArgs(True))
             RestoreClipboard()
             Return

@@ -73,7 +73,7 @@ Public Class ClipboardPasteSecondHistory
             itemList.RemoveAt(0)
         End If
 
-        If Me.clipboardItem.ItemType Is ClipboardHelper.TextItemType Then
+        If Me.clipboardItem.ItemType = ClipboardHelper.TextItemType Then
             Try
                 Dim clipTextItem As ClipboardTextItem = Me.clipboardItem
                 ' Forced False regardless of CategoryPaste, so this paste is not recorded in the

@@ -130,7 +130,7 @@ Public Class ClipboardResident
             ' back only by SaveHistoryItem during Shutdown.
             Me.setting(ClipboardResidentSettingKey.HistoryItems) = CommandHelper.ToBase64(New List(Of IClipboardItem))
         Else
-            Me.setting.Remove(ClipboardResidentSettingKey.Save)
+            Me.setting.Remove(ClipboardResidentSettingKey.HistoryItems)
         End If
 
         If Me.saveSlot Then

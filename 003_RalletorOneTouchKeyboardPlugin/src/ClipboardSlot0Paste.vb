@@ -88,7 +88,7 @@ Public Class ClipboardSlot0Paste
     Public Overrides Sub Execute(ByVal param As Collections.Generic.Dictionary(Of String, String))
         Dim item As IClipboardItem = ClipboardResident.Instance.SlotItems(SlotNo)
         ' An empty slot reports success at once and leaves the clipboard untouched.
-        If item.ItemType Is ClipboardHelper.NoneItemType Then
+        If item.ItemType = ClipboardHelper.NoneItemType Then
             OnExecuted(ExecutedEventArgs.Empty)
             Exit Sub
         End If

@@ -317,6 +317,89 @@ Public Class ClipboardSlotGadget
         Return lastColumnCount
     End Function
 
+    ''' <summary>
+    ''' Height of a slot as the history gadget sizes its entries: 24 pixels for one line,
+    ''' 16 + 11 per line for more, plus 2. An empty slot counts as one line.
+    ''' </summary>
+    Private Function GetSlotHeight(ByVal slotNo As Integer) As Integer
+        Dim item As IClipboardItem = ClipboardResident.Instance.SlotItems(slotNo)
+        Dim lineCount As Integer = 1
+        If item.ItemType = ClipboardHelper.TextItemType Then
+            lineCount = Math.Min(DirectCast(item, ClipboardTextItem).OriginalValue.Text.Split(New String() {vbCrLf}, StringSplitOptions.None).Length, showLines)
+        ElseIf item.ItemType = ClipboardHelper.FileItemType Then
+            lineCount = Math.Min(DirectCast(item, ClipboardFileItem).OriginalValue.Count, showLines)
+        End If
+
+        Dim height As Integer = 24
+        If lineCount >= 2 Then
+            height = 16 + 11 * lineCount
+        End If
+        Return height + 2
+    End Function
+
+    ''' <summary>
+    ''' For a given width: visible slots fill GetColumnCount columns of equal width top to bottom,
+    ''' then left to right, starting 1 pixel in. Hidden slots get Rectangle.Empty.
+    ''' </summary>
+    Private Sub SetHSlotBounds(ByVal gadgetWidth As Integer)
+        gadgetWidth -= 2
+        Dim count As Integer = 0
+        For i As Integer = 0 To 9
+            If showSlot(i) Then
+                count += 1
+            End If
+        Next
+
+        Dim columnCount As Integer = GetColumnCount(gadgetWidth, count)
+        Dim columnWidth As Integer = gadgetWidth \ columnCount
+        Dim rowCount As Integer = Convert.ToInt32(Math.Ceiling(count / columnCount))
+        Dim x As Integer = 1
+        Dim y As Integer = 1
+        Dim rowIndex As Integer = 0
+        For i As Integer = 0 To 9
+            If showSlot(i) = False Then
+                slotBounds(i) = Rectangle.Empty
+                Continue For
+            End If
+
+            If rowIndex >= rowCount Then
+                x += columnWidth
+                y = 1
+                rowIndex = 0
+            End If
+            rowIndex += 1
+
+            Dim height As Integer = GetSlotHeight(i)
+            slotBounds(i) = New Rectangle(x, y, columnWidth, height)
+            y += height
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' For a given height: visible slots fill 142-pixel columns top to bottom and start a new column
+    ''' when the next slot would pass the bottom. Hidden slots get Rectangle.Empty.
+    ''' </summary>
+    Private Sub SetVSlotBounds(ByVal gadgetHeight As Integer)
+        gadgetHeight -= 1
+        Dim x As Integer = 1
+        Dim y As Integer = 1
+        For i As Integer = 0 To 9
+            If showSlot(i) = False Then
+                slotBounds(i) = Rectangle.Empty
+                Continue For
+            End If
+
+            Dim height As Integer = GetSlotHeight(i)
+            If y > 1 AndAlso gadgetHeight < y + height Then
+                x += 142
+                y = 1
+            End If
+
+            slotBounds(i) = New Rectangle(x, y, 142, height)
+            y += height
+        Next
+    End Sub
+
     Private Function LastShowSlotNo() As Integer
         For i As Integer = 9 To 0 Step -1
             If showSlot(i) = True Then
@@ -518,7 +601,7 @@ Public Class ClipboardSlotGadget
     End Sub
 
     Private Sub btnGadget_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnGadget.MouseUp
-        If e.Button = Windows.Forms.MouseButtons.Left Then
+        If e.Button = System.Windows.Forms.MouseButtons.Left Then
             Dim slot As SlotData = GetOverSlot()
             ' Clicks outside any slot do nothing. GetOverSlot otherwise yields only 0..9, so
             ' CreateSlotCommand gets a valid number here.
@@ -634,6 +717,14 @@ Public Class ClipboardSlotGadget
 
     Private Sub 設定ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 設定ToolStripMenuItem.Click
         ShowSettingGadget(Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Reads the settings and follows the resident's slots; Close detaches it again.
+    ''' </summary>
+    Private Sub ClipboardSlotGadget_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        LoadSetting()
+        AddHandler ClipboardResident.Instance.ClipboardSlotChanged, AddressOf Clipboard_ClipboardSlotChanged
     End Sub
 
     Private Sub Clipboard_ClipboardSlotChanged(ByVal sender As Object, ByVal e As ClipboardEventArgs)

@@ -143,7 +143,7 @@ Public Class ClipboardSortDescending
         End If
 
         ' テキストでない場合は無処理
-        If e.Item.ItemType IsNot ClipboardHelper.TextItemType Then
+        If e.Item.ItemType <> ClipboardHelper.TextItemType Then
             OnExecuted(New ExecutedEventArgs(True))
             RestoreClipboard()
             Return

@@ -145,7 +145,7 @@ Public Class ClipboardTitleCase
         End If
 
         ' テキストでない場合は無処理
-        If e.Item.ItemType IsNot ClipboardHelper.TextItemType Then
+        If e.Item.ItemType <> ClipboardHelper.TextItemType Then
             OnExecuted(New ExecutedEventArgs(True))
             RestoreClipboard()
             Return

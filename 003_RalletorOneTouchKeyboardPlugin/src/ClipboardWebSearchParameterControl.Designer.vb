@@ -99,7 +99,7 @@ Partial Class ClipboardWebSearchParameterControl
         'cmbEncode
         '
         Me.cmbEncode.FormattingEnabled = True
-        Me.cmbEncode.Items.AddRange(New Object() {"UTF-8", "Shift_JIS", "EUC_JP"})
+        Me.cmbEncode.Items.AddRange(New Object() {"UTF-8", "Shift_JIS", "EUC-JP"})
         Me.cmbEncode.Location = New System.Drawing.Point(103, 177)
         Me.cmbEncode.Name = "cmbEncode"
         Me.cmbEncode.Size = New System.Drawing.Size(150, 20)
