@@ -1,4 +1,4 @@
-Imports System.Drawing.Imaging
+﻿Imports System.Drawing.Imaging
 Imports System.IO
 Imports System.Configuration
 
@@ -7,6 +7,13 @@ Friend NotInheritable Class CaptureHelper
     End Sub
 
     Public Shared ReadOnly IconPackName As String = "CaptureIconPack.dll"
+
+    ''' <summary>What a capture was taken of.</summary>
+    Public Enum CaptureType
+        Screen
+        Window
+        WebPage
+    End Enum
 
     ''' <summary>
     ''' Reading Handle creates the window handle now, binding this control to the thread that
@@ -228,6 +235,7 @@ Partial Public Class CaptureResident
     Public Event CaptureHistoryChanged As EventHandler(Of EventArgs)
 
     Protected Sub OnCaptureHistoryChanged(ByVal e As EventArgs)
+        RaiseEvent CaptureHistoryChanged(Me, e)
     End Sub
 
     Public Overrides Sub Run(ByVal setting As Dictionary(Of String, String))
