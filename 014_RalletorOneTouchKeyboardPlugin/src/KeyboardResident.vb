@@ -1,4 +1,4 @@
-Imports Ralletor.Runtime.InteropServices.NativeMethodManaged
+﻿Imports Ralletor.Runtime.InteropServices.NativeMethodManaged
 Imports Ralletor.Runtime.InteropServices
 
 ''' <summary>
@@ -108,6 +108,7 @@ Public Class KeyboardResident
     End Sub
 
     Public Overrides Sub Shutdown(setting As Dictionary(Of String, String))
+        UnHookIme()
     End Sub
 
     ''' <summary>
