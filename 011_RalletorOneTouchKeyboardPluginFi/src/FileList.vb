@@ -1,4 +1,4 @@
-''' <summary>ファイル リスト作成</summary>
+﻿''' <summary>ファイル リスト作成</summary>
 Public Class FileList
     Inherits CommandBase
 
@@ -59,9 +59,10 @@ Public Class FileList
     ''' <param name="param">パラメータ</param>
     Public Overrides Sub Execute(ByVal param As System.Collections.Generic.Dictionary(Of String, String))
         ' A listing needs either a root folder or dropped files. With neither, OnExecuted is
-        ' raised with empty arguments.
+        ' raised with empty arguments and nothing is written.
         If Not param.ContainsKey(FileListParameterKey.RootFolder) AndAlso Not param.ContainsKey(ParameterKeys.FileDrop) Then
             OnExecuted(ExecutedEventArgs.Empty)
+            Return
         End If
 
         ' Each run gets its own form, and the outcome is reported from its Writed handler.

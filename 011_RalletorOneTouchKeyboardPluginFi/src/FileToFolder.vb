@@ -1,4 +1,4 @@
-Imports System.IO
+﻿Imports System.IO
 Imports System.Drawing
 Imports System.Text
 Imports System.ComponentModel
@@ -61,15 +61,15 @@ Public Class FileToFolder
 		' 入力チェック
 		If Not ValidateExecute(param) Then Return
 
-		Using pf As New ProgressForm
-			pf.Text = Me.Name
-			pf.DoWork = AddressOf Me.DoWork
-			pf.ProgressChanged = AddressOf Me.ProgressChanged
-			pf.RunWorkerCompleted = AddressOf Me.RunWorkerCompleted
+		' The form closes itself when the work completes (CloseWorker), so it is not disposed here.
+		Dim pf As New ProgressForm
+		pf.Text = Me.Name
+		pf.DoWork = AddressOf Me.DoWork
+		pf.ProgressChanged = AddressOf Me.ProgressChanged
+		pf.RunWorkerCompleted = AddressOf Me.RunWorkerCompleted
 
-			' 実行時のパラメータを渡してイベントハンドラをセット後、バックグラウンド処理開始
-			pf.RunWorkerAsync(param)
-		End Using
+		' 実行時のパラメータを渡してイベントハンドラをセット後、バックグラウンド処理開始
+		pf.RunWorkerAsync(param)
 	End Sub
 
 	''' <summary>
@@ -239,7 +239,7 @@ Public Class FileToFolder
 			End Try
 		Next
 
-		e.Result = New FileToFolderResult(isError, notOverride, isLongName, noMove)
+		e.Result = New FileToFolderResult(noMove, notOverride, isLongName, isError)
 	End Sub
 
 	''' <summary>

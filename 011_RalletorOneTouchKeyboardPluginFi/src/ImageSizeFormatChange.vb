@@ -79,7 +79,7 @@ Public Class ImageSizeFormatChange
     Dim encoderParameters As New EncoderParameters(1)
     ' The quality value must be passed as a Long for the JPEG encoder to accept it. 100 is the
     ' highest quality.
-    Dim encoderParameter As New EncoderParameter(Encoder.Quality, CType(100, Long))
+    Dim encoderParameter As New EncoderParameter(System.Drawing.Imaging.Encoder.Quality, CType(100, Long))
     encoderParameters.Param(0) = encoderParameter
 
     ' 保存

@@ -208,7 +208,7 @@ Public Class OutputItemForm
             Return
         End If
 
-        If e.Button <> Windows.Forms.MouseButtons.Left Then
+        If e.Button <> System.Windows.Forms.MouseButtons.Left Then
             Return
         End If
 
@@ -222,7 +222,7 @@ Public Class OutputItemForm
             Return
         End If
 
-        If e.Button <> Windows.Forms.MouseButtons.Left Then
+        If e.Button <> System.Windows.Forms.MouseButtons.Left Then
             Return
         End If
 

@@ -36,10 +36,9 @@ Public NotInheritable Class Shell
 		Try
 			' Any failure, including an unregistered ProgID, is swallowed and yields an empty or
 			' partial list.
-			shellType = Type.[GetTypeFromProgID]("Shell.Application")
 
 			' Shell.Applicationを作成する
-			shellApp = Activator.CreateInstance(shellType)
+			shellApp = CreateObject("Shell.Application")
 
 			Try
 
@@ -91,10 +90,9 @@ Public NotInheritable Class Shell
 
 		Try
 
-			shellType = Type.[GetTypeFromProgID]("Shell.Application")
 
 			' Shell.Applicationを作成する
-			shellApp = Activator.CreateInstance(shellType)
+			shellApp = CreateObject("Shell.Application")
 
 			Try
 
