@@ -8,7 +8,7 @@ Imports System.Runtime.InteropServices
 Public Class WindowMarking
 	Inherits CommandBase
 
-	Private windowList As List(Of KeyValuePair(Of Windows.Forms.Screen, IntPtr))
+	Private windowList As List(Of KeyValuePair(Of System.Windows.Forms.Screen, IntPtr))
 	Private Shared ReadOnly commandImage As Drawing.Bitmap = My.Resources.WindowMarking
 
 	Public Overrides ReadOnly Property Name() As String
@@ -73,7 +73,7 @@ Public Class WindowMarking
 		' The monitor of the foreground window is the "current monitor". It is taken before
 		' any window list is built.
 		Dim thisHwnd As IntPtr = NativeMethod.GetForegroundWindow()
-		Dim thisScreen As Windows.Forms.Screen = Windows.Forms.Screen.FromHandle(thisHwnd)
+		Dim thisScreen As System.Windows.Forms.Screen = System.Windows.Forms.Screen.FromHandle(thisHwnd)
 
 		Dim screenOption As String = String.Empty
 		' A missing Screen key means all monitors, because the parameter control removes the
@@ -84,7 +84,7 @@ Public Class WindowMarking
 			screenOption = "全てのモニター"
 		End If
 
-		Me.windowList = New List(Of KeyValuePair(Of Windows.Forms.Screen, IntPtr))()
+		Me.windowList = New List(Of KeyValuePair(Of System.Windows.Forms.Screen, IntPtr))()
 		' EnumWindows walks top-level windows from the top of the Z order down, so windowList
 		' ends up front to back. It is reset just before because the callback only appends.
 		NativeMethod.EnumWindows(AddressOf Me.EnumWindowsCallback, 0)
@@ -93,7 +93,7 @@ Public Class WindowMarking
 		' Old marks are cleared even when nothing new matches, so stale slots never survive a
 		' run.
 		resident.MarkWindowList.Clear()
-		For Each item As KeyValuePair(Of Windows.Forms.Screen, IntPtr) In Me.windowList
+		For Each item As KeyValuePair(Of System.Windows.Forms.Screen, IntPtr) In Me.windowList
 			If screenOption = "全てのモニター" Then
 				resident.MarkWindowList.Add(item.Value)
 			Else
@@ -142,7 +142,7 @@ Public Class WindowMarking
 		End If
 
 		If NativeMethodManaged.IsTopMost(handle) = False Then
-			Me.windowList.Add(New KeyValuePair(Of Windows.Forms.Screen, IntPtr)(Windows.Forms.Screen.FromHandle(handle), handle))
+			Me.windowList.Add(New KeyValuePair(Of System.Windows.Forms.Screen, IntPtr)(System.Windows.Forms.Screen.FromHandle(handle), handle))
 		End If
 		
 		Return 1

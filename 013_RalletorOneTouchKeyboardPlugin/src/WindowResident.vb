@@ -50,9 +50,9 @@ Partial Public Class WindowResident
     ''' Builds a new menu item on each call, with the click handler attached to that item only.
     ''' </summary>
     Public Overrides Function MenuItem() As System.Windows.Forms.ToolStripItem
-        Dim mainMenuItem As New Windows.Forms.ToolStripMenuItem(Me.Name)
+        Dim mainMenuItem As New System.Windows.Forms.ToolStripMenuItem(Me.Name)
 
-        Dim settingMenuItem As New Windows.Forms.ToolStripMenuItem( _
+        Dim settingMenuItem As New System.Windows.Forms.ToolStripMenuItem( _
             "設定(&S)", My.Resources.Setting)
         mainMenuItem.DropDownItems.Add(settingMenuItem)
         AddHandler settingMenuItem.Click, AddressOf Me.ShowSettingForm
@@ -1089,7 +1089,7 @@ Partial Public Class WindowResident
 
     Public Property MarkWindowList() As List(Of IntPtr)
 
-    Private WithEvents windowListTimer As Windows.Forms.Timer
+    Private WithEvents windowListTimer As System.Windows.Forms.Timer
 #End Region
 
 #Region " ウィンドウリストを更新する "
@@ -1433,7 +1433,7 @@ Partial Public Class WindowResident
     ''' seen. Each of these messages restarts the 180 ms timer, so a burst of focus, close or
     ''' end-of-move messages leads to one UpdateWindowList, 180 ms after the last of them.
     ''' </summary>
-    Private Sub CallMsgForGadget(ByVal m As Windows.Forms.Message)
+    Private Sub CallMsgForGadget(ByVal m As System.Windows.Forms.Message)
         Select Case m.Msg
             Case NativeMethod.Msg.WM_SETFOCUS
                 Me.windowListTimer.Stop()
@@ -1463,7 +1463,7 @@ Partial Public Class WindowResident
     End Sub
 
     Private Sub CallWndProc( _
-            ByVal m As Windows.Forms.Message)
+            ByVal m As System.Windows.Forms.Message)
 
         If m.Msg = NativeMethod.Msg.WM_ENTERSIZEMOVE Then
             If Not Me.moveEnabled AndAlso Not Me.moveShiftEnabled Then
@@ -1580,7 +1580,7 @@ Partial Public Class WindowResident
             End If
             'ウィンドウを最大化している場合でも WM_ENTERSIZEMOVE が呼ばれる
             'ので、解消する必要あり。
-            Dim leftButtonDown As Boolean = (Windows.Forms.Control.MouseButtons And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left
+            Dim leftButtonDown As Boolean = (System.Windows.Forms.Control.MouseButtons And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left
             ' The snap or border command runs only once the left button is up. Moving and Sizing
             ' are cleared below in every case, so a move/size loop that ends with the button still
             ' held applies no command.
@@ -1616,7 +1616,7 @@ Partial Public Class WindowResident
 
 #Region " マウスフックで最大化してるウィンドウのドラッグをチェックする "
 
-    Private Sub GetMsgProc(ByVal m As Windows.Forms.Message)
+    Private Sub GetMsgProc(ByVal m As System.Windows.Forms.Message)
         '１つのタイトルバー等でドラッグ開始したとき。/ドラッグ中。
         If m.Msg = NativeMethod.Msg.WM_NCLBUTTONDOWN Then
             '１つのタイトルバー等でドラッグ中。
@@ -1698,7 +1698,7 @@ Partial Public Class WindowResident
             If handle = IntPtr.Zero Then
                 Return
             End If
-            Dim leftButtonDown As Boolean = (Windows.Forms.Control.MouseButtons And Windows.Forms.MouseButtons.Left) = Windows.Forms.MouseButtons.Left
+            Dim leftButtonDown As Boolean = (System.Windows.Forms.Control.MouseButtons And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left
             If Not leftButtonDown Then
                 Return
             End If

@@ -25,7 +25,7 @@ Friend NotInheritable Class WindowResidentCommands
         Dim pos As Rectangle, screen As Screen
         ' The target is the monitor under the mouse pointer, not the monitor holding the
         ' window.
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetLeftPosition(screen, wi.Handle)
         Return pos
     End Function
@@ -34,7 +34,7 @@ Friend NotInheritable Class WindowResidentCommands
         ' Bounds are read before the move, so current holds the rectangle from before the
         ' command.
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetLeftPosition(screen, wi.Handle)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
         ' Bounds is overwritten only when IsModifiedBounds(current) is false, so a chain of
@@ -49,14 +49,14 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "RightPosition"
     Public Shared Function RightPositionBounds(ByVal wi As WindowInfo) As Rectangle
         Dim pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetRightPosition(screen, wi.Handle)
         Return pos
     End Function
     Public Shared Sub RightPositionWindow(ByVal wi As WindowInfo)
         Dim pos, current As Rectangle, screen As Screen
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetRightPosition(screen, wi.Handle)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
         If Not wi.IsModifiedBounds(current) Then
@@ -68,14 +68,14 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "TopPosition"
     Public Shared Function TopPositionBounds(ByVal wi As WindowInfo) As Rectangle
         Dim pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetTopPosition(screen, wi.Handle)
         Return pos
     End Function
     Public Shared Sub TopPositionWindow(ByVal wi As WindowInfo)
         Dim pos, current As Rectangle, screen As Screen
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetTopPosition(screen, wi.Handle)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
         If Not wi.IsModifiedBounds(current) Then
@@ -87,14 +87,14 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "BottomPosition"
     Public Shared Function BottomPositionBounds(ByVal wi As WindowInfo) As Rectangle
         Dim pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetBottomPosition(screen, wi.Handle)
         Return pos
     End Function
     Public Shared Sub BottomPositionWindow(ByVal wi As WindowInfo)
         Dim pos, current As Rectangle, screen As Screen
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetBottomPosition(screen, wi.Handle)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
         If Not wi.IsModifiedBounds(current) Then
@@ -106,14 +106,14 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "TopLeftPosition"
     Public Shared Function TopLeftPositionBounds(ByVal wi As WindowInfo) As Rectangle
         Dim pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetTopLeftPosition(screen, wi.Handle)
         Return pos
     End Function
     Public Shared Sub TopLeftPositionWindow(ByVal wi As WindowInfo)
         Dim pos, current As Rectangle, screen As Screen
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetTopLeftPosition(screen, wi.Handle)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
         If Not wi.IsModifiedBounds(current) Then
@@ -125,14 +125,14 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "TopRightPosition"
     Public Shared Function TopRightPositionBounds(ByVal wi As WindowInfo) As Rectangle
         Dim pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetTopRightPosition(screen, wi.Handle)
         Return pos
     End Function
     Public Shared Sub TopRightPositionWindow(ByVal wi As WindowInfo)
         Dim pos, current As Rectangle, screen As Screen
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetTopRightPosition(screen, wi.Handle)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
         If Not wi.IsModifiedBounds(current) Then
@@ -144,14 +144,14 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "BottomLeftPosition"
     Public Shared Function BottomLeftPositionBounds(ByVal wi As WindowInfo) As Rectangle
         Dim pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetBottomLeftPosition(screen, wi.Handle)
         Return pos
     End Function
     Public Shared Sub BottomLeftPositionWindow(ByVal wi As WindowInfo)
         Dim pos, current As Rectangle, screen As Screen
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetBottomLeftPosition(screen, wi.Handle)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
         If Not wi.IsModifiedBounds(current) Then
@@ -163,14 +163,14 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "BottomRightPosition"
     Public Shared Function BottomRightPositionBounds(ByVal wi As WindowInfo) As Rectangle
         Dim pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetBottomRightPosition(screen, wi.Handle)
         Return pos
     End Function
     Public Shared Sub BottomRightPositionWindow(ByVal wi As WindowInfo)
         Dim pos, current As Rectangle, screen As Screen
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         pos = WindowHelper.GetBottomRightPosition(screen, wi.Handle)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
         If Not wi.IsModifiedBounds(current) Then
@@ -182,7 +182,7 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "NextScreen"
     Public Shared Function NextScreenBounds(ByVal wi As WindowInfo) As Rectangle
         Dim next_screen As Screen, pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         next_screen = WindowHelper.NextScreen(screen)
         ' With no target monitor, or a target that is the very Screen under the mouse, there
         ' is nothing to move, and the preview is Empty.
@@ -199,7 +199,7 @@ Friend NotInheritable Class WindowResidentCommands
     End Function
     Public Shared Sub NextScreenWindow(ByVal wi As WindowInfo)
         Dim next_screen As Screen, pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         next_screen = WindowHelper.NextScreen(screen)
         If next_screen Is Nothing Then
             Exit Sub
@@ -236,7 +236,7 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "PrevScreen"
     Public Shared Function PrevScreenBounds(ByVal wi As WindowInfo) As Rectangle
         Dim prev_screen As Screen, pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         prev_screen = WindowHelper.PrevScreen(screen)
         If prev_screen Is Nothing Then
             Return Rectangle.Empty
@@ -251,7 +251,7 @@ Friend NotInheritable Class WindowResidentCommands
     End Function
     Public Shared Sub PrevScreenWindow(ByVal wi As WindowInfo)
         Dim prev_screen As Screen, pos As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         prev_screen = WindowHelper.PrevScreen(screen)
         If prev_screen Is Nothing Then
             Exit Sub
@@ -312,7 +312,7 @@ Friend NotInheritable Class WindowResidentCommands
     End Function
     Private Shared Function MoveScreenBoundsCore(ByVal wi As WindowInfo, ByVal index As Integer) As Rectangle
         Dim new_screen As Screen, pos, current As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         new_screen = WindowHelper.ScreenFromIndex(index)
         If new_screen Is Nothing Then
             Return Rectangle.Empty
@@ -348,7 +348,7 @@ Friend NotInheritable Class WindowResidentCommands
     ''' </summary>
     Private Shared Sub MoveScreenWindowCore(ByVal wi As WindowInfo, ByVal index As Integer)
         Dim new_screen As Screen, pos, current As Rectangle, screen As Screen
-        screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         new_screen = WindowHelper.ScreenFromIndex(index)
         If new_screen Is Nothing Then
             Exit Sub
@@ -480,7 +480,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         ' Keeps X and width and takes the working area's Y and height. A work area of
         ' (0,0,1920,1040) and a window at (100,200,800,600) give (100,0,800,1040).
         Dim pos As New Rectangle(current.X, screen.WorkingArea.Y, current.Width, screen.WorkingArea.Height)
@@ -492,7 +492,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim pos As New Rectangle(current.X, screen.WorkingArea.Y, current.Width, screen.WorkingArea.Height)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
         If Not wi.IsModifiedBounds(current) Then
@@ -508,7 +508,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim work_area As Rectangle = screen.WorkingArea
         ' Keeps Y and height and takes the working area's X and width: (100,200,800,600)
         ' becomes (0,200,1920,600) on a 1920-wide work area.
@@ -521,7 +521,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim work_area As Rectangle = screen.WorkingArea
         Dim pos As New Rectangle(work_area.X, current.Y, screen.WorkingArea.Width, current.Height)
         NativeMethodManaged.ShowWindowRestoreBounds(wi.Handle, pos)
@@ -538,7 +538,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim pos As Rectangle = screen.WorkingArea
         Return pos
     End Function
@@ -548,7 +548,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         ' Fills the working area as a normal window instead of maximizing it, so the window
         ' stays in the normal state.
         Dim pos As Rectangle = screen.WorkingArea
@@ -617,7 +617,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         ' Moves the left edge to the working area's left while the right edge stays. With a
         ' work area starting at 0, a window at X 300 with width 500 becomes X 0 with width
         ' 800. A window already past the left edge keeps its width and is only moved to the
@@ -635,7 +635,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (current.Right - screen.WorkingArea.Left)
         If current.Left < screen.WorkingArea.Left Then
             width = current.Width
@@ -655,7 +655,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         ' Moves the right edge to the working area's right. With a work area right of 1920, a
         ' window at X 1000 with width 600 gets width 920. A window already crossing that edge
         ' keeps its width, and X moves so its right edge lines up: X 1500 with width 600
@@ -674,7 +674,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (screen.WorkingArea.Right - current.Left)
         If current.Right > screen.WorkingArea.Right Then
             width = current.Width
@@ -697,7 +697,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         ' Moves the top edge to the working area's top while the bottom stays. A window
         ' already above the top edge keeps its height.
         Dim height As Integer = (current.Bottom - screen.WorkingArea.Top)
@@ -713,7 +713,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim height As Integer = (current.Bottom - screen.WorkingArea.Top)
         If current.Top < screen.WorkingArea.Top Then
             height = current.Height
@@ -733,7 +733,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         ' Moves the bottom edge to the working area's bottom. A window already below it keeps
         ' its height, and Y moves so the bottom edges line up.
         Dim height As Integer = (screen.WorkingArea.Bottom - current.Top)
@@ -750,7 +750,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim height As Integer = (screen.WorkingArea.Bottom - current.Top)
         If current.Bottom > screen.WorkingArea.Bottom Then
             height = current.Height
@@ -776,7 +776,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (current.Right - screen.WorkingArea.Left)
         If current.Left < screen.WorkingArea.Left Then
             width = current.Width
@@ -794,7 +794,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (current.Right - screen.WorkingArea.Left)
         If current.Left < screen.WorkingArea.Left Then
             width = current.Width
@@ -821,7 +821,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (screen.WorkingArea.Right - current.Left)
         If current.Right > screen.WorkingArea.Right Then
             width = current.Width
@@ -840,7 +840,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (screen.WorkingArea.Right - current.Left)
         If current.Right > screen.WorkingArea.Right Then
             width = current.Width
@@ -869,7 +869,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (current.Right - screen.WorkingArea.Left)
         If current.Left < screen.WorkingArea.Left Then
             width = current.Width
@@ -888,7 +888,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (current.Right - screen.WorkingArea.Left)
         If current.Left < screen.WorkingArea.Left Then
             width = current.Width
@@ -917,7 +917,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (screen.WorkingArea.Right - current.Left)
         If current.Right > screen.WorkingArea.Right Then
             width = current.Width
@@ -937,7 +937,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim width As Integer = (screen.WorkingArea.Right - current.Left)
         If current.Right > screen.WorkingArea.Right Then
             width = current.Width
@@ -1630,7 +1630,7 @@ Friend NotInheritable Class WindowResidentCommands
         Dim setting As Dictionary(Of String, String) = WindowResident.Instance.Setting
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         ' screen_original keeps the mouse's monitor, so GetMoveBounds maps pos from it to
         ' whichever monitor the setting picks. When the monitor does not change, both
         ' arguments are the same screen.
@@ -1640,7 +1640,7 @@ Friend NotInheritable Class WindowResidentCommands
             Select Case setting.Item(WindowResidentSettingKey.CWindowState(index))
                 Case "最大化"
                     If NativeMethodManaged.CanMaximize(wi.Handle) Then
-                        Return Windows.Forms.Screen.FromHandle(wi.Handle).WorkingArea
+                        Return System.Windows.Forms.Screen.FromHandle(wi.Handle).WorkingArea
                     End If
                 Case "最小化"
                     If NativeMethodManaged.CanMinimize(wi.Handle) Then
@@ -1767,7 +1767,7 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim screen = WindowHelper.GetScreenFromPoint(Windows.Forms.Control.MousePosition)
+        Dim screen = WindowHelper.GetScreenFromPoint(System.Windows.Forms.Control.MousePosition)
         Dim screen_original As Screen = screen
         ' pos starts from the restored bounds, so screen and position rules work on the normal
         ' rectangle even for a maximized window.
