@@ -27,9 +27,13 @@ Module WindowsProgram
         If name.Equals("explorer.exe", StringComparison.OrdinalIgnoreCase) Then
             Dim folder As String = ExplorerFolder(commandLine)
             ' Windows' explorer opens a file with its handler and a folder in a window; only a folder
-            ' window is one of the shell windows that Shell.Application.Windows lists.
+            ' window is one of the shell windows that Shell.Application.Windows lists. Like Explorer,
+            ' which retitles its window once it has opened the folder, the window gets its full title
+            ' after it is recorded, so a watcher told of the new title finds the folder.
             If Not File.Exists(folder) Then
+                Dim title As String = form.Text
                 Dim record As String = Nothing
+                form.Text = name
                 AddHandler form.HandleCreated,
                     Sub()
                         Dim dir As String = Path.Combine(Path.GetDirectoryName(logPath), "shell-windows")
@@ -37,6 +41,7 @@ Module WindowsProgram
                         record = Path.Combine(dir, form.Handle.ToInt64().ToString())
                         File.WriteAllLines(record, {folder, System.Diagnostics.Process.GetCurrentProcess().Id.ToString()})
                     End Sub
+                AddHandler form.Shown, Sub() form.Text = title
                 AddHandler form.FormClosed, Sub() If record IsNot Nothing Then File.Delete(record)
             End If
         End If
