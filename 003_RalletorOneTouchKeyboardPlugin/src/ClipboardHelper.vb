@@ -545,9 +545,9 @@ Partial Public NotInheritable Class ClipboardHelper
 	''' <param name="param">パラメーター</param>
 	''' <returns>対象文字列に対して各行の先頭に指定された文字列を挿入した文字列を返す</returns>
 	Public Shared Function GetEnclosedText(ByVal text As String, ByVal param As Dictionary(Of String, String)) As String
-		' Lines split on Environment.NewLine only, so a bare LF stays inside a line. A null
+		' Lines split on CRLF only (Environment.NewLine on Windows, LF under Mono), so a bare LF stays inside a line. A null
 		' text throws.
-		Dim lines As String() = text.Split(New String() {Environment.NewLine}, StringSplitOptions.None)
+		Dim lines As String() = text.Split(New String() {vbCrLf}, StringSplitOptions.None)
 		If lines.Length = 0 Then
 			Return text
 		End If
@@ -572,7 +572,7 @@ Partial Public NotInheritable Class ClipboardHelper
 			newLines(i) = String.Format("{0}{1}{2}", left, newLines(i), right)
 
 		Next
-		Return String.Join(Environment.NewLine, newLines.ToArray())
+		Return String.Join(vbCrLf, newLines.ToArray())
 	End Function
 #End Region
 
@@ -625,7 +625,7 @@ Partial Public NotInheritable Class ClipboardHelper
 	''' <param name="param">パラメーター</param>
 	''' <returns>対象文字列に対して各行の先頭に連番を挿入した文字列を返す</returns>
 	Public Shared Function GetNumberingText(ByVal text As String, ByVal param As Dictionary(Of String, String)) As String
-		Dim lines As String() = text.Split(New String() {Environment.NewLine}, StringSplitOptions.None)
+		Dim lines As String() = text.Split(New String() {vbCrLf}, StringSplitOptions.None)
 		Dim newLines As New List(Of String)
 		Dim b As Boolean = True
 		If param.ContainsKey(ClipboardNumberingParameterKey.LeftOrRight) Then
@@ -712,7 +712,7 @@ Partial Public NotInheritable Class ClipboardHelper
 				End Try
 			End If
 		Next
-		Return String.Join(Environment.NewLine, newLines.ToArray())
+		Return String.Join(vbCrLf, newLines.ToArray())
 	End Function
 #End Region
 
