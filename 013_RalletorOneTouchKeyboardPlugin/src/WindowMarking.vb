@@ -167,7 +167,7 @@ Public Class WindowMarking
 					' Row height is the measured block split evenly by row count, with a floor
 					' of 18 so the 16px icon drawn at +1 fits. For example, 3 rows measuring
 					' 60 give 20 each.
-					height = strMeasureSize.Height \ list.Count
+					height = strMeasureSize.Height \ Math.Max(list.Count, 1)
 					If height < 18 Then
 						height = 18
 						strMeasureSize = New Drawing.Size(strMeasureSize.Width, height)
