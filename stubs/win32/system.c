@@ -317,10 +317,11 @@ UINT joyGetPosEx(UINT id, JOYINFOEX *info)
 
 BOOL ExitWindowsEx(UINT flags, DWORD reason)
 {
-    static const char *kinds[] = {"log off", "shut down", "reboot", "?", "?", "?", "?", "?", "power off"};
-    UINT kind = flags & 0xF;
-    stand_log("ExitWindowsEx(0x%x, 0x%x) -> 1 (%s%s: not carried out on this machine)", flags, reason,
-              kind == 0 ? "log off" : kind <= 8 ? kinds[kind] : "?", (flags & 0x4) ? ", forced" : "");
+    /* EWX_LOGOFF 0, EWX_SHUTDOWN 1, EWX_REBOOT 2, EWX_POWEROFF 8; EWX_FORCE 4 and EWX_FORCEIFHUNG 0x10 add to them. */
+    UINT kind = flags & 0xB;
+    const char *name = kind == 0 ? "log off" : kind == 1 ? "shut down" : kind == 2 ? "reboot" : (kind & 8) ? "power off" : "?";
+    stand_log("ExitWindowsEx(0x%x, 0x%x) -> 1 (%s%s: not carried out on this machine)", flags, reason, name,
+              (flags & 0x14) ? ", forced" : "");
     return 1;
 }
 

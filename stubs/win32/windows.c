@@ -1086,7 +1086,10 @@ HWND GetWindow(HWND h, UINT cmd)
             if (toplevel && XGetTransientForHint(d, top, &owner) && owner)
                 r = hwnd_of_top(stand_toplevel(owner));
         } else if (cmd <= 3) {
-            Window parent = parent_of(self, &kids, &n);
+            /* The siblings: the children of the parent. */
+            Window parent = parent_of(self, NULL, NULL);
+            if (parent)
+                parent_of(parent, &kids, &n);
             int at = -1;
             for (unsigned int i = 0; i < n; i++)
                 if (kids[i] == self)
