@@ -220,30 +220,51 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
-    ''' The plug-in version check reads the version list over HTTP (here from 127.0.0.1) and finds a loaded plug-in older
-    ''' than the one offered.
+    ''' The about window's version check (App.VersionXmlUri) and the plug-in version check (App.PluginVersionXmlUri) read their
+    ''' XML over HTTP, here served from 127.0.0.1, and find the program and a loaded plug-in older than the versions offered.
     ''' </summary>
     <Fact()> _
-    Public Sub PluginVersionCheckReadsTheServedList()
+    Public Sub VersionChecksReadTheServedLists()
         TestApp.Start()
         Dim port As Integer = 18000 + (Process.GetCurrentProcess().Id Mod 1000)
+        Dim served As New Dictionary(Of String, String) From { _
+            {"/version.xml", "<version version=""99.0.0.0"" uri=""http://127.0.0.1/setup.exe""><modify>change</modify></version>"}, _
+            {"/PluginVersion.xml", "<pluginVersion><plugin name=""OneTouchKeyboardDialogs.Tests"" version=""99.0.0.0"" /></pluginVersion>"}}
         Using listener As New HttpListener()
             listener.Prefixes.Add(String.Format("http://127.0.0.1:{0}/", port))
             listener.Start()
-            listener.BeginGetContext(Sub(ar)
-                                         Dim context As HttpListenerContext = listener.EndGetContext(ar)
-                                         Dim body As Byte() = Text.Encoding.UTF8.GetBytes( _
-                                             "<pluginVersion><plugin name=""OneTouchKeyboardDialogs.Tests"" version=""99.0.0.0"" /></pluginVersion>")
-                                         context.Response.OutputStream.Write(body, 0, body.Length)
-                                         context.Response.Close()
-                                     End Sub, Nothing)
-            Dim checkedNow As Boolean = False
-            Dim handler As EventHandler(Of EventArgs) = Sub(s, e) checkedNow = True
-            AddHandler PluginVersionChecker.VersionChecked, handler
+            Dim serve As AsyncCallback = Nothing
+            serve = Sub(ar)
+                        Dim context As HttpListenerContext
+                        Try
+                            context = listener.EndGetContext(ar)
+                        Catch ex As Exception
+                            Return
+                        End Try
+                        listener.BeginGetContext(serve, Nothing)
+                        Dim body As Byte() = Text.Encoding.UTF8.GetBytes(served(context.Request.Url.AbsolutePath))
+                        context.Response.OutputStream.Write(body, 0, body.Length)
+                        context.Response.Close()
+                    End Sub
+            listener.BeginGetContext(serve, Nothing)
+
+            Dim appChecked As Boolean = False
+            Dim appHandler As EventHandler(Of EventArgs) = Sub(s, e) appChecked = True
+            AddHandler VersionChecker.VersionChecked, appHandler
+            VersionChecker.LoadVersionAsync(New Uri(String.Format("http://127.0.0.1:{0}/version.xml", port)))
+            Assert.True(TestApp.Pump(Function() appChecked, 10000))
+            RemoveHandler VersionChecker.VersionChecked, appHandler
+
+            Dim pluginChecked As Boolean = False
+            Dim pluginHandler As EventHandler(Of EventArgs) = Sub(s, e) pluginChecked = True
+            AddHandler PluginVersionChecker.VersionChecked, pluginHandler
             PluginVersionChecker.LoadVersionAsync(New Uri(String.Format("http://127.0.0.1:{0}/PluginVersion.xml", port)))
-            Assert.True(TestApp.Pump(Function() checkedNow, 10000))
-            RemoveHandler PluginVersionChecker.VersionChecked, handler
+            Assert.True(TestApp.Pump(Function() pluginChecked, 10000))
+            RemoveHandler PluginVersionChecker.VersionChecked, pluginHandler
         End Using
+        Assert.False(VersionChecker.IsCheckError)
+        Assert.False(VersionChecker.IsLastVersion)
+        Assert.Equal(New Version(99, 0, 0, 0), VersionChecker.GetVersionInfo().Version)
         Assert.False(PluginVersionChecker.IsCheckError)
         Assert.Equal(New Version(99, 0, 0, 0), PluginVersionChecker.GetOpenVersion()("OneTouchKeyboardDialogs.Tests"))
         Assert.False(PluginVersionChecker.IsLastVersion)
