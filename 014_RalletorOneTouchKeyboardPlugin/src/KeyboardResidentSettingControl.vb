@@ -1,4 +1,4 @@
-Imports System.Globalization
+﻿Imports System.Globalization
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 
@@ -130,13 +130,13 @@ Public Class KeyboardResidentSettingControl
         ' so does Integer.Parse below. There is no fallback.
         chkShowImeState.Checked = Boolean.Parse(Setting.Item(KeyboardResidentSettingKey.ShowImeState))
 
-        ' Only the text is set here. The control parses and clamps it the next time Value is read,
-        ' as in the interval below. The designer ranges are: show time 0.1 to 9.9 s, font size 1
-        ' to 48 pt, offsets -99 to 99 px.
-        nudImeShowTime.Text = Setting.Item(KeyboardResidentSettingKey.ImeShowTime)
-        nudImeFontSize.Text = Setting.Item(KeyboardResidentSettingKey.ImeFontSize)
-        nudImeLocationX.Text = Setting.Item(KeyboardResidentSettingKey.ImeLocationX)
-        nudImeLocationY.Text = Setting.Item(KeyboardResidentSettingKey.ImeLocationY)
+        ' The values are set, not the text: Mono's NumericUpDown does not parse text set in code.
+        ' The designer ranges are: show time 0.1 to 9.9 s, font size 1 to 48 pt, offsets -99 to
+        ' 99 px.
+        nudImeShowTime.Value = Decimal.Parse(Setting.Item(KeyboardResidentSettingKey.ImeShowTime))
+        nudImeFontSize.Value = Decimal.Parse(Setting.Item(KeyboardResidentSettingKey.ImeFontSize))
+        nudImeLocationX.Value = Decimal.Parse(Setting.Item(KeyboardResidentSettingKey.ImeLocationX))
+        nudImeLocationY.Value = Decimal.Parse(Setting.Item(KeyboardResidentSettingKey.ImeLocationY))
 
         chkImeOffVisible.Checked = Boolean.Parse(Setting.Item(KeyboardResidentSettingKey.ImeOffVisible))
         txtImeOffText.Text = Setting.Item(KeyboardResidentSettingKey.ImeOffText)

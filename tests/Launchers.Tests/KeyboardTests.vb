@@ -74,4 +74,25 @@ Public Class KeyboardTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TipSettingsComeBackFromTheSettingsPage()
+        Dim plugin = Ralletor.IO.PluginReader.GetPlugins(GetType(ResidentBase), IO.Path.Combine(Root, "out", "Plugin")).
+            Single(Function(p) IO.Path.GetFileNameWithoutExtension(p.FilePath) = Keyboard)
+        Dim resident = CType(plugin.Types.Single().GetProperty("Instance").GetValue(Nothing), ResidentBase)
+        Dim setting = resident.CreateDefaultSetting()
+        setting("ImeKatakanaBackColor") = Drawing.Color.FromArgb(200, 10, 20, 30).ToArgb().ToString()
+        setting("ImeOffForeColor") = Drawing.Color.FromArgb(255, 1, 2, 3).ToArgb().ToString()
+        Dim page = CType(Activator.CreateInstance(plugin.Assembly.GetType("Ralletor.OneTouchKeyboard.Plugin.KeyboardResidentSettingControl")), ResidentSettingControl)
+        page.Setting = New Dictionary(Of String, String)(setting)
+        Using form As New Form
+            form.Controls.Add(page)
+            form.Show()
+            Application.DoEvents()
+            page.UpdateParameter()
+            For Each pair In setting
+                Assert.Equal(pair.Value, page.Setting(pair.Key))
+            Next
+        End Using
+    End Sub
+
 End Class
