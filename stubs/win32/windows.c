@@ -482,6 +482,7 @@ static void activate(HWND h, Window top)
 }
 
 static void show_window(HWND h, Window top, int cmd);
+static void map_top(HWND h, Window top);
 
 BOOL SetForegroundWindow(HWND h)
 {
@@ -600,7 +601,9 @@ BOOL SetWindowPos(HWND h, HWND after, int x, int y, int cx, int cy, UINT flags)
             }
         } else if (!(flags & SWP_NOZORDER) && after == HWND_TOP)
             XRaiseWindow(d, target);
-        if (flags & SWP_SHOWWINDOW)
+        if ((flags & SWP_SHOWWINDOW) && toplevel)
+            map_top(h, top);
+        else if (flags & SWP_SHOWWINDOW)
             XMapWindow(d, target);
         if (flags & SWP_HIDEWINDOW)
             XUnmapWindow(d, target);
@@ -654,6 +657,15 @@ static void remember_rect(HWND h, wstate *s)
     }
 }
 
+/* Maps a top-level window and, for a Mono form, its client window (the HWND), which Mono leaves
+   unmapped until the form's own Show: on Windows the form's HWND is the top-level window itself. */
+static void map_top(HWND h, Window top)
+{
+    XMapWindow(stand_display(), top);
+    if ((Window)h != top)
+        XMapWindow(stand_display(), (Window)h);
+}
+
 static void show_window(HWND h, Window top, int cmd)
 {
     Display *d = stand_display();
@@ -682,7 +694,7 @@ static void show_window(HWND h, Window top, int cmd)
         stand_work_area(&wa);
         place(h, top, wa.left, wa.top, wa.right - wa.left, wa.bottom - wa.top, 1, 1);
         set_net_state(top, ST_MAX);
-        XMapWindow(d, top);
+        map_top(h, top);
         activate(h, top);
         break;
     }
@@ -697,12 +709,12 @@ static void show_window(HWND h, Window top, int cmd)
         s.restore_max = 0;
         state_set(top, &s);
         set_net_state(top, ST_NORMAL);
-        XMapWindow(d, top);
+        map_top(h, top);
         if (cmd != 4)
             activate(h, top);
         break;
     case 5: case 8: /* SW_SHOW, SW_SHOWNA */
-        XMapWindow(d, top);
+        map_top(h, top);
         if (cmd == 5)
             activate(h, top);
         break;
