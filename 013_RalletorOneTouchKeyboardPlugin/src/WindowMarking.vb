@@ -170,7 +170,7 @@ Public Class WindowMarking
 					height = strMeasureSize.Height \ Math.Max(list.Count, 1)
 					If height < 18 Then
 						height = 18
-						strMeasureSize = New Drawing.Size(strMeasureSize.Width, height)
+						strMeasureSize = New Drawing.Size(strMeasureSize.Width, height * Math.Max(list.Count, 1))
 					End If
 				End Using
 			End Using
