@@ -1075,6 +1075,7 @@ Friend NotInheritable Class WindowResidentCommands
             End If
         Next
         Global.Ralletor.OneTouchKeyboard.Plugin.WindowMarking.ShowNotifyState()
+        mwi.WindowMarkingExecute()
     End Sub
     Shared markWindows As New List(Of IntPtr)()
     Private Shared Function WindowMarkingWindowCallback(ByVal handle As IntPtr, ByVal lParam As Integer) As Integer ' EnumWindowsProc
