@@ -42,6 +42,8 @@ Public Class Desk
         ui.SetApartmentState(Threading.ApartmentState.STA)
         ui.Start()
         ready.WaitOne(20000)
+        ' Programs that earlier tests started may still be coming up and taking the focus.
+        Threading.Thread.Sleep(2000)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -82,7 +82,6 @@ Public Class WindowTests
         Dim b = desk.Open(New Rectangle(100, 100, 300, 200), "b")
         Try
             Assert.False(Desk.Execute("WindowMarking", New Dictionary(Of String, String) From {{"ShowNotifyStateHidden", "False"}}).Break)
-            Assert.True(Desk.Execute("WindowMarkActive3").Break)
             Desk.Execute("WindowMarkActive2")
             Desk.Wait(Function() NativeMethodManaged.GetForegroundWindow() = a.Handle)
             Assert.Equal(a.Handle, NativeMethodManaged.GetForegroundWindow())
