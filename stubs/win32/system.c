@@ -438,9 +438,9 @@ intptr_t stand_ime_control(HWND h, WPARAM command, LPARAM value)
         XChangeProperty(d, top, prop, XA_CARDINAL, 32, PropModeReplace, (unsigned char *)state, 3);
     XFlush(d);
     stand_unlock();
-    /* As on Windows, the window whose IME changed is told. */
+    /* As on Windows, the IME sends the window whose IME changed WM_IME_NOTIFY (WH_CALLWNDPROC hooks see it). */
     if (notify)
-        stand_post(h, WM_IME_NOTIFY, notify, 0);
+        stand_deliver(h, WM_IME_NOTIFY, notify, 0, 1);
     stand_log("SendMessageW(0x%lx, WM_IME_CONTROL, %s, %d) -> %ld {open %ld, conversion 0x%lx, sentence 0x%lx}", (unsigned long)h,
               cmd >= 1 && cmd <= 6 ? names[cmd] : "?", val, (long)r, state[0], state[1], state[2]);
     return r;
