@@ -62,6 +62,7 @@ Public Class Desk
                         form = New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = bounds, .Text = title}
                         form.Show()
                     End Sub)
+        Wait(Function() NativeMethodManaged.GetWindowBounds(form.Handle) = bounds)
         Activate(form)
         Return form
     End Function
