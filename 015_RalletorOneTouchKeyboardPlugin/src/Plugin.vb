@@ -78,12 +78,13 @@ Friend NotInheritable Class CaptureHelper
         Return ImageFormat.Bmp
     End Function
 
+    ' The clipboard gets its own copy: the caller disposes img afterwards, and the clipboard may render it later.
     Public Shared Sub OutputClipboard(ByVal img As Image)
-        Clipboard.SetImage(img)
+        Clipboard.SetImage(New Bitmap(img))
     End Sub
 
     Public Shared Sub OutputClipboard(ByVal img As Image, ByVal cursor As String)
-        Clipboard.SetImage(img)
+        Clipboard.SetImage(New Bitmap(img))
     End Sub
 
     Public Shared Sub OutputFile(ByVal img As Image, ByVal x As Integer, ByVal y As Integer, ByVal filePath As String)
