@@ -382,6 +382,7 @@ Partial Public Class CaptureResident
 
     Private Sub SaveSnapShotItems()
         setting(CaptureResidentSettingKey.SSnapShotItems) = CommandHelper.ToBase64(snapShots.Items)
+        setting(CaptureResidentSettingKey.SCurrentIndex) = snapShots.CurrentIndex.ToString
     End Sub
 
     Private Sub LoadSnapShotItems()
