@@ -1,4 +1,4 @@
-Imports Ralletor.Runtime.InteropServices
+﻿Imports Ralletor.Runtime.InteropServices
 
 #Region " MenuSelectedEventArgs "
 
@@ -61,6 +61,11 @@ Public Class MenuCommandSelector
     ''' </summary>
     Public Sub ShowMenu()
         Me.selectMenu = New ContextMenuStrip()
+        ' Items a command built in a drop-down of its own are taken out of it first: under Mono they would keep the
+        ' hidden drop-down as parent and not be drawn (on Windows AddRange moves them the same way).
+        For Each item As ToolStripItem In Me.items
+            If item.Owner IsNot Nothing Then item.Owner.Items.Remove(item)
+        Next
         Me.selectMenu.Items.AddRange(Me.items)
         AddHandler Me.commandSetting.Command.MenuSelected, AddressOf Command_MenuSelected
 
