@@ -193,28 +193,28 @@ Public Class WindowOptionPositionParameterControl
         Me.UpdatePositionState()
 
         If MyBase.Parameter.ContainsKey(WindowOptionPositionParameterKey.Left) Then
-            Me.nudLeft.Text = MyBase.Parameter.Item(WindowOptionPositionParameterKey.Left)
+            Me.nudLeft.Value = Decimal.Parse(MyBase.Parameter.Item(WindowOptionPositionParameterKey.Left))
         Else
-            Me.nudLeft.Text = "0"
+            Me.nudLeft.Value = 0
         End If
 
         If MyBase.Parameter.ContainsKey(WindowOptionPositionParameterKey.Top) Then
-            Me.nudTop.Text = MyBase.Parameter.Item(WindowOptionPositionParameterKey.Top)
+            Me.nudTop.Value = Decimal.Parse(MyBase.Parameter.Item(WindowOptionPositionParameterKey.Top))
         Else
-            Me.nudTop.Text = "0"
+            Me.nudTop.Value = 0
         End If
 
         If MyBase.Parameter.ContainsKey(WindowOptionPositionParameterKey.Width) Then
-            Me.nudWidth.Text = MyBase.Parameter.Item(WindowOptionPositionParameterKey.Width)
+            Me.nudWidth.Value = Decimal.Parse(MyBase.Parameter.Item(WindowOptionPositionParameterKey.Width))
         Else
             ' With no saved size, the default is 640 x 480.
-            Me.nudWidth.Text = "640"
+            Me.nudWidth.Value = 640
         End If
 
         If MyBase.Parameter.ContainsKey(WindowOptionPositionParameterKey.Height) Then
-            Me.nudHeight.Text = MyBase.Parameter.Item(WindowOptionPositionParameterKey.Height)
+            Me.nudHeight.Value = Decimal.Parse(MyBase.Parameter.Item(WindowOptionPositionParameterKey.Height))
         Else
-            Me.nudHeight.Text = "480"
+            Me.nudHeight.Value = 480
         End If
 
         If MyBase.Parameter.ContainsKey(WindowOptionPositionParameterKey.WindowState) Then
@@ -254,10 +254,10 @@ Public Class WindowOptionPositionParameterControl
     ''' default.
     ''' </summary>
     Private Sub btnWindowSize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWindowRect.Click
-        Me.nudLeft.Text = Me.lastWindowRect.X.ToString
-        Me.nudTop.Text = Me.lastWindowRect.Y.ToString
-        Me.nudWidth.Text = Me.lastWindowRect.Width.ToString
-        Me.nudHeight.Text = Me.lastWindowRect.Height.ToString
+        Me.nudLeft.Value = Me.lastWindowRect.X
+        Me.nudTop.Value = Me.lastWindowRect.Y
+        Me.nudWidth.Value = Me.lastWindowRect.Width
+        Me.nudHeight.Value = Me.lastWindowRect.Height
     End Sub
 
     ''' <summary>

@@ -332,10 +332,10 @@ Partial Public Class WindowResidentSettingControl
 		' Setting Text to the item that is already selected raises no SelectedIndexChanged.
 		' Calling this directly keeps the enabled state matched to the loaded position.
 		UpdatePositionState()
-		Me.CnudLeft.Text = CLeft(index)
-		Me.CnudTop.Text = Me.CTop(index)
-		Me.CnudWidth.Text = Me.CWidth(index)
-		Me.CnudHeight.Text = Me.CHeight(index)
+		Me.CnudLeft.Value = Decimal.Parse(CLeft(index))
+		Me.CnudTop.Value = Decimal.Parse(Me.CTop(index))
+		Me.CnudWidth.Value = Decimal.Parse(Me.CWidth(index))
+		Me.CnudHeight.Value = Decimal.Parse(Me.CHeight(index))
 		Me.CcmbWindowState.Text = Me.CWindowState(index)
 		Me.CcmbScreen.Text = Me.CScreen(index)
 		Me.CchkRestore.Checked = Boolean.Parse(Me.CRestore(index))
@@ -387,10 +387,10 @@ Partial Public Class WindowResidentSettingControl
 	''' away from.
 	''' </summary>
 	Private Sub CbtnWindowRect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CbtnWindowRect.Click
-		Me.CnudLeft.Text = Me.CLastWindowRect.X.ToString()
-		Me.CnudTop.Text = Me.CLastWindowRect.Y.ToString()
-		Me.CnudWidth.Text = Me.CLastWindowRect.Width.ToString()
-		Me.CnudHeight.Text = Me.CLastWindowRect.Height.ToString()
+		Me.CnudLeft.Value = Me.CLastWindowRect.X
+		Me.CnudTop.Value = Me.CLastWindowRect.Y
+		Me.CnudWidth.Value = Me.CLastWindowRect.Width
+		Me.CnudHeight.Value = Me.CLastWindowRect.Height
 	End Sub
 
 	''' <summary>

@@ -207,10 +207,10 @@ Public Class WindowRotationParameterControl
 
     Private Sub WindowRotationParameterControl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Me.Parameter.ContainsKey(WindowRotationParameterKey.RotationCount) Then
-            Me.nudRotationCount.Text = Me.Parameter(WindowRotationParameterKey.RotationCount)
+            Me.nudRotationCount.Value = Decimal.Parse(Me.Parameter(WindowRotationParameterKey.RotationCount))
         Else
             ' Default count when no saved value exists.
-            Me.nudRotationCount.Text = "3"
+            Me.nudRotationCount.Value = 3
         End If
 
         If Me.Parameter.ContainsKey(WindowRotationParameterKey.Screen) Then
