@@ -90,10 +90,19 @@ void stand_log(const char *fmt, ...)
         gettimeofday(&tv, NULL);
         localtime_r(&tv.tv_sec, &tm);
         fprintf(f, "%02d:%02d:%02d.%03ld [%d] ", tm.tm_hour, tm.tm_min, tm.tm_sec, (long)tv.tv_usec / 1000, (int)getpid());
+        /* One line a call: line breaks inside (a window title, say) are written as \n. */
+        char buf[4096];
         va_list ap;
         va_start(ap, fmt);
-        vfprintf(f, fmt, ap);
+        vsnprintf(buf, sizeof buf, fmt, ap);
         va_end(ap);
+        for (const char *c = buf; *c; c++)
+            if (*c == '\n')
+                fputs("\\n", f);
+            else if (*c == '\r')
+                fputs("\\r", f);
+            else
+                fputc(*c, f);
         fputc('\n', f);
         fclose(f);
     }
