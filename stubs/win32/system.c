@@ -454,21 +454,29 @@ typedef struct {
     RECT rcCaret;
 } GUITHREADINFO;
 
-/* The X server knows no caret: hwndCaret stays 0. The focus is the X input focus when it lies in
-   the active window, else the active window. */
+/* The X server knows no caret. The focus is the X input focus when it lies in the active window,
+   else the active window; a window that holds the X input focus is taken to show a caret, a blinking
+   1-pixel bar at the top left of its client area (as a focused text box has on Windows). */
 BOOL GetGUIThreadInfo(DWORD thread, GUITHREADINFO *info)
 {
     if (!info)
         return 0;
     HWND active = stand_foreground(), focus = stand_focus();
-    if (!focus || stand_toplevel(focus) != stand_toplevel(active))
+    int caret = focus && stand_toplevel(focus) == stand_toplevel(active);
+    if (!caret)
         focus = active;
     DWORD size = info->cbSize;
     memset(info, 0, sizeof *info);
     info->cbSize = size;
     info->hwndActive = active;
     info->hwndFocus = focus;
-    stand_log("GetGUIThreadInfo(%u) -> 1 {active 0x%lx, focus 0x%lx, caret 0}", thread, (unsigned long)active, (unsigned long)focus);
+    if (caret) {
+        info->flags = 1; /* GUI_CARETBLINKING */
+        info->hwndCaret = focus;
+        info->rcCaret = (RECT){2, 2, 3, 18};
+    }
+    stand_log("GetGUIThreadInfo(%u) -> 1 {active 0x%lx, focus 0x%lx, caret 0x%lx%s}", thread, (unsigned long)active,
+              (unsigned long)focus, (unsigned long)info->hwndCaret, caret ? " at 2,2,3,18" : "");
     return 1;
 }
 
