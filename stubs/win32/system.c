@@ -455,13 +455,15 @@ typedef struct {
 } GUITHREADINFO;
 
 /* The X server knows no caret. The focus is the X input focus when it lies in the active window,
-   else the active window; a window that holds the X input focus is taken to show a caret, a blinking
+   else the active window (also when no window holds the X input focus); a window that holds the X input focus is taken to show a caret, a blinking
    1-pixel bar at the top left of its client area (as a focused text box has on Windows). */
 BOOL GetGUIThreadInfo(DWORD thread, GUITHREADINFO *info)
 {
     if (!info)
         return 0;
     HWND active = stand_foreground(), focus = stand_focus();
+    if (!focus) /* no window holds the X input focus (PointerRoot without a window manager): the active one has it */
+        focus = active;
     int caret = focus && stand_toplevel(focus) == stand_toplevel(active);
     if (!caret)
         focus = active;
