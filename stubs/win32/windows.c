@@ -754,30 +754,30 @@ static int show_state(HWND h, Window top)
     return ST_NORMAL;
 }
 
-/* Whether h (normalized in place) is a top-level window in show state st; for IsIconic and IsZoomed. */
-static int top_in_state(HWND *h, int st)
+BOOL IsIconic(HWND h)
 {
     int r = 0;
     stand_lock();
-    if (stand_display() && is_window(*h)) {
+    if (stand_display() && is_window(h)) {
         Window top;
-        *h = norm(*h);
-        r = is_top_hwnd(*h, &top) && show_state(*h, top) == st;
+        h = norm(h);
+        r = is_top_hwnd(h, &top) && show_state(h, top) == ST_MIN;
     }
     stand_unlock();
-    return r;
-}
-
-BOOL IsIconic(HWND h)
-{
-    int r = top_in_state(&h, ST_MIN);
     stand_log("IsIconic(0x%lx) -> %d", (unsigned long)h, r);
     return r;
 }
 
 BOOL IsZoomed(HWND h)
 {
-    int r = top_in_state(&h, ST_MAX);
+    int r = 0;
+    stand_lock();
+    if (stand_display() && is_window(h)) {
+        Window top;
+        h = norm(h);
+        r = is_top_hwnd(h, &top) && show_state(h, top) == ST_MAX;
+    }
+    stand_unlock();
     stand_log("IsZoomed(0x%lx) -> %d", (unsigned long)h, r);
     return r;
 }
