@@ -69,4 +69,22 @@ Public Class ExplorerTests
         resident.Shutdown(setting)
     End Sub
 
+    <Fact>
+    Public Sub UpFolderTakesTheForegroundExplorerWindowToItsParentFolder()
+        Dim resident = CType(PluginReader.GetPlugins(GetType(ResidentBase), IO.Path.Combine(Root, "out", "Plugin")).
+            Single(Function(p) IO.Path.GetFileNameWithoutExtension(p.FilePath) = Explorer).Types.Single().GetProperty("Instance").GetValue(Nothing), ResidentBase)
+        Dim setting = resident.CreateDefaultSetting()
+        resident.Run(setting)
+
+        Dim parent = Folder("up"), window = OpenExplorer(Folder(IO.Path.Combine("up", "child")))
+        ' The command acts only on a window the resident knows as an explorer window.
+        WaitFor(Function() CObj(resident).IsExplorerHandle(window))
+        NativeMethodManaged.SetForegroundWindow(window)
+        Dim lines = LogLines("WINPROGRAMS_LOG", "up one folder: " & parent, Sub() Execute(Explorer, "ExplorerUpFolder"))
+        Assert.Contains("explorer.exe up one folder: " & parent, lines)
+
+        NativeMethod.PostMessage(window, NativeMethod.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
+        resident.Shutdown(setting)
+    End Sub
+
 End Class
