@@ -83,7 +83,9 @@ Public Class ExplorerTests
         Dim lines = LogLines("WINPROGRAMS_LOG", "up one folder: " & parent, Sub() Execute(Explorer, "ExplorerUpFolder"))
         Assert.Contains("explorer.exe up one folder: " & parent, lines)
 
+        ' The resident takes the closed window's notice before it stops, so no later run records it.
         NativeMethod.PostMessage(window, NativeMethod.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
+        WaitFor(Function() Not CObj(resident).IsExplorerHandle(window))
         resident.Shutdown(setting)
     End Sub
 
