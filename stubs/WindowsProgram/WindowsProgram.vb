@@ -113,7 +113,7 @@ Friend Class ShellTab
     Public Event UpFolder As EventHandler
 
     ' Mono's control is an X window (its Handle) inside an outer one, the child of the form that
-    ' FindWindowEx finds; Mono hands a message to that window to no control, so a filter takes it.
+    ' FindWindowEx finds; Mono hands a message sent to that outer window to no control, so a filter takes it.
     Private outer As IntPtr
 
     Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
