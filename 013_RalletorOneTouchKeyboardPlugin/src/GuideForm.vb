@@ -88,7 +88,9 @@ Public Partial Class GuideForm
         Dim guide As GuideForm = GuideForm.GetInstance
 
         If guide.IsVisible Then
-            guide.Hide()
+            ' ShowGuide shows the guide with SetWindowPos, which WinForms does not count as shown: .NET's
+            ' Hide still hides such a window, Mono's does nothing, so it is hidden as Hide does it (SW_HIDE).
+            NativeMethod.ShowWindow(guide.Handle, 0)
         End If
     End Sub
 

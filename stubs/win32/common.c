@@ -109,7 +109,7 @@ void stand_log(const char *fmt, ...)
     pthread_mutex_unlock(&log_mutex);
 }
 
-Window stand_toplevel(Window w)
+Window stand_frame(Window w)
 {
     Display *d = stand_display();
     if (!d || !w)
@@ -131,6 +131,38 @@ Window stand_toplevel(Window w)
     }
     stand_unlock();
     return cur;
+}
+
+static int managed(Display *d, Window w)
+{
+    Atom type = None;
+    int format;
+    unsigned long n = 0, after;
+    unsigned char *data = NULL;
+    if (XGetWindowProperty(d, w, XInternAtom(d, "WM_STATE", False), 0, 1, False, AnyPropertyType, &type, &format, &n,
+                           &after, &data) == Success && data)
+        XFree(data);
+    return type != None;
+}
+
+/* Without a window manager the root's child itself; with a reparenting one that child is its frame,
+   and the window it manages inside (the one with WM_STATE, ICCCM) is the top-level window. */
+Window stand_toplevel(Window w)
+{
+    Display *d = stand_display();
+    if (!d || !w)
+        return w;
+    stand_lock();
+    Window frame = stand_frame(w), top = frame, r, p, *kids = NULL;
+    unsigned int n = 0;
+    if (!managed(d, frame) && XQueryTree(d, frame, &r, &p, &kids, &n))
+        for (unsigned int i = 0; i < n && top == frame; i++)
+            if (managed(d, kids[i]))
+                top = kids[i];
+    if (kids)
+        XFree(kids);
+    stand_unlock();
+    return top;
 }
 
 /* W32B's events.c feeds WH_GETMESSAGE (sent = 0) and WH_CALLWNDPROC (sent = 1) hooks from here. */

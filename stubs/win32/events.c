@@ -4,7 +4,8 @@
    raw input on the root window (XTest input included), the pointer position, the top-level windows
    (SubstructureNotify on the root), the input focus, CLIPBOARD ownership (XFixes) and the hot keys
    (XInput2 passive grabs on the root); it calls the hook procedures (without holding any lock) and
-   posts WM_HOTKEY, WM_DRAWCLIPBOARD and the "SHELLHOOK" message. The viewer chain and the
+   posts WM_HOTKEY, WM_DRAWCLIPBOARD and the "SHELLHOOK" message; a press on the frame a window manager
+   drew is the window's WM_NCLBUTTONDOWN or WM_NCLBUTTONDBLCLK to the WH_GETMESSAGE procedures. The viewer chain and the
    shell-hook windows are those of this process. */
 #define _GNU_SOURCE
 #include "stand.h"
@@ -34,6 +35,9 @@
 #define WM_KEYUP 0x0101
 #define WM_SYSKEYDOWN 0x0104
 #define WM_SYSKEYUP 0x0105
+#define WM_NCLBUTTONDOWN 0x00A1
+#define WM_NCLBUTTONDBLCLK 0x00A3
+#define HTCLIENT 1
 #define WM_MOUSEMOVE 0x0200
 #define WM_LBUTTONDOWN 0x0201
 #define WM_RBUTTONDOWN 0x0204
@@ -349,8 +353,12 @@ static void mouse_event(UINT msg, int32_t data, DWORD flags, DWORD time, int pol
               m.pt.x, m.pt.y, m.mouseData, flags, time, n, (long)r);
 }
 
+static void frame_button(int press);
+
 static void raw_button(const XIRawEvent *r, int press)
 {
+    if (r->detail == 1)
+        frame_button(press);
     if (!hooked(WH_MOUSE_LL))
         return;
     DWORD flags = r->sourceid == xtest_pointer ? LLMHF_INJECTED : 0, time = (DWORD)r->time;
@@ -634,11 +642,17 @@ static void seen(HWND hwnd, UINT msg, WPARAM w, LPARAM l)
         stand_hook_message(hwnd, msg, w, l, 1);
 }
 
+static Window held; /* the frame whose title bar or border the left button holds */
+
 static void configured(top *t, int x, int y, int width, int height)
 {
     int left = x != t->x, top_edge = y != t->y, wider = width != t->width, taller = height != t->height;
     t->x = x, t->y = y, t->width = width, t->height = height;
     if (!(left || top_edge || wider || taller) || !t->mapped || t->override || !hooked(WH_CALLWNDPROC))
+        return;
+    /* Under a window manager a window is moved or sized by hand only through its frame, while the
+       button holds it (frame_button); other changes are a program's own, which Windows makes no loop of. */
+    if (t->w != held && stand_toplevel(t->w) != t->w)
         return;
     HWND h = hwnd_of(t->w);
     if (!t->moving) {
@@ -660,10 +674,49 @@ static void end_moves(void)
 {
     DWORD now = tick();
     for (int i = 0; i < ntops; i++)
-        if (tops[i].moving && (int32_t)(now - tops[i].move_end) >= 0) {
+        if (tops[i].moving && tops[i].w != held && (int32_t)(now - tops[i].move_end) >= 0) {
             tops[i].moving = 0;
             seen(hwnd_of(tops[i].w), WM_EXITSIZEMOVE, 0, 0);
         }
+}
+
+HWND WindowFromPoint(POINT pt);
+
+/* The left button on the frame that a window manager drew around a window (title bar, border): as
+   Windows posts the window WM_NCLBUTTONDOWN with the hit-test code, or WM_NCLBUTTONDBLCLK for a
+   second press at the same place within the double-click time (500 ms), the WH_GETMESSAGE procedures
+   see it. The move or size that the window manager does meanwhile ends when the button is let go. */
+static void frame_button(int press)
+{
+    static HWND last;
+    static int last_hit;
+    static DWORD last_time;
+    static POINT last_pt;
+    top *t;
+    if (!press) {
+        if (held && (t = find_top(held)))
+            t->move_end = tick();
+        held = 0;
+        return;
+    }
+    if (!hooked(WH_GETMESSAGE) && !hooked(WH_CALLWNDPROC))
+        return;
+    POINT pt = {0, 0};
+    get_pointer(&pt);
+    HWND h = WindowFromPoint(pt);
+    int hit = h ? stand_hit_test(h, pt) : 0;
+    if (hit <= HTCLIENT) {
+        last = 0;
+        return;
+    }
+    held = stand_frame(h);
+    DWORD now = tick();
+    int twice = h == last && hit == last_hit && now - last_time <= 500 && abs(pt.x - last_pt.x) <= 2 && abs(pt.y - last_pt.y) <= 2;
+    last = twice ? 0 : h;
+    last_hit = hit;
+    last_time = now;
+    last_pt = pt;
+    stand_hook_message(h, twice ? WM_NCLBUTTONDBLCLK : WM_NCLBUTTONDOWN, (WPARAM)hit, ((LPARAM)(pt.y & 0xFFFF) << 16) | (pt.x & 0xFFFF), 0);
 }
 
 static HWND last_focus;

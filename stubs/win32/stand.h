@@ -27,8 +27,11 @@ void stand_lock(void);
 void stand_unlock(void);
 /* Appends one line to the file named by WIN32STAND_LOG (nothing when unset), printf style. */
 void stand_log(const char *fmt, ...);
-/* The top-level window (child of the root) that holds w, or w itself. */
+/* The top-level window that holds w, or w itself: the root's child, or the window a window manager
+   frames in it. */
 Window stand_toplevel(Window w);
+/* The root's child that holds w (a window manager's frame when one runs), or w itself. */
+Window stand_frame(Window w);
 /* Delivers a window message to a window of a Mono process: a ClientMessage of type
    _SWF_PostMessageAtom, format 32, data.l = {hwnd, msg, wParam, lParam}. */
 int stand_post(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam);
@@ -63,6 +66,8 @@ void stand_watch_start(void);
 /* Runs the WH_GETMESSAGE (sent = 0) or WH_CALLWNDPROC (sent = 1) hook procedures for a message the
    stand-in delivered; no lock may be held (events.c). */
 void stand_hook_message(HWND hwnd, UINT msg, WPARAM wparam, LPARAM lparam, int sent);
+/* WM_NCHITTEST of a point on a window: HTCLIENT, HTCAPTION, a border's code, HTNOWHERE (windows.c). */
+int stand_hit_test(HWND h, POINT pt);
 /* The window with the X input focus, 0 for none (windows.c). */
 HWND stand_focus(void);
 /* XOpenDisplay(NULL) for a connection of the stand-in's own (a thread's): its X errors are logged

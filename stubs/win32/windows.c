@@ -1,5 +1,7 @@
 /* Stand-in for Windows on this machine (no Windows here): user32 windows and messages.
-   Top-level windows are the X server's top-level windows. A Mono form is an X top-level window
+   Top-level windows are the X server's top-level windows; under a reparenting window manager the
+   window it frames stands for the root's child, and the frame gives the window rectangle and the
+   non-client area (title bar, borders) that WM_NCHITTEST tells of. A Mono form is an X top-level window
    (Mono's "whole" window, without WM_CLASS) with one child, its "client" window, whose id is the form's
    Handle: that child is the HWND of the form here. The show state, the restore rectangle and the
    topmost flag of a window are kept as an X property on its top-level window, so every process
@@ -169,9 +171,10 @@ static Window mono_client(Window top)
     return client;
 }
 
-/* The HWND of an X top-level window. */
+/* The HWND of an X top-level window (or of the frame a window manager put around it). */
 static HWND hwnd_of_top(Window top)
 {
+    top = stand_toplevel(top);
     Window c = mono_client(top);
     return c ? c : top;
 }
@@ -211,10 +214,56 @@ static int root_geometry(Window w, RECT *r)
     return 1;
 }
 
-/* Window rectangle of an HWND as Windows sees it (a Mono form: its Bounds). */
+/* Window rectangle of an HWND as Windows sees it (a Mono form: its Bounds; a top-level window that a
+   window manager framed: the frame, title bar and borders included). */
 static int window_rect(HWND h, RECT *r)
 {
+    Window top;
+    if (is_top_hwnd(h, &top) && stand_frame(top) != top)
+        return root_geometry(stand_frame(top), r);
     return root_geometry((Window)h, r);
+}
+
+#define HTNOWHERE 0
+#define HTCLIENT 1
+#define HTCAPTION 2
+#define HTLEFT 10
+#define HTRIGHT 11
+#define HTTOP 12
+#define HTTOPLEFT 13
+#define HTTOPRIGHT 14
+#define HTBOTTOM 15
+#define HTBOTTOMLEFT 16
+#define HTBOTTOMRIGHT 17
+
+/* WM_NCHITTEST: where a point lies on a window. The non-client area of a top-level window is the
+   frame a window manager drew around it (none without one): the side border's width all round, the
+   title bar above the client area, and corners as long as the title bar is high along each edge. */
+static int hit_test(HWND h, POINT pt)
+{
+    RECT f, c;
+    Window top;
+    if (!window_rect(h, &f) || pt.x < f.left || pt.x >= f.right || pt.y < f.top || pt.y >= f.bottom)
+        return HTNOWHERE;
+    if (!is_top_hwnd(h, &top) || !root_geometry(top, &c) || (pt.x >= c.left && pt.x < c.right && pt.y >= c.top && pt.y < c.bottom))
+        return HTCLIENT;
+    int border = c.left > f.left ? c.left - f.left : 1, corner = c.top - f.top;
+    int left = pt.x < c.left, right = pt.x >= c.right, top_edge = pt.y < f.top + border, bottom = pt.y >= c.bottom;
+    if (left || right)
+        return pt.y < f.top + corner ? (left ? HTTOPLEFT : HTTOPRIGHT) :
+               pt.y >= f.bottom - corner ? (left ? HTBOTTOMLEFT : HTBOTTOMRIGHT) : (left ? HTLEFT : HTRIGHT);
+    if (top_edge || bottom)
+        return pt.x < f.left + corner ? (top_edge ? HTTOPLEFT : HTBOTTOMLEFT) :
+               pt.x >= f.right - corner ? (top_edge ? HTTOPRIGHT : HTBOTTOMRIGHT) : (top_edge ? HTTOP : HTBOTTOM);
+    return HTCAPTION;
+}
+
+int stand_hit_test(HWND h, POINT pt)
+{
+    stand_lock();
+    int r = stand_display() && is_window(h) ? hit_test(norm(h), pt) : HTNOWHERE;
+    stand_unlock();
+    return r;
 }
 
 static int is_viewable(Window w)
@@ -252,17 +301,32 @@ static int topmost_of(Window top)
            (XGetWindowAttributes(stand_display(), top, &a) && a.override_redirect);
 }
 
-/* Moves and sizes the top-level of HWND h so that h's rectangle becomes (x, y, w, h). */
+/* Mono sizes a form's client window (its HWND) a moment after its top-level window, a window manager
+   its frame a moment after the request: until the window has the size last set here, the difference
+   of that time between it and the top-level stands. */
+static struct { Window top; int dw, dh, w, h; } sized[64];
+
+/* Moves and sizes the top-level of HWND h so that h's rectangle becomes (x, y, w, h). A window
+   manager puts the frame where its window asks to be (ICCCM, north-west gravity). */
 static void place(HWND h, Window top, int x, int y, int w, int hh, int move, int size)
 {
     Display *d = stand_display();
     XWindowAttributes ta, ha;
-    if (!XGetWindowAttributes(d, top, &ta) || !XGetWindowAttributes(d, (Window)h, &ha))
+    Window outer = stand_frame(top) != top ? stand_frame(top) : (Window)h;
+    if (!XGetWindowAttributes(d, top, &ta) || !XGetWindowAttributes(d, outer, &ha))
         return;
-    int dw = ha.width - ta.width, dh = ha.height - ta.height;
+    int dw = ha.width - ta.width, dh = ha.height - ta.height, i = 0;
+    while (i < 63 && sized[i].top && sized[i].top != top)
+        i++;
+    if (sized[i].top == top && (ha.width != sized[i].w || ha.height != sized[i].h))
+        dw = sized[i].dw, dh = sized[i].dh;
     int nw = w - dw, nh = hh - dh;
     if (nw < 1) nw = 1;
     if (nh < 1) nh = 1;
+    if (size) {
+        memmove(sized + 1, sized, sizeof sized[0] * i);
+        sized[0].top = top, sized[0].dw = dw, sized[0].dh = dh, sized[0].w = nw + dw, sized[0].h = nh + dh;
+    }
     if (move && size)
         XMoveResizeWindow(d, top, x, y, nw, nh);
     else if (move)
@@ -596,7 +660,19 @@ BOOL SetWindowPos(HWND h, HWND after, int x, int y, int cx, int cy, UINT flags)
                 XWindowChanges c;
                 c.sibling = stand_toplevel(after);
                 c.stack_mode = Below;
-                if (c.sibling != top)
+                if (c.sibling != top && stand_frame(top) != top) {
+                    /* Framed windows are not siblings: the window manager restacks them as a pager asks (EWMH). */
+                    XEvent ev;
+                    memset(&ev, 0, sizeof ev);
+                    ev.xclient.type = ClientMessage;
+                    ev.xclient.window = top;
+                    ev.xclient.message_type = atom("_NET_RESTACK_WINDOW");
+                    ev.xclient.format = 32;
+                    ev.xclient.data.l[0] = 2;
+                    ev.xclient.data.l[1] = (long)c.sibling;
+                    ev.xclient.data.l[2] = Below;
+                    XSendEvent(d, DefaultRootWindow(d), False, SubstructureRedirectMask | SubstructureNotifyMask, &ev);
+                } else if (c.sibling != top)
                     XConfigureWindow(d, top, CWSibling | CWStackMode, &c);
             }
         } else if (!(flags & SWP_NOZORDER) && after == HWND_TOP)
@@ -683,7 +759,10 @@ static void show_window(HWND h, Window top, int cmd)
         s.show = ST_MIN;
         state_set(top, &s);
         set_net_state(top, ST_MIN);
-        XUnmapWindow(d, top);
+        if (stand_frame(top) != top)
+            XIconifyWindow(d, top, DefaultScreen(d));
+        else
+            XUnmapWindow(d, top);
         break;
     case 3: { /* SW_SHOWMAXIMIZED */
         RECT wa;
@@ -1098,7 +1177,9 @@ HWND GetWindow(HWND h, UINT cmd)
             if (toplevel && XGetTransientForHint(d, top, &owner) && owner)
                 r = hwnd_of_top(stand_toplevel(owner));
         } else if (cmd <= 3) {
-            /* The siblings: the children of the parent. */
+            /* The siblings: the children of the parent (of a window manager's frame). */
+            if (toplevel)
+                self = stand_frame(top);
             Window parent = parent_of(self, NULL, NULL);
             if (parent)
                 parent_of(parent, &kids, &n);
@@ -1152,8 +1233,11 @@ HWND WindowFromPoint(POINT pt)
             cur = next;
         }
         if (cur != root) {
-            Window top = stand_toplevel(cur);
-            r = cur == top ? hwnd_of_top(top) : cur;
+            /* A point on a window manager's frame is on the window it frames. */
+            Window top = stand_toplevel(cur), w = cur;
+            while (w != top && w != root && w)
+                w = parent_of(w, NULL, NULL);
+            r = cur == top || w != top ? hwnd_of_top(top) : cur;
         }
     }
     stand_unlock();
@@ -1381,16 +1465,23 @@ static int deliver(HWND h, UINT msg, WPARAM w, LPARAM l, const char *how, int se
     return stand_deliver(target, msg, w, l, sent);
 }
 
+#define WM_NCHITTEST 0x84
 #define WM_GETICON 0x7F
 #define WM_SYSCOMMAND 0x112
 #define SC_SCREENSAVE 0xF140
 #define WM_IME_CONTROL 0x283
 
-/* Messages a stand-in window answers itself: the icon of any window, the IME window's
-   WM_IME_CONTROL, and the screen saver started through the desktop window. */
+/* Messages a stand-in window answers itself: the icon of any window, the hit test of a point, the IME
+   window's WM_IME_CONTROL, and the screen saver started through the desktop window. */
 static int answer(HWND h, UINT msg, WPARAM w, LPARAM l, LRESULT *r)
 {
     Display *d = stand_display();
+    if (msg == WM_NCHITTEST) {
+        POINT pt = {(int16_t)(l & 0xFFFF), (int16_t)((l >> 16) & 0xFFFF)};
+        *r = stand_hit_test(h, pt);
+        stand_log("SendMessageW(0x%lx, WM_NCHITTEST, 0, {%d,%d}) -> %ld", (unsigned long)h, pt.x, pt.y, (long)*r);
+        return 1;
+    }
     if (msg == WM_GETICON) {
         *r = (LRESULT)stand_window_icon(h, (int)w != 1);
         stand_log("SendMessageW(0x%lx, WM_GETICON, %lu, 0) -> %p", (unsigned long)h, (unsigned long)w, (void *)*r);

@@ -131,11 +131,12 @@ Public Class WindowTests
     End Sub
 
     ''' <summary>Presses on the title bar, moves the window with the pointer at a point, and lets go.</summary>
-    Private Shared Sub Drag(form As Form, pointer As Point, location As Point)
-        ' The stand-in ends a move 300 ms after the last change of a window's place.
-        Threading.Thread.Sleep(500)
+    Private Sub Drag(form As Form, pointer As Point, location As Point)
+        ' A move begun by an earlier press ends (WM_EXITSIZEMOVE clears Moving) before this press begins one.
+        Dim info = CObj(desk.Resident).GetWindowInfoInstance(form.Handle)
+        Desk.Wait(Function() Not info.Moving)
         NativeMethod.PostMessage(form.Handle, NativeMethod.WM_NCLBUTTONDOWN, New IntPtr(NativeMethod.HitTestType.Caption), IntPtr.Zero)
-        Threading.Thread.Sleep(300)
+        Desk.Wait(Function() info.Moving)
         Cursor.Position = pointer
         form.Invoke(Sub() form.Location = location)
     End Sub
