@@ -5,8 +5,8 @@
    (SubstructureNotify on the root), the input focus, CLIPBOARD ownership (XFixes) and the hot keys
    (XInput2 passive grabs on the root); it calls the hook procedures (without holding any lock) and
    posts WM_HOTKEY, WM_DRAWCLIPBOARD and the "SHELLHOOK" message; a press on the frame a window manager
-   drew is the window's WM_NCLBUTTONDOWN or WM_NCLBUTTONDBLCLK to the WH_GETMESSAGE procedures. The viewer chain and the
-   shell-hook windows are those of this process. */
+   drew is the window's WM_NCLBUTTONDOWN or WM_NCLBUTTONDBLCLK to the WH_GETMESSAGE procedures. The
+   viewer chain and the shell-hook windows are those of this process. */
 #define _GNU_SOURCE
 #include "stand.h"
 #include <X11/XKBlib.h>
