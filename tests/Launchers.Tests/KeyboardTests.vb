@@ -6,10 +6,10 @@ Public Class KeyboardTests
 
     Private Const Keyboard As String = "RalletorOneTouchKeyboardPluginKeyboard"
 
-    Private Shared Sub Pump(until As Func(Of Boolean))
+    Private Shared Sub Pump(until As Func(Of Boolean), Optional messages As Boolean = True)
         Dim limit = DateTime.Now.AddSeconds(10)
         Do Until until() OrElse DateTime.Now > limit
-            Application.DoEvents()
+            If messages Then Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop
     End Sub
@@ -36,16 +36,18 @@ Public Class KeyboardTests
         ready.WaitOne(10000)
         Threading.Thread.Sleep(300)
         Dim text = Function() form.Invoke(Function() String.Join("|", boxes.Select(Function(b) b.Text)))
+        ' The waits pump no messages here: Mono reads the process's X events on whichever thread pumps and takes the
+        ' modifier state as it reads them, so this thread would read Shift's release before the window's thread types the A.
         Try
             ' Shift+A, the modifier pressed around the key.
             Execute(Keyboard, "KeyboardKey", New Dictionary(Of String, String) From {{"0_Key", "A"}, {"2_Shift", "True"}})
-            Pump(Function() CStr(text()) = "A||")
+            Pump(Function() CStr(text()) = "A||", False)
             Assert.Equal("A||", text())
 
             ' Three fields separated by Tab, the second stored encrypted.
             Execute(Keyboard, "KeyboardAutoInput", New Dictionary(Of String, String) From {
                 {"1_ItemHidden", "bc"}, {"2_ItemHidden", CommandHelper.EncryptText("pass word")}, {"2_PasswordHidden", "True"}, {"3_ItemHidden", "x"}})
-            Pump(Function() CStr(text()).EndsWith("x"))
+            Pump(Function() CStr(text()).EndsWith("x"), False)
             Assert.Equal("Abc|pass word|x", text())
         Finally
             form.Invoke(Sub() form.Close())
