@@ -177,7 +177,7 @@ UINT SendInput(UINT count, const unsigned char *inputs, int size)
         done++;
     }
     if (d)
-        XFlush(d);
+        XSync(d, False);
     stand_unlock();
     stand_log("SendInput(%u, inputs, %d) -> %u", count, size, done);
     return done;
