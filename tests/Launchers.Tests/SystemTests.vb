@@ -12,16 +12,20 @@ Public Class SystemTests
 
     <Fact>
     Public Sub KillProcessEndsProcessesByNameAndByPath()
-        Dim copy = IO.Path.Combine(IO.Path.GetTempPath(), "sleep")
+        ' sleep under a name of this run's own: killing by name then ends no other program's sleep on the machine.
+        Dim name = "sleep" & Process.GetCurrentProcess().Id, folder = IO.Path.Combine(IO.Path.GetTempPath(), name)
+        Dim path = IO.Path.Combine(folder, name), copy = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(folder, "copy")).FullName, name)
+        IO.File.Copy("/bin/sleep", path, True)
         IO.File.Copy("/bin/sleep", copy, True)
-        Dim first = Started("/bin/sleep", "60"), second = Started(copy, "60")
+        Dim first = Started(path, "60"), second = Started(copy, "60")
 
-        Execute(SystemPlugin, "KillProcess", New Dictionary(Of String, String) From {{"0_ProcessName", "sleep"}, {"1_Path", copy}})
+        Execute(SystemPlugin, "KillProcess", New Dictionary(Of String, String) From {{"0_ProcessName", name}, {"1_Path", copy}})
         Assert.True(second.WaitForExit(5000))
         Assert.False(first.HasExited)
 
-        Execute(SystemPlugin, "KillProcess", New Dictionary(Of String, String) From {{"0_ProcessName", "sleep"}})
+        Execute(SystemPlugin, "KillProcess", New Dictionary(Of String, String) From {{"0_ProcessName", name}})
         Assert.True(first.WaitForExit(5000))
+        IO.Directory.Delete(folder, True)
     End Sub
 
     <Fact>
