@@ -28,7 +28,7 @@ Public Class ExplorerTests
         Assert.Contains(String.Format("explorer.exe ""{0}""", path), lines)
         Dim window As IntPtr = IntPtr.Zero
         WaitFor(Function()
-                    Dim record = Directory.GetFiles(records).FirstOrDefault(Function(f) IO.File.ReadAllLines(f)(0) = path AndAlso
+                    Dim record = If(Directory.Exists(records), Directory.GetFiles(records), {}).FirstOrDefault(Function(f) IO.File.ReadAllLines(f)(0) = path AndAlso
                         Process.GetProcesses().Any(Function(p) p.Id = Integer.Parse(IO.File.ReadAllLines(f)(1))))
                     If record IsNot Nothing Then window = New IntPtr(Long.Parse(IO.Path.GetFileName(record)))
                     Return record IsNot Nothing
