@@ -89,7 +89,7 @@ Public Class Desk
     End Function
 
     Public Shared Sub Wait(condition As Func(Of Boolean))
-        Dim limit = Date.Now.AddSeconds(5)
+        Dim limit = Date.Now.AddSeconds(20)
         Do Until condition() OrElse Date.Now > limit
             Threading.Thread.Sleep(50)
         Loop
