@@ -133,14 +133,15 @@ Window stand_frame(Window w)
     return cur;
 }
 
-static int managed(Display *d, Window w)
+int stand_has_property(Window w, const char *name)
 {
+    Display *d = stand_display();
     Atom type = None;
     int format;
     unsigned long n = 0, after;
     unsigned char *data = NULL;
-    if (XGetWindowProperty(d, w, XInternAtom(d, "WM_STATE", False), 0, 1, False, AnyPropertyType, &type, &format, &n,
-                           &after, &data) == Success && data)
+    if (XGetWindowProperty(d, w, XInternAtom(d, name, False), 0, 1, False, AnyPropertyType, &type, &format, &n, &after,
+                           &data) == Success && data)
         XFree(data);
     return type != None;
 }
@@ -155,9 +156,9 @@ Window stand_toplevel(Window w)
     stand_lock();
     Window frame = stand_frame(w), top = frame, r, p, *kids = NULL;
     unsigned int n = 0;
-    if (!managed(d, frame) && XQueryTree(d, frame, &r, &p, &kids, &n))
+    if (!stand_has_property(frame, "WM_STATE") && XQueryTree(d, frame, &r, &p, &kids, &n))
         for (unsigned int i = 0; i < n && top == frame; i++)
-            if (managed(d, kids[i]))
+            if (stand_has_property(kids[i], "WM_STATE"))
                 top = kids[i];
     if (kids)
         XFree(kids);

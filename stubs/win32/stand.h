@@ -30,6 +30,8 @@ void stand_log(const char *fmt, ...);
 /* The top-level window that holds w, or w itself: the root's child, or the window a window manager
    frames in it. */
 Window stand_toplevel(Window w);
+/* Whether window w has the property named name. */
+int stand_has_property(Window w, const char *name);
 /* The root's child that holds w (a window manager's frame when one runs), or w itself. */
 Window stand_frame(Window w);
 /* Delivers a window message to a window of a Mono process: a ClientMessage of type

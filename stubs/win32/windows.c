@@ -76,18 +76,6 @@ static int get_cardinals(Window w, const char *name, long *out, int max)
     return count;
 }
 
-static int has_property(Window w, const char *name)
-{
-    Display *d = stand_display();
-    Atom type = None;
-    int format;
-    unsigned long n = 0, after;
-    unsigned char *data = NULL;
-    if (XGetWindowProperty(d, w, atom(name), 0, 1, False, AnyPropertyType, &type, &format, &n, &after, &data) == Success && data)
-        XFree(data);
-    return type != None;
-}
-
 static int has_atom(Window w, const char *prop, const char *value)
 {
     long list[32];
@@ -134,6 +122,22 @@ static void notify_property(Window w, const char *prop)
     XSendEvent(stand_display(), w, False, NoEventMask, &ev);
 }
 
+/* A client message of type `type` about window w, format 32 with data {l0, l1, l2}, sent to `to`
+   for the event mask (ICCCM's WM_PROTOCOLS to the window, EWMH requests to the root). */
+static void send_client_message(Window to, long mask, Window w, const char *type, long l0, long l1, long l2)
+{
+    XEvent ev;
+    memset(&ev, 0, sizeof ev);
+    ev.xclient.type = ClientMessage;
+    ev.xclient.window = w;
+    ev.xclient.message_type = atom(type);
+    ev.xclient.format = 32;
+    ev.xclient.data.l[0] = l0;
+    ev.xclient.data.l[1] = l1;
+    ev.xclient.data.l[2] = l2;
+    XSendEvent(stand_display(), to, False, mask, &ev);
+}
+
 static Window parent_of(Window w, Window **kids, unsigned int *nkids)
 {
     Window r, parent = 0, *k = NULL;
@@ -154,14 +158,14 @@ static int is_window(Window w)
     return w && XGetWindowAttributes(stand_display(), w, &a) != 0;
 }
 
-static int is_layer(Window w) { return has_property(w, "_WIN32STAND_LAYER"); }
+static int is_layer(Window w) { return stand_has_property(w, "_WIN32STAND_LAYER"); }
 
 /* The client window of a Mono top-level window (the form's Handle), or 0. */
 static Window mono_client(Window top)
 {
     Window *kids = NULL, client = 0;
     unsigned int n = 0;
-    if (has_property(top, "WM_CLASS") || !parent_of(top, &kids, &n))
+    if (stand_has_property(top, "WM_CLASS") || !parent_of(top, &kids, &n))
         return 0;
     /* Mono maps the client at Mono's frame offset first and moves it to (0,0) a moment later. */
     if (n == 1 && !is_layer(kids[0]))
@@ -662,16 +666,8 @@ BOOL SetWindowPos(HWND h, HWND after, int x, int y, int cx, int cy, UINT flags)
                 c.stack_mode = Below;
                 if (c.sibling != top && stand_frame(top) != top) {
                     /* Framed windows are not siblings: the window manager restacks them as a pager asks (EWMH). */
-                    XEvent ev;
-                    memset(&ev, 0, sizeof ev);
-                    ev.xclient.type = ClientMessage;
-                    ev.xclient.window = top;
-                    ev.xclient.message_type = atom("_NET_RESTACK_WINDOW");
-                    ev.xclient.format = 32;
-                    ev.xclient.data.l[0] = 2;
-                    ev.xclient.data.l[1] = (long)c.sibling;
-                    ev.xclient.data.l[2] = Below;
-                    XSendEvent(d, DefaultRootWindow(d), False, SubstructureRedirectMask | SubstructureNotifyMask, &ev);
+                    send_client_message(DefaultRootWindow(d), SubstructureRedirectMask | SubstructureNotifyMask, top,
+                                        "_NET_RESTACK_WINDOW", 2, (long)c.sibling, Below);
                 } else if (c.sibling != top)
                     XConfigureWindow(d, top, CWSibling | CWStackMode, &c);
             }
@@ -1440,18 +1436,10 @@ static int deliver(HWND h, UINT msg, WPARAM w, LPARAM l, const char *how, int se
     }
     HWND target = norm(h);
     Window top = stand_toplevel(target);
-    int mono = !has_property(top, "WM_CLASS");
+    int mono = !stand_has_property(top, "WM_CLASS");
     if (msg == WM_CLOSE && !mono) {
         if (supports_delete(top)) {
-            XEvent ev;
-            memset(&ev, 0, sizeof ev);
-            ev.xclient.type = ClientMessage;
-            ev.xclient.window = top;
-            ev.xclient.message_type = atom("WM_PROTOCOLS");
-            ev.xclient.format = 32;
-            ev.xclient.data.l[0] = (long)atom("WM_DELETE_WINDOW");
-            ev.xclient.data.l[1] = CurrentTime;
-            XSendEvent(d, top, False, NoEventMask, &ev);
+            send_client_message(top, NoEventMask, top, "WM_PROTOCOLS", (long)atom("WM_DELETE_WINDOW"), CurrentTime, 0);
             stand_log("%s: WM_CLOSE to 0x%lx sent as WM_DELETE_WINDOW", how, (unsigned long)top);
         } else {
             XKillClient(d, top);
