@@ -1,4 +1,4 @@
-﻿Imports Ralletor.Runtime.InteropServices
+Imports Ralletor.Runtime.InteropServices
 
 Partial Public Class MouseEffectForm
 

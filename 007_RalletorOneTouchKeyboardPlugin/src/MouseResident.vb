@@ -1,4 +1,4 @@
-﻿Imports Ralletor.Runtime.InteropServices
+Imports Ralletor.Runtime.InteropServices
 Imports Ralletor.Runtime.InteropServices.NativeMethodManaged
 Imports Ralletor.Runtime.InteropServices.NativeMethod
 Imports Ralletor.OneTouchKeyboard.Plugin.My.Resources.Resources

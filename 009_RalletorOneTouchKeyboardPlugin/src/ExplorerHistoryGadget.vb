@@ -1,4 +1,4 @@
-﻿Imports Ralletor.OneTouchKeyboard
+Imports Ralletor.OneTouchKeyboard
 Imports Ralletor.Runtime.InteropServices
 Imports System.IO
 Imports Ralletor.Windows.Forms

@@ -1,4 +1,4 @@
-﻿''' <summary>ファイル リスト作成</summary>
+''' <summary>ファイル リスト作成</summary>
 Public Class FileList
     Inherits CommandBase
 

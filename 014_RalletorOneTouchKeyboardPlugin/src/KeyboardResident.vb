@@ -1,4 +1,4 @@
-﻿Imports Ralletor.Runtime.InteropServices.NativeMethodManaged
+Imports Ralletor.Runtime.InteropServices.NativeMethodManaged
 Imports Ralletor.Runtime.InteropServices
 
 ''' <summary>

@@ -1,4 +1,4 @@
-﻿Imports System.Globalization
+Imports System.Globalization
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 
