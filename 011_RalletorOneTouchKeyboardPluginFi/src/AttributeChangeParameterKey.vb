@@ -18,11 +18,11 @@ Public NotInheritable Class AttributeChangeParameterKey
     Public Shared ReadOnly CreationTimeChange As String = "1_CreationTimeChangeHidden"
 
     Public Shared ReadOnly LastWriteTime As String = "2_LastWriteTimeHidden"
-    Public Shared ReadOnly LastWriteTimeDisplay As String = "2_LastWriteTimeDisplay"
+    Public Shared ReadOnly LastWriteTimeDisplay As String = "1_LastWriteTimeDisplay"
     Public Shared ReadOnly LastWriteTimeChange As String = "2_LastWriteTimeChangeHidden"
 
     Public Shared ReadOnly LastAccessTime As String = "3_LastAccessTimeHidden"
-    Public Shared ReadOnly LastAccessTimeDisplay As String = "3_LastAccessTimeDisplay"
+    Public Shared ReadOnly LastAccessTimeDisplay As String = "1_LastAccessTimeDisplay"
     Public Shared ReadOnly LastAccessTimeChange As String = "3_LastAccessTimeChangeHidden"
 
     ''' <summary>
