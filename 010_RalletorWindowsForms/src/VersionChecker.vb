@@ -61,7 +61,6 @@ Public NotInheritable Class VersionChecker
         Try
             If e.Cancelled OrElse e.Error IsNot Nothing Then Throw New WebException("version check failed", e.Error)
             Dim doc As New XmlDocument
-            doc.XmlResolver = Nothing
             Using stream = e.Result
                 doc.Load(stream)
             End Using
