@@ -71,7 +71,6 @@ Public Class MouseResident
     End Sub
 
     Public Overrides Sub Shutdown(ByVal setting As System.Collections.Generic.Dictionary(Of String, String))
-        LowLevelMouseProcHooker.RemoveProc(AddressOf LowLevelMouseHookProc)
     End Sub
 
     Public Overrides Function CreateDefaultSetting() As System.Collections.Generic.Dictionary(Of String, String)

@@ -139,15 +139,8 @@ Partial Public Class WindowResident
     ''' <remarks></remarks>
     Public Overrides Sub Shutdown( _
             ByVal setting As System.Collections.Generic.Dictionary(Of String, String))
-        ' Removes the static handler and the hook procedures added in Run.
+        ' Removes the static handler added in Run.
         RemoveHandler SystemEvents.DisplaySettingsChanged, AddressOf Me.SystemEvents_DisplaySettingsChanged
-        CallWndProcHooker.RemoveProc(AddressOf Me.CallWndProc)
-        CallWndProcHooker.RemoveProc(AddressOf Me.CallMsgForGadget)
-        GetMsgProcHooker.RemoveProc(AddressOf Me.GetMsgProc)
-        GetMsgProcHooker.RemoveProc(AddressOf Me.CallMsgForGadget)
-        LowLevelKeyboardProcHooker.RemoveProc(AddressOf Me.LowLevelKeyboardHookProc)
-        LowLevelMouseProcHooker.RemoveProc(AddressOf Me.LowLevelMouseHookProc)
-        Me.windowListTimer.Stop()
     End Sub
 
     ''' <summary>

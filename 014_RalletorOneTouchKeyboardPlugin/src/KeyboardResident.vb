@@ -108,7 +108,6 @@ Public Class KeyboardResident
     End Sub
 
     Public Overrides Sub Shutdown(setting As Dictionary(Of String, String))
-        UnHookIme()
     End Sub
 
     ''' <summary>
