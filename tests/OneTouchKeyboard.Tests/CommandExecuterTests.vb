@@ -47,7 +47,8 @@ Public Class CommandExecuterTests
     Public Class FailCommand
         Inherits TestCommand
         Public Overrides Sub Execute(ByVal param As Dictionary(Of String, String))
-            Throw New InvalidOperationException("failed")
+            ' Fails by throwing, or with id "report" through its Executed event.
+            If param("id") = "report" Then OnExecuted(New ExecutedEventArgs(New InvalidOperationException("failed"))) Else Throw New InvalidOperationException("failed")
         End Sub
     End Class
 
@@ -79,6 +80,10 @@ Public Class CommandExecuterTests
     <Fact>
     Public Sub ErrorStopsTheChainAndIsRaisedFromANestedChain()
         Dim result = Run(New CommandExecuter(True), Entry(New RecordCommand, "1"), Entry(New FailCommand), Entry(New RecordCommand, "2"))
+        Assert.Equal({"1"}, Ran)
+        Assert.Equal("failed", result.Error.Message)
+
+        result = Run(New CommandExecuter(True), Entry(New RecordCommand, "1"), Entry(New FailCommand, "report"), Entry(New RecordCommand, "2"))
         Assert.Equal({"1"}, Ran)
         Assert.Equal("failed", result.Error.Message)
     End Sub
