@@ -129,7 +129,7 @@ Partial Public Class WindowCaptureParameterControl
     End Sub
 
 
-    Private Sub WindowCaptureParameterControl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub ScreenCaptureParameterControl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Parameter.ContainsKey(CaptureParameterKey.OutputType) = True Then
             cmbOutputType.Text = Parameter(CaptureParameterKey.OutputType)
         Else
