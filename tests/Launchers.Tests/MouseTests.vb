@@ -53,9 +53,13 @@ Public Class MouseTests
             Cursor.Position = New Point(750, 500)
             Dim expected = String.Format("PostMessageW(0x{0:x}, 0x20a,", form.Handle.ToInt64())
             Dim lines = LogLines("WIN32STAND_LOG", expected, Sub() NativeMethodManaged.SendMouseWheel(-120))
+            ' A tilt to the left scrolls a window without scroll bars a line left (SB_LINELEFT), by the sign of its delta.
+            Dim left = String.Format("PostMessageW(0x{0:x}, 0x114, 0x0,", form.Handle.ToInt64())
+            Dim tilted = LogLines("WIN32STAND_LOG", left, Sub() NativeMethodManaged.SendMouseHWheel(-120))
             resident.Shutdown(setting)
             GlobalHooker.Uninstall()
             Assert.Contains(lines, Function(l) l.Contains(expected))
+            Assert.Contains(tilted, Function(l) l.Contains(left))
         End Using
     End Sub
 
