@@ -59,7 +59,7 @@ Public Class ToolStripDelayImageMenuItem
         Try
             fontsPath = String.Empty
             If ToolStripDelayImageMenuItem.isWindows7Over Then
-                Using ShellItem As New Runtime.InteropServices.ShellItem(Runtime.InteropServices.NativeMethod.CSIDL.CSIDL_FONTS)
+                Using ShellItem As New Runtime.InteropServices.ShellItem(Runtime.InteropServices.NativeMethod.CSIDL.Fonts)
                     fontsPath = ShellItem.Path.ToUpper
                 End Using
             End If

@@ -353,7 +353,7 @@ Friend NotInheritable Class WindowHelper
         ElseIf IsMinimized(handle) Then
             showCmd = SW.SW_MINIMIZE
         Else
-            showCmd = SW.SW_SHOWNORMAL
+            showCmd = SW.SW_NORMAL
         End If
         Dim restoreBounds As Rectangle = GetWindowRestoreBounds(handle)
 
@@ -474,7 +474,7 @@ Friend NotInheritable Class WindowHelper
     ''' resized, and callers cannot tell the two apart.
     ''' </summary>
     Public Shared Function GetSizeChangeableForegroundWindow() As IntPtr
-        Dim handle As IntPtr = Runtime.InteropServices.NativeMethodManaged.GetForegroundWindow()
+        Dim handle As IntPtr = GetForegroundWindow()
         If handle = IntPtr.Zero Then
             Return IntPtr.Zero
         End If

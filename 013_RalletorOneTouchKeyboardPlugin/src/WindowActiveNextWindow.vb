@@ -100,7 +100,7 @@ Public Class WindowActiveNextWindow
         ''アクティブにするウィンドウの決定
         If NativeMethodManaged.IsMinimized(nextHandle) Then
             ''最小化ならば最小化を解除してからアクティブ化
-            NativeMethod.ShowWindow(nextHandle, NativeMethod.SW.SW_RESTORE)
+            NativeMethod.ShowWindow(nextHandle, NativeMethod.SW.RESTORE)
             ' A minimized window is restored with SW RESTORE first, so it appears on screen
             ' instead of staying minimized. Any other window is only brought to the
             ' foreground.

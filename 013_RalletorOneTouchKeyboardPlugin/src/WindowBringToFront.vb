@@ -120,7 +120,7 @@ Public Class WindowBringToFront
         End If
 
         If NativeMethodManaged.IsMinimized(handle) Then
-            NativeMethod.ShowWindow(handle, NativeMethod.SW.SW_RESTORE)
+            NativeMethod.ShowWindow(handle, NativeMethod.SW.RESTORE)
             NativeMethodManaged.SetForegroundWindow(handle)
         Else
             NativeMethodManaged.SetForegroundWindow(handle)

@@ -69,7 +69,7 @@ Public Class WindowClose : Inherits CommandBase
        
         ' PostMessage only queues WM_CLOSE and returns at once; the window may still ask the user
         ' or refuse to close, and this command does not wait for that.
-        NativeMethod.PostMessage(hwndFgWin, NativeMethod.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
+        NativeMethod.PostMessage(hwndFgWin, NativeMethod.Message.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
 
         OnExecuted(ExecutedEventArgs.Empty)
     End Sub

@@ -353,7 +353,7 @@ Public Class WindowListGadget
     Private Sub ActiveWindow(ByVal h As IntPtr)
         If NativeMethodManaged.IsMinimized(h) Then
             'ウィンドウを復元してアクティブにする
-            NativeMethod.ShowWindow(h, NativeMethod.SW.SW_RESTORE)
+            NativeMethod.ShowWindow(h, NativeMethod.SW.RESTORE)
             NativeMethodManaged.SetForegroundWindow(h)
         Else
             NativeMethodManaged.SetForegroundWindow(h)
@@ -461,7 +461,7 @@ Public Class WindowListGadget
 
                 If underWindowHandle = IntPtr.Zero Then Exit Sub
 
-                NativeMethod.SetWindowPos(underWindowHandle, NativeMethod.HWND_BOTTOM, 0, 0, 0, 0, NativeMethod.SWP.SWP_NOMOVE Or NativeMethod.SWP.SWP_NOSIZE)
+                NativeMethod.SetWindowPos(underWindowHandle, NativeMethod.HWND_BOTTOM, 0, 0, 0, 0, NativeMethod.SWP.NOMOVE Or NativeMethod.SWP.NOSIZE)
                 ActiveWindow(topWindowHandle)
             Else
                 Exit Sub
@@ -544,7 +544,7 @@ Public Class WindowListGadget
             Dim windowRect As Rectangle = NativeMethodManaged.GetWindowBounds(menuWindow)
             If Not info.IsModifiedBounds(windowRect) Then info.Bounds = windowRect
         End If
-        NativeMethod.ShowWindow(menuWindow, NativeMethod.SW.SW_MINIMIZE)
+        NativeMethod.ShowWindow(menuWindow, NativeMethod.SW.MINIMIZE)
     End Sub
 
     Private Sub 最大化ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 最大化ToolStripMenuItem.Click
@@ -553,7 +553,7 @@ Public Class WindowListGadget
             Dim windowRect As Rectangle = NativeMethodManaged.GetWindowBounds(menuWindow)
             If Not info.IsModifiedBounds(windowRect) Then info.Bounds = windowRect
         End If
-        NativeMethod.ShowWindow(menuWindow, NativeMethod.SW.SW_MAXIMIZE)
+        NativeMethod.ShowWindow(menuWindow, NativeMethod.SW.MAXIMIZE)
     End Sub
 
     Private Sub 常に手前に表示するToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 常に手前に表示するToolStripMenuItem.Click

@@ -83,7 +83,7 @@ Public Class WindowMarkActive3
         ''アクティブにするウィンドウの決定
         If NativeMethodManaged.IsMinimized(handle) Then
             ''最小化ならば最小化を解除してからアクティブ化
-            NativeMethod.ShowWindow(handle, NativeMethod.SW.SW_RESTORE)
+            NativeMethod.ShowWindow(handle, NativeMethod.SW.RESTORE)
             ' A minimized window is restored with SW RESTORE before activation so it appears
             ' on screen. Any other window is only brought to the foreground.
             NativeMethodManaged.SetForegroundWindow(handle)

@@ -1439,7 +1439,7 @@ Partial Public Class WindowResident
                 Me.windowListTimer.Stop()
                 Me.windowListTimer.Start()
                 Exit Select
-            Case NativeMethod.WM_CLOSE
+            Case NativeMethod.Msg.WM_CLOSE
                 Me.windowListTimer.Stop()
                 Me.windowListTimer.Start()
                 ' Window handles can be reused after a window is destroyed, so the cached state of

@@ -1340,7 +1340,7 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub CloseWindow(ByVal wi As WindowInfo)
         ' PostMessage queues WM_CLOSE and returns without waiting, so the target can still
         ' prompt or refuse.
-        NativeMethod.PostMessage(wi.Handle, NativeMethod.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
+        NativeMethod.PostMessage(wi.Handle, WM.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
     End Sub
 #End Region
 #Region "OpacityWindow"
@@ -1421,7 +1421,7 @@ Friend NotInheritable Class WindowResidentCommands
         ' ToArray enumerates a copy, so the list itself is not iterated while messages are
         ' posted.
         For Each handle As IntPtr In closeWindows.ToArray()
-            NativeMethod.PostMessage(handle, NativeMethod.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
+            NativeMethod.PostMessage(handle, WM.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
         Next
     End Sub
     Shared closeWindows As New List(Of IntPtr)()

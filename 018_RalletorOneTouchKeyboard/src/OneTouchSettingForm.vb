@@ -1867,7 +1867,7 @@ Public Partial Class OneTouchSettingForm
                 With shortcut
                     .Description = "ワンタッチでコマンドを実行します。"
                     .TargetPath = Application.ExecutablePath
-                    .ShowCommand = Ralletor.IO.SW.Show_Normal
+                    .ShowCommand = Ralletor.IO.SW.NORMAL
                     .WorkingDirectory = Application.StartupPath
                     .Save(App.StartupFilePath)
                 End With

@@ -54,8 +54,8 @@ Public Class BringToFrontOneTouchBarCommand : Inherits CommandBase
             ' Setting HWND_TOPMOST and then HWND_NOTOPMOST lifts the bar to the top of the z-order
             ' but leaves it non-topmost. NOMOVE, NOSIZE and NOACTIVATE keep its position, size and
             ' focus unchanged.
-            NativeMethod.SetWindowPos(setting.OneTouchBar.Handle, NativeMethod.HWND_TOPMOST, 0, 0, 0, 0, NativeMethod.SWP.SWP_NOMOVE Or NativeMethod.SWP.SWP_NOSIZE Or NativeMethod.SWP.SWP_NOACTIVATE)
-            NativeMethod.SetWindowPos(setting.OneTouchBar.Handle, NativeMethod.HWND_NOTOPMOST, 0, 0, 0, 0, NativeMethod.SWP.SWP_NOMOVE Or NativeMethod.SWP.SWP_NOSIZE Or NativeMethod.SWP.SWP_NOACTIVATE)
+            NativeMethod.SetWindowPos(setting.OneTouchBar.Handle, NativeMethod.HWND_TOPMOST, 0, 0, 0, 0, NativeMethod.SWP.NOMOVE Or NativeMethod.SWP.NOSIZE Or NativeMethod.SWP.NOACTIVATE)
+            NativeMethod.SetWindowPos(setting.OneTouchBar.Handle, NativeMethod.HWND_NOTOPMOST, 0, 0, 0, 0, NativeMethod.SWP.NOMOVE Or NativeMethod.SWP.NOSIZE Or NativeMethod.SWP.NOACTIVATE)
         Next
         Me.OnExecuted(ExecutedEventArgs.Empty)
     End Sub

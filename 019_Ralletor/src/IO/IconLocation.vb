@@ -21,6 +21,7 @@ Namespace IO
     ''' <summary>Show command of a shortcut (the SW_* value Windows starts the target with).</summary>
     Public Enum SW As Integer
         Show_Normal = 1
+        NORMAL = 1
     End Enum
 
 End Namespace

@@ -11,6 +11,7 @@ Namespace Runtime.InteropServices
     ''' function itself, the wrapper uses it.
     ''' </summary>
     Public NotInheritable Class NativeMethodManaged
+        Inherits NativeMethodCommon
 
         Private Sub New()
         End Sub
@@ -175,10 +176,6 @@ Namespace Runtime.InteropServices
 
         Private Shared Function GetExStyle(ByVal hWnd As IntPtr) As Long
             Return NativeMethod.GetWindowLongPtr(hWnd, NativeMethod.WindowLongs.GWL_EXSTYLE).ToInt64()
-        End Function
-
-        Public Shared Function GetForegroundWindow() As IntPtr
-            Return NativeMethod.GetForegroundWindow()
         End Function
 
         ''' <summary>Activates the window, also from a process that is not in the foreground.</summary>
