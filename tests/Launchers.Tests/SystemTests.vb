@@ -29,6 +29,29 @@ Public Class SystemTests
     End Sub
 
     <Fact>
+    Public Sub KillProcessMenuListsTheUsersOwnProcessesAndEndsThePickedOne()
+        Dim name = "sleep" & Process.GetCurrentProcess().Id, folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), name & "menu")).FullName
+        Dim path = IO.Path.Combine(folder, name)
+        IO.File.Copy("/bin/sleep", path, True)
+        ' One sleep of this user's own and one of another user's (nobody).
+        Dim own = Started(path, "60"), other = Started("setpriv", "--reuid=65534 --regid=65534 --clear-groups " & path & " 60")
+        Dim command = Create(SystemPlugin, "KillProcess"), param As New Dictionary(Of String, String)
+        Assert.True(command.UseMenu(param))
+        Dim selected As ToolStripItem = Nothing
+        AddHandler command.MenuSelected, Sub(sender, e) selected = e.MenuItem
+        Dim items = command.CreateMenu(param)
+        Assert.DoesNotContain(items, Function(i) CStr(i.Tag) = other.Id.ToString())
+        items.Single(Function(i) CStr(i.Tag) = own.Id.ToString() AndAlso i.Text.StartsWith(name)).PerformClick()
+
+        ' The program runs the picked item as the command again, with the item's tag as MenuTag.
+        Execute(SystemPlugin, "KillProcess", New Dictionary(Of String, String) From {{ParameterKeys.MenuTag, CStr(selected.Tag)}})
+        Assert.True(own.WaitForExit(5000))
+        command.DeleteMenu(param)
+        other.Kill()
+        IO.Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
     Public Sub ServiceListCrossesToTheHelperThroughItsWhitelist()
         Dim list As New List(Of String()) From {New String() {"cron", "再起動", ""}}
         Dim helper = Assembly.LoadFrom(IO.Path.Combine(Root, "004_RalletorOneTouchKeyboardPluginOp", "src", "bin", "Debug", "OperationService.exe"))
@@ -41,24 +64,38 @@ Public Class SystemTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The helper program operates the services of the stand-in service manager's table and the command shows its answer:
+    ''' completion, or the services it could not operate.
+    ''' </summary>
     <Fact>
-    Public Sub ServiceCommandHandsTheListToTheHelperProgram()
-        Dim list = CommandHelper.ToBase64(New List(Of String()) From {New String() {"cron", "再起動", ""}})
-        Dim log = Environment.GetEnvironmentVariable("WIN32STAND_LOG")
-        Dim start = If(IO.File.Exists(log), New IO.FileInfo(log).Length, 0L)
-        Execute(SystemPlugin, "OperationService", New Dictionary(Of String, String) From {{"0_ServiceListHidden", list}})
-        ' The helper, started with the form's handle and message id, asks for the list; the form answers with WM_COPYDATA.
-        Dim until = DateTime.Now.AddSeconds(20), lines As String() = {}
-        Do Until lines.Any(Function(l) l.Contains("WM_COPYDATA, 0x8000")) OrElse DateTime.Now > until
+    Public Sub ServiceCommandOperatesTheServicesThroughTheHelperProgram()
+        Dim table = IO.Path.Combine(Environment.GetEnvironmentVariable("SystemRoot"), "services.txt"), saved = IO.File.ReadAllLines(table)
+        IO.File.WriteAllLines(table, {"Up" & vbTab & "Up Service" & vbTab & "Stopped" & vbTab & "True" & vbTab & "True",
+                                      "Down" & vbTab & "Down Service" & vbTab & "Running" & vbTab & "True" & vbTab & "True",
+                                      "Rest" & vbTab & "Rest Service" & vbTab & "Running" & vbTab & "True" & vbTab & "True"})
+        Try
+            Assert.Equal("サービスの操作を完了しました。", Operate({"Up Service", "開始"}, {"Down", "停止"}, {"Rest", "一時停止"}))
+            Assert.Equal({"Running", "Stopped", "Paused"}, IO.File.ReadAllLines(table).Select(Function(l) l.Split(vbTab(0))(2)))
+            Assert.Equal("次のサービスの操作に失敗しました。" & vbCrLf & "Gone" & Environment.NewLine & "  存在しません。" & Environment.NewLine, Operate({"Rest", "再開"}, {"Gone", "開始"}))
+            Assert.Equal("Running", IO.File.ReadAllLines(table)(2).Split(vbTab(0))(2))
+        Finally
+            IO.File.WriteAllLines(table, saved)
+        End Try
+    End Sub
+
+    ''' <summary>Runs the service command on the services and operations given, and waits for the balloon it shows.</summary>
+    Private Shared Function Operate(ParamArray services As String()()) As String
+        Dim text As String = Nothing
+        BalloonTip.Register(Sub(timeout, title, message, icon) text = message)
+        Dim list = services.Select(Function(s) New String() {s(0), s(1), ""}).ToList()
+        Execute(SystemPlugin, "OperationService", New Dictionary(Of String, String) From {{"0_ServiceListHidden", CommandHelper.ToBase64(list)}})
+        Dim until = DateTime.Now.AddSeconds(20)
+        Do While text Is Nothing AndAlso DateTime.Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(50)
-            Using stream As New IO.FileStream(log, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite), reader As New IO.StreamReader(stream)
-                stream.Seek(start, IO.SeekOrigin.Begin)
-                lines = reader.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
-            End Using
         Loop
-        Assert.Contains(lines, Function(l) l.Contains("SendMessageW(0x") AndAlso l.Contains(String.Format(", 0x{0:x}, ", CUInt(Ralletor.Runtime.InteropServices.NativeMethod.RegisterWindowMessage("RalletorOneTouchKeyboardOperationServiceForm")))))
-        Assert.Contains(lines, Function(l) l.Contains(String.Format("WM_COPYDATA, 0x8000, {{dwData 0, cbData {0}}}", (list.Length + 1) * 2)))
-    End Sub
+        Return text
+    End Function
 
 End Class
