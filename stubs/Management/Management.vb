@@ -35,7 +35,7 @@ Public Class ManagementObjectSearcher
     ''' <summary>The running processes, one instance each.</summary>
     Public Function [Get]() As ManagementObjectCollection
         If Not query.QueryString.Equals("SELECT * FROM Win32_Process", StringComparison.OrdinalIgnoreCase) Then Throw New NotSupportedException(query.QueryString)
-        Dim ids = Directory.GetDirectories("/proc").Select(Function(d) IO.Path.GetFileName(d)).Where(Function(n) n.All(AddressOf Char.IsDigit))
+        Dim ids = Directory.GetDirectories("/proc").Select(Function(d) Path.GetFileName(d)).Where(Function(n) n.All(AddressOf Char.IsDigit))
         Return New ManagementObjectCollection(ids.Select(Function(n) New ManagementObject(UInteger.Parse(n))).ToList())
     End Function
 
