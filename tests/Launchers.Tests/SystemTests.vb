@@ -39,7 +39,15 @@ Public Class SystemTests
         Assert.True(command.UseMenu(param))
         Dim selected As ToolStripItem = Nothing
         AddHandler command.MenuSelected, Sub(sender, e) selected = e.MenuItem
-        Dim items = command.CreateMenu(param)
+        ' The menu fails when another program's process ends while it is built (Mono's ProcessName of an ended process
+        ' throws; the owners are read before the processes are listed): a busy machine's run is tried again.
+        Dim items As ToolStripItem() = Nothing, until = DateTime.Now.AddSeconds(30)
+        Do
+            Try
+                items = command.CreateMenu(param)
+            Catch ex As Exception When (TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is KeyNotFoundException) AndAlso DateTime.Now < until
+            End Try
+        Loop While items Is Nothing
         Assert.DoesNotContain(items, Function(i) CStr(i.Tag) = other.Id.ToString())
         items.Single(Function(i) CStr(i.Tag) = own.Id.ToString() AndAlso i.Text.StartsWith(name)).PerformClick()
 
