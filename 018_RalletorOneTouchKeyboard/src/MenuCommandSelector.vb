@@ -99,6 +99,8 @@ Public Class MenuCommandSelector
         RemoveHandler Me.commandSetting.Command.MenuSelected, AddressOf Command_MenuSelected
         Me.commandSetting.Command.DeleteMenu(Me.commandSetting.Parameter)
         MainBackgroundForm.GetInstance().Hide()
+        ' The menu and the items made for this showing go with it (their windows too), once its own events are done.
+        MainBackgroundForm.GetInstance().BeginInvoke(New MethodInvoker(Sub() DisposeMenu(Me.selectMenu)))
 
         If Me.selectedSetting Is Nothing Then
             RaiseEvent MenuSelected(Me, New MenuSelectedEventArgs(True))
@@ -112,6 +114,16 @@ Public Class MenuCommandSelector
     ''' Any other item belongs to the menu of the nearest command above it, which runs with the item's
     ''' Tag as ParameterKeys.MenuTag.
     ''' </summary>
+    ' Disposes a menu with its items' drop-downs, as .NET's Dispose does (Mono's leaves the drop-downs and their windows).
+    Private Shared Sub DisposeMenu(ByVal menu As ToolStrip)
+        For Each item As ToolStripItem In menu.Items
+            If TypeOf item Is ToolStripDropDownItem AndAlso DirectCast(item, ToolStripDropDownItem).HasDropDownItems Then
+                DisposeMenu(DirectCast(item, ToolStripDropDownItem).DropDown)
+            End If
+        Next
+        menu.Dispose()
+    End Sub
+
     Private Function CreateCommandSetting(ByVal item As ToolStripItem) As CommandSetting
         If TypeOf item.Tag Is CommandSetting Then Return DirectCast(item.Tag, CommandSetting)
         If TypeOf item.Tag Is Plugin.CommandBase Then Return CreateCommandSetting(DirectCast(item.Tag, Plugin.CommandBase), New Dictionary(Of String, String))

@@ -196,6 +196,8 @@ Public Class CommandMenuCommand : Inherits CommandBase
         For Each menu As ToolStripMenuItem In dropDownMenuItems
             RemoveHandler menu.DropDownOpening, AddressOf MenuItem_DropDownOpening
         Next
+        ' Mono gives the sorting parent's drop-down a window of its own at once; it goes with the menu.
+        tempToolStrip.DropDown.Dispose()
     End Sub
 #End Region
 End Class
