@@ -83,7 +83,10 @@ void stand_log(const char *fmt, ...)
     if (!path || !*path)
         return;
     pthread_mutex_lock(&log_mutex);
-    FILE *f = fopen(path, "a");
+    /* Opened once: a line is one write at the end of the file (setvbuf, fflush), as cheap as a call should be. */
+    static FILE *f;
+    if (!f && (f = fopen(path, "a")))
+        setvbuf(f, NULL, _IOFBF, 16384);
     if (f) {
         struct timeval tv;
         struct tm tm;
@@ -104,18 +107,49 @@ void stand_log(const char *fmt, ...)
             else
                 fputc(*c, f);
         fputc('\n', f);
-        fclose(f);
+        fflush(f);
     }
     pthread_mutex_unlock(&log_mutex);
+}
+
+/* Window facts that hold while the window tree stays as it is (the frame, the top-level, a Mono form's
+   client of a window): each kind keeps its last answers for window ids, until the watch thread sees
+   a top-level window created, destroyed, reparented, mapped or unmapped. */
+static struct { Window w, value; unsigned gen; } memos[3][4093];
+static unsigned tree_gen = 1;
+
+void stand_tree_changed(void) { __sync_fetch_and_add(&tree_gen, 1); }
+
+unsigned stand_tree_generation(void) { return __sync_fetch_and_add(&tree_gen, 0); }
+
+int stand_recall(int kind, Window w, Window *value)
+{
+    stand_lock();
+    int known = memos[kind][w % 4093].w == w && memos[kind][w % 4093].gen == stand_tree_generation();
+    if (known)
+        *value = memos[kind][w % 4093].value;
+    stand_unlock();
+    return known;
+}
+
+void stand_remember(int kind, Window w, Window value, unsigned gen)
+{
+    stand_lock();
+    memos[kind][w % 4093].w = w;
+    memos[kind][w % 4093].value = value;
+    memos[kind][w % 4093].gen = gen;
+    stand_unlock();
 }
 
 Window stand_frame(Window w)
 {
     Display *d = stand_display();
-    if (!d || !w)
-        return w;
+    Window cur = w;
+    if (!d || !w || stand_recall(0, w, &cur))
+        return cur;
     stand_lock();
-    Window root = DefaultRootWindow(d), cur = w;
+    unsigned gen = stand_tree_generation();
+    Window root = DefaultRootWindow(d);
     for (;;) {
         Window r, parent, *kids = NULL;
         unsigned int n;
@@ -125,8 +159,10 @@ Window stand_frame(Window w)
         }
         if (kids)
             XFree(kids);
-        if (parent == root || parent == 0)
+        if (parent == root || parent == 0) {
+            stand_remember(0, w, cur, gen);
             break;
+        }
         cur = parent;
     }
     stand_unlock();
@@ -151,17 +187,21 @@ int stand_has_property(Window w, const char *name)
 Window stand_toplevel(Window w)
 {
     Display *d = stand_display();
-    if (!d || !w)
-        return w;
+    Window top = w;
+    if (!d || !w || stand_recall(1, w, &top))
+        return top;
     stand_lock();
-    Window frame = stand_frame(w), top = frame, r, p, *kids = NULL;
+    unsigned gen = stand_tree_generation();
+    Window frame = stand_frame(w), r, p, *kids = NULL;
     unsigned int n = 0;
+    top = frame;
     if (!stand_has_property(frame, "WM_STATE") && XQueryTree(d, frame, &r, &p, &kids, &n))
         for (unsigned int i = 0; i < n && top == frame; i++)
             if (stand_has_property(kids[i], "WM_STATE"))
                 top = kids[i];
     if (kids)
         XFree(kids);
+    stand_remember(1, w, top, gen);
     stand_unlock();
     return top;
 }

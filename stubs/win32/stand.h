@@ -32,6 +32,13 @@ void stand_log(const char *fmt, ...);
 Window stand_toplevel(Window w);
 /* Whether window w has the property named name. */
 int stand_has_property(Window w, const char *name);
+/* Memos of window facts (kind 0 stand_frame, 1 stand_toplevel, 2 a Mono form's client): whether the
+   value for w is known since the window tree last changed; keeps one computed at generation gen. */
+int stand_recall(int kind, Window w, Window *value);
+void stand_remember(int kind, Window w, Window value, unsigned gen);
+unsigned stand_tree_generation(void);
+/* Forgets the memos: a top-level window was created, destroyed, reparented, mapped or unmapped (windows.c). */
+void stand_tree_changed(void);
 /* The root's child that holds w (a window manager's frame when one runs), or w itself. */
 Window stand_frame(Window w);
 /* Delivers a window message to a window of a Mono process: a ClientMessage of type

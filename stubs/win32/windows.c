@@ -164,14 +164,18 @@ static int is_layer(Window w) { return stand_has_property(w, "_WIN32STAND_LAYER"
 static Window mono_client(Window top)
 {
     Window *kids = NULL, client = 0;
-    unsigned int n = 0;
-    if (stand_has_property(top, "WM_CLASS") || !parent_of(top, &kids, &n))
-        return 0;
+    unsigned int n = 0, gen = stand_tree_generation();
+    if (stand_recall(2, top, &client))
+        return client;
+    int classed = stand_has_property(top, "WM_CLASS");
     /* Mono maps the client at Mono's frame offset first and moves it to (0,0) a moment later. */
-    if (n == 1 && !is_layer(kids[0]))
+    if (!classed && parent_of(top, &kids, &n) && n == 1 && !is_layer(kids[0]))
         client = kids[0];
     if (kids)
         XFree(kids);
+    /* A Mono window is known once its client is there. */
+    if (classed || n)
+        stand_remember(2, top, client, gen);
     return client;
 }
 
@@ -354,14 +358,19 @@ static void raise_topmost(void)
         return;
     int seen_topmost = 0, covered = 0;
     for (unsigned int i = 0; i < n; i++) {
+        /* A hidden window covers nothing, and a topmost one is raised when it is mapped. */
+        if (!is_viewable(kids[i])) {
+            kids[i] = 0;
+            continue;
+        }
         int top = topmost_of(kids[i]);
         if (top)
             seen_topmost = 1;
-        else if (seen_topmost && is_viewable(kids[i]))
+        else if (seen_topmost)
             covered = 1;
     }
     for (unsigned int i = 0; i < n && covered; i++)
-        if (topmost_of(kids[i]))
+        if (kids[i] && topmost_of(kids[i]))
             XRaiseWindow(d, kids[i]);
     if (kids)
         XFree(kids);
@@ -380,6 +389,9 @@ static void *watch(void *unused)
     for (;;) {
         XEvent ev;
         XNextEvent(w, &ev);
+        if (ev.type == CreateNotify || ev.type == DestroyNotify || ev.type == ReparentNotify || ev.type == MapNotify ||
+            ev.type == UnmapNotify)
+            stand_tree_changed();
         if (ev.type == ClientMessage && ev.xclient.message_type == state &&
             ((Atom)ev.xclient.data.l[1] == above || (Atom)ev.xclient.data.l[2] == above)) {
             stand_lock();
@@ -821,10 +833,17 @@ BOOL ShowWindow(HWND h, int cmd)
 static int show_state(HWND h, Window top)
 {
     wstate s;
+    long list[32];
+    int n = get_cardinals(top, "_NET_WM_STATE", list, 32), hidden = 0, horz = 0, vert = 0;
+    for (int i = 0; i < n; i++) {
+        hidden |= (Atom)list[i] == atom("_NET_WM_STATE_HIDDEN");
+        horz |= (Atom)list[i] == atom("_NET_WM_STATE_MAXIMIZED_HORZ");
+        vert |= (Atom)list[i] == atom("_NET_WM_STATE_MAXIMIZED_VERT");
+    }
     state_get(top, &s);
-    if (s.show == ST_MIN || has_atom(top, "_NET_WM_STATE", "_NET_WM_STATE_HIDDEN"))
+    if (s.show == ST_MIN || hidden)
         return ST_MIN;
-    if (s.show == ST_MAX || (has_atom(top, "_NET_WM_STATE", "_NET_WM_STATE_MAXIMIZED_HORZ") && has_atom(top, "_NET_WM_STATE", "_NET_WM_STATE_MAXIMIZED_VERT")))
+    if (s.show == ST_MAX || (horz && vert))
         return ST_MAX;
     return ST_NORMAL;
 }
