@@ -1077,11 +1077,14 @@ static long exstyle_of(HWND h)
     wstate s;
     state_get(top, &s);
     long ex = s.exstyle & ~(long)WS_EX_TOPMOST;
+    XWindowAttributes a;
     if (topmost_of(top))
         ex |= WS_EX_TOPMOST;
-    /* Tool windows, and panels as the taskbar is one on Windows. */
+    /* Tool windows, panels as the taskbar is one on Windows, and windows X shows outside the window manager
+       (override-redirect: menus, tips, the window manager's own), which are no application windows. */
     if (has_atom(top, "_NET_WM_STATE", "_NET_WM_STATE_SKIP_TASKBAR") || has_atom(top, "_NET_WM_WINDOW_TYPE", "_NET_WM_WINDOW_TYPE_UTILITY") ||
-        has_atom(top, "_NET_WM_WINDOW_TYPE", "_NET_WM_WINDOW_TYPE_DOCK"))
+        has_atom(top, "_NET_WM_WINDOW_TYPE", "_NET_WM_WINDOW_TYPE_DOCK") ||
+        (XGetWindowAttributes(stand_display(), top, &a) && a.override_redirect))
         ex |= WS_EX_TOOLWINDOW;
     return ex;
 }
