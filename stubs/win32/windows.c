@@ -750,6 +750,16 @@ static void map_top(HWND h, Window top)
         XMapWindow(stand_display(), (Window)h);
 }
 
+/* A minimized window: iconified under a window manager, which keeps it, else unmapped. */
+static void iconify(Window top)
+{
+    Display *d = stand_display();
+    if (stand_frame(top) != top)
+        XIconifyWindow(d, top, DefaultScreen(d));
+    else
+        XUnmapWindow(d, top);
+}
+
 static void show_window(HWND h, Window top, int cmd)
 {
     Display *d = stand_display();
@@ -767,10 +777,7 @@ static void show_window(HWND h, Window top, int cmd)
         s.show = ST_MIN;
         state_set(top, &s);
         set_net_state(top, ST_MIN);
-        if (stand_frame(top) != top)
-            XIconifyWindow(d, top, DefaultScreen(d));
-        else
-            XUnmapWindow(d, top);
+        iconify(top);
         break;
     case 3: { /* SW_SHOWMAXIMIZED */
         RECT wa;
@@ -952,7 +959,7 @@ BOOL SetWindowPlacement(HWND h, const WINDOWPLACEMENT *p)
             s.show = ST_MIN;
             state_set(top, &s);
             set_net_state(top, ST_MIN);
-            XUnmapWindow(stand_display(), top);
+            iconify(top);
         } else if (cmd == 3) {
             s.show = ST_NORMAL;
             state_set(top, &s);
