@@ -200,6 +200,29 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
+    ''' A command menu shown through the selector hands on the item chosen and then goes with its items' drop-downs,
+    ''' whose windows would stay otherwise (Mono gives each drop-down one at once).
+    ''' </summary>
+    <Fact()> _
+    Public Sub CommandMenuHandsOnTheChoiceAndGoesWithItsDropDowns()
+        TestApp.Start()
+        Dim first As CommandSetting = Rec("a")
+        Dim bookmark As CommandSetting = TestApp.NewSetting(GetType(BookmarkMenuCommand))
+        bookmark.BookmarkParameter = New List(Of KeyValuePair(Of String, List(Of CommandSetting))) From { _
+            New KeyValuePair(Of String, List(Of CommandSetting))("ルート", New List(Of CommandSetting) From {first}), _
+            New KeyValuePair(Of String, List(Of CommandSetting))("Sub", New List(Of CommandSetting) From {Rec("b")})}
+        Dim items As ToolStripItem() = DirectCast(bookmark.Command, BookmarkMenuCommand).CreateMenu(bookmark)
+        Dim selector As New MenuCommandSelector(bookmark, items, Point.Empty)
+        Dim chosen As Ralletor.OneTouchKeyboard.MenuSelectedEventArgs = Nothing
+        AddHandler selector.MenuSelected, Sub(s, e) chosen = e
+        selector.ShowMenu()
+        Dim subMenu As ToolStripDropDown = DirectCast(items(1), ToolStripMenuItem).DropDown
+        items(0).PerformClick()
+        Assert.True(TestApp.Pump(Function() chosen IsNot Nothing AndAlso subMenu.IsDisposed, 5000))
+        Assert.Same(first, chosen.CommandSetting)
+    End Sub
+
+    ''' <summary>
     ''' The resident finds the screen's outer corners and the edges that no other screen touches, and the tick that
     ''' watches the pointer gives corners no edge.
     ''' </summary>
