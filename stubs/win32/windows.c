@@ -49,6 +49,7 @@
 #define WS_EX_APPWINDOW 0x40000
 #define WS_EX_LAYERED 0x80000
 
+#define WM_PAINT 0xF
 #define WM_CLOSE 0x10
 #define WM_COPYDATA 0x4A
 
@@ -370,11 +371,14 @@ static void raise_topmost(void)
 /* No window manager runs here, so a thread of the stand-in keeps topmost windows above the others
    whoever raises them, and takes a window's _NET_WM_STATE_ABOVE request (Mono's Form.TopMost,
    meant for a window manager) as HWND_TOPMOST. */
+static Display *watching; /* the watch thread's connection */
+
 static void *watch(void *unused)
 {
     Display *w = stand_open_display();
     if (!w)
         return NULL;
+    watching = w;
     Atom state = XInternAtom(w, "_NET_WM_STATE", False), above = XInternAtom(w, "_NET_WM_STATE_ABOVE", False);
     XSelectInput(w, DefaultRootWindow(w), SubstructureNotifyMask);
     for (;;) {
@@ -407,6 +411,21 @@ static void *watch(void *unused)
                 XFlush(d);
             }
             stand_unlock();
+        } else if (ev.type == Expose && ev.xexpose.count == 0) {
+            /* Mono sizes a form's client window (its HWND) only for a show of its own: the top-level of a form
+               the stand-in showed lends it its size (the client's Expose follows). */
+            stand_lock();
+            Display *d = stand_display();
+            int top = stand_toplevel(ev.xexpose.window) == ev.xexpose.window;
+            Window c = top ? mono_client(ev.xexpose.window) : 0;
+            XWindowAttributes ta, ca;
+            if (c && XGetWindowAttributes(d, ev.xexpose.window, &ta) && XGetWindowAttributes(d, c, &ca) &&
+                (ca.width != ta.width - ca.x || ca.height != ta.height - ca.y) && ta.width > ca.x && ta.height > ca.y)
+                XResizeWindow(d, c, ta.width - ca.x, ta.height - ca.y);
+            XFlush(d);
+            stand_unlock();
+            if (!top)
+                stand_post(ev.xexpose.window, WM_PAINT, 0, 0);
         } else if (ev.type == MapNotify || ev.type == ConfigureNotify) {
             stand_lock();
             raise_topmost();
@@ -685,6 +704,9 @@ BOOL SetWindowPos(HWND h, HWND after, int x, int y, int cx, int cy, UINT flags)
         ok = 1;
     }
     stand_unlock();
+    /* A window shown again paints what was invalidated meanwhile (Mono paints no form it did not map itself). */
+    if (ok && (flags & SWP_SHOWWINDOW))
+        stand_post(h, WM_PAINT, 0, 0);
     stand_log("SetWindowPos(0x%lx, %ld, %d, %d, %d, %d, 0x%x) -> %d", (unsigned long)h, (long)after, x, y, cx, cy, flags, ok);
     return ok;
 }
@@ -733,6 +755,13 @@ static void remember_rect(HWND h, wstate *s)
    unmapped until the form's own Show: on Windows the form's HWND is the top-level window itself. */
 static void map_top(HWND h, Window top)
 {
+    /* Windows paints a window it shows wherever it is exposed; Mono paints on Expose only the forms it mapped
+       itself: the watch thread posts WM_PAINT on each Expose of the form, after the Expose reached Mono. */
+    if ((Window)h != top && watching) {
+        XSelectInput(watching, (Window)h, ExposureMask);
+        XSelectInput(watching, top, ExposureMask);
+        XSync(watching, False);
+    }
     XMapWindow(stand_display(), top);
     if ((Window)h != top)
         XMapWindow(stand_display(), (Window)h);
