@@ -183,7 +183,8 @@ Partial Public Class MouseEffectForm
     ''' </summary>
     Private Sub timEffect_Tick(ByVal sender As Object, ByVal e As EventArgs)
         Me.timEffect.Stop()
-        Me.Hide()
+        ' SetWindowPos showed the ring, which Mono's Hide ignores: it is hidden as Hide does it on Windows (SW_HIDE).
+        NativeMethod.ShowWindow(Me.Handle, 0)
     End Sub
 
     ''' <summary>

@@ -218,7 +218,8 @@ Public Class ImeTipForm
             Return
         End If
         If IsVisible Then
-            Hide()
+            ' SetWindowPos showed the tip, which Mono's Hide ignores: it is hidden as Hide does it on Windows (SW_HIDE).
+            NativeMethod.ShowWindow(Me.Handle, 0)
         End If
     End Sub
 

@@ -143,7 +143,8 @@ Public Class NotifyStateForm
 
 	Public Sub HideForm()
 		If (IsNothingOrDisposed()) Then Return
-		If (Me.IsVisible) Then Me.Hide()
+		' SetWindowPos showed the badge, which Mono's Hide ignores: it is hidden as Hide does it on Windows (SW_HIDE).
+		If (Me.IsVisible) Then NativeMethod.ShowWindow(Me.Handle, 0)
 	End Sub
 
 	Public Shared Function CreateNotifyBitmap(
