@@ -90,6 +90,22 @@ Public Class StartupTests
         editForm.Close()
     End Sub
 
+    <Fact>
+    Public Sub NotifyBadgeHidesAfterItsTimeOut()
+        Dim joystickOn = App.HotJoyEnabled
+        Dim command As New JoystickHotkeyCommand()
+        command.Execute(New Dictionary(Of String, String))
+        App.HotJoyEnabled = joystickOn
+        Dim badge = NotifyStateForm.GetInstance()
+        Assert.True(badge.IsVisible)
+        Dim shown = Diagnostics.Stopwatch.StartNew()
+        While badge.IsVisible AndAlso shown.ElapsedMilliseconds < 20000
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.False(badge.IsVisible)
+    End Sub
+
     Private Shared Function Args(ParamArray words As String()) As ReadOnlyCollection(Of String)
         Return New ReadOnlyCollection(Of String)(words)
     End Function
