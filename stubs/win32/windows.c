@@ -10,6 +10,7 @@
 #include "stand.h"
 #include <X11/Xatom.h>
 #include <X11/Xutil.h>
+#include <X11/extensions/shape.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -373,6 +374,28 @@ static void raise_topmost(void)
    meant for a window manager) as HWND_TOPMOST. */
 static Display *watching; /* the watch thread's connection */
 
+/* A form at Opacity 0 is a layered window of alpha 0 on Windows: nothing of it is drawn, clicks pass through it,
+   and a program in the background (the single instance that a later start hands its command line) cannot
+   activate it. Mono sets only _NET_WM_WINDOW_OPACITY, which takes a compositor: here the window gets an empty
+   shape and no input hint (no window manager focuses it). */
+static void clear_transparent(Window w)
+{
+    Display *d = stand_display();
+    Window top = stand_toplevel(w);
+    long opacity;
+    XWMHints *hints;
+    if (get_cardinals(top, "_NET_WM_WINDOW_OPACITY", &opacity, 1) != 1 || opacity != 0)
+        return;
+    XShapeCombineRectangles(d, top, ShapeBounding, 0, 0, NULL, 0, ShapeSet, Unsorted);
+    XShapeCombineRectangles(d, top, ShapeInput, 0, 0, NULL, 0, ShapeSet, Unsorted);
+    if ((hints = XGetWMHints(d, top))) {
+        hints->flags |= InputHint;
+        hints->input = False;
+        XSetWMHints(d, top, hints);
+        XFree(hints);
+    }
+}
+
 static void *watch(void *unused)
 {
     Display *w = stand_open_display();
@@ -422,12 +445,14 @@ static void *watch(void *unused)
             if (c && XGetWindowAttributes(d, ev.xexpose.window, &ta) && XGetWindowAttributes(d, c, &ca) &&
                 (ca.width != ta.width - ca.x || ca.height != ta.height - ca.y) && ta.width > ca.x && ta.height > ca.y)
                 XResizeWindow(d, c, ta.width - ca.x, ta.height - ca.y);
+            else if (!top) /* posted as stand_post does, but no hook runs managed code on this thread */
+                send_client_message(ev.xexpose.window, NoEventMask, ev.xexpose.window, "_SWF_PostMessageAtom", (long)ev.xexpose.window, WM_PAINT, 0);
             XFlush(d);
             stand_unlock();
-            if (!top)
-                stand_post(ev.xexpose.window, WM_PAINT, 0, 0);
         } else if (ev.type == MapNotify || ev.type == ConfigureNotify) {
             stand_lock();
+            if (ev.type == MapNotify)
+                clear_transparent(ev.xmap.window);
             raise_topmost();
             XFlush(stand_display());
             stand_unlock();
