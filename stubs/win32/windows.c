@@ -369,9 +369,6 @@ static void raise_topmost(void)
         XFree(kids);
 }
 
-/* No window manager runs here, so a thread of the stand-in keeps topmost windows above the others
-   whoever raises them, and takes a window's _NET_WM_STATE_ABOVE request (Mono's Form.TopMost,
-   meant for a window manager) as HWND_TOPMOST. */
 static Display *watching; /* the watch thread's connection */
 
 /* A form at Opacity 0 is a layered window of alpha 0 on Windows: nothing of it is drawn, clicks pass through it,
@@ -396,6 +393,9 @@ static void clear_transparent(Window w)
     }
 }
 
+/* No window manager runs here, so a thread of the stand-in keeps topmost windows above the others
+   whoever raises them, and takes a window's _NET_WM_STATE_ABOVE request (Mono's Form.TopMost,
+   meant for a window manager) as HWND_TOPMOST. */
 static void *watch(void *unused)
 {
     Display *w = stand_open_display();
