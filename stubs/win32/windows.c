@@ -10,6 +10,7 @@
 #include "stand.h"
 #include <X11/Xatom.h>
 #include <X11/Xutil.h>
+#include <X11/extensions/shape.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -49,6 +50,7 @@
 #define WS_EX_APPWINDOW 0x40000
 #define WS_EX_LAYERED 0x80000
 
+#define WM_PAINT 0xF
 #define WM_CLOSE 0x10
 #define WM_COPYDATA 0x4A
 
@@ -376,6 +378,30 @@ static void raise_topmost(void)
         XFree(kids);
 }
 
+static Display *watching; /* the watch thread's connection */
+
+/* A form at Opacity 0 is a layered window of alpha 0 on Windows: nothing of it is drawn, clicks pass through it,
+   and a program in the background (the single instance that a later start hands its command line) cannot
+   activate it. Mono sets only _NET_WM_WINDOW_OPACITY, which takes a compositor: here the window gets an empty
+   shape and no input hint (no window manager focuses it). */
+static void clear_transparent(Window w)
+{
+    Display *d = stand_display();
+    Window top = stand_toplevel(w);
+    long opacity;
+    XWMHints *hints;
+    if (get_cardinals(top, "_NET_WM_WINDOW_OPACITY", &opacity, 1) != 1 || opacity != 0)
+        return;
+    XShapeCombineRectangles(d, top, ShapeBounding, 0, 0, NULL, 0, ShapeSet, Unsorted);
+    XShapeCombineRectangles(d, top, ShapeInput, 0, 0, NULL, 0, ShapeSet, Unsorted);
+    if ((hints = XGetWMHints(d, top))) {
+        hints->flags |= InputHint;
+        hints->input = False;
+        XSetWMHints(d, top, hints);
+        XFree(hints);
+    }
+}
+
 /* No window manager runs here, so a thread of the stand-in keeps topmost windows above the others
    whoever raises them, and takes a window's _NET_WM_STATE_ABOVE request (Mono's Form.TopMost,
    meant for a window manager) as HWND_TOPMOST. */
@@ -384,6 +410,7 @@ static void *watch(void *unused)
     Display *w = stand_open_display();
     if (!w)
         return NULL;
+    watching = w;
     Atom state = XInternAtom(w, "_NET_WM_STATE", False), above = XInternAtom(w, "_NET_WM_STATE_ABOVE", False);
     XSelectInput(w, DefaultRootWindow(w), SubstructureNotifyMask);
     for (;;) {
@@ -419,8 +446,25 @@ static void *watch(void *unused)
                 XFlush(d);
             }
             stand_unlock();
+        } else if (ev.type == Expose && ev.xexpose.count == 0) {
+            /* Mono sizes a form's client window (its HWND) only for a show of its own: the top-level of a form
+               the stand-in showed lends it its size (the client's Expose follows). */
+            stand_lock();
+            Display *d = stand_display();
+            int top = stand_toplevel(ev.xexpose.window) == ev.xexpose.window;
+            Window c = top ? mono_client(ev.xexpose.window) : 0;
+            XWindowAttributes ta, ca;
+            if (c && XGetWindowAttributes(d, ev.xexpose.window, &ta) && XGetWindowAttributes(d, c, &ca) &&
+                (ca.width != ta.width - ca.x || ca.height != ta.height - ca.y) && ta.width > ca.x && ta.height > ca.y)
+                XResizeWindow(d, c, ta.width - ca.x, ta.height - ca.y);
+            else if (!top) /* posted as stand_post does, but no hook runs managed code on this thread */
+                send_client_message(ev.xexpose.window, NoEventMask, ev.xexpose.window, "_SWF_PostMessageAtom", (long)ev.xexpose.window, WM_PAINT, 0);
+            XFlush(d);
+            stand_unlock();
         } else if (ev.type == MapNotify || ev.type == ConfigureNotify) {
             stand_lock();
+            if (ev.type == MapNotify)
+                clear_transparent(ev.xmap.window);
             raise_topmost();
             XFlush(stand_display());
             stand_unlock();
@@ -697,6 +741,9 @@ BOOL SetWindowPos(HWND h, HWND after, int x, int y, int cx, int cy, UINT flags)
         ok = 1;
     }
     stand_unlock();
+    /* A window shown again paints what was invalidated meanwhile (Mono paints no form it did not map itself). */
+    if (ok && (flags & SWP_SHOWWINDOW))
+        stand_post(h, WM_PAINT, 0, 0);
     stand_log("SetWindowPos(0x%lx, %ld, %d, %d, %d, %d, 0x%x) -> %d", (unsigned long)h, (long)after, x, y, cx, cy, flags, ok);
     return ok;
 }
@@ -745,6 +792,13 @@ static void remember_rect(HWND h, wstate *s)
    unmapped until the form's own Show: on Windows the form's HWND is the top-level window itself. */
 static void map_top(HWND h, Window top)
 {
+    /* Windows paints a window it shows wherever it is exposed; Mono paints on Expose only the forms it mapped
+       itself: the watch thread posts WM_PAINT on each Expose of the form, after the Expose reached Mono. */
+    if ((Window)h != top && watching) {
+        XSelectInput(watching, (Window)h, ExposureMask);
+        XSelectInput(watching, top, ExposureMask);
+        XSync(watching, False);
+    }
     XMapWindow(stand_display(), top);
     if ((Window)h != top)
         XMapWindow(stand_display(), (Window)h);
