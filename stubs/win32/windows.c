@@ -379,6 +379,7 @@ static void raise_topmost(void)
 }
 
 static Display *watching; /* the watch thread's connection */
+static Window focus_on_map; /* a window activated before it was mapped (activate) */
 
 /* A form at Opacity 0 is a layered window of alpha 0 on Windows: nothing of it is drawn, clicks pass through it,
    and a program in the background (the single instance that a later start hands its command line) cannot
@@ -465,6 +466,10 @@ static void *watch(void *unused)
             stand_lock();
             if (ev.type == MapNotify)
                 clear_transparent(ev.xmap.window);
+            if (ev.type == MapNotify && focus_on_map && is_viewable(focus_on_map)) {
+                XSetInputFocus(stand_display(), focus_on_map, RevertToPointerRoot, CurrentTime);
+                focus_on_map = 0;
+            }
             raise_topmost();
             XFlush(stand_display());
             stand_unlock();
@@ -598,7 +603,9 @@ static void activate(HWND h, Window top)
     if (!topmost_of(top))
         raise_topmost();
     XSync(d, False);
-    if (is_viewable((Window)h))
+    /* A form that Mono is still mapping on its own connection gets the keyboard when it is mapped. */
+    focus_on_map = is_viewable((Window)h) ? 0 : (Window)h;
+    if (!focus_on_map)
         XSetInputFocus(d, (Window)h, RevertToPointerRoot, CurrentTime);
     long w = (long)top;
     XChangeProperty(d, DefaultRootWindow(d), atom("_NET_ACTIVE_WINDOW"), XA_WINDOW, 32, PropModeReplace, (unsigned char *)&w, 1);
