@@ -449,15 +449,16 @@ static void *watch(void *unused)
             stand_unlock();
         } else if (ev.type == Expose && ev.xexpose.count == 0) {
             /* Mono sizes a form's client window (its HWND) only for a show of its own: the top-level of a form
-               the stand-in showed lends it its size (the client's Expose follows). */
+               the stand-in showed lends it its size (the client's Expose follows). A client not at (0,0) is one
+               that Mono is still placing: it is left to Mono. */
             stand_lock();
             Display *d = stand_display();
             int top = stand_toplevel(ev.xexpose.window) == ev.xexpose.window;
             Window c = top ? mono_client(ev.xexpose.window) : 0;
             XWindowAttributes ta, ca;
             if (c && XGetWindowAttributes(d, ev.xexpose.window, &ta) && XGetWindowAttributes(d, c, &ca) &&
-                (ca.width != ta.width - ca.x || ca.height != ta.height - ca.y) && ta.width > ca.x && ta.height > ca.y)
-                XResizeWindow(d, c, ta.width - ca.x, ta.height - ca.y);
+                !ca.x && !ca.y && (ca.width != ta.width || ca.height != ta.height))
+                XResizeWindow(d, c, ta.width, ta.height);
             else if (!top) /* posted as stand_post does, but no hook runs managed code on this thread */
                 send_client_message(ev.xexpose.window, NoEventMask, ev.xexpose.window, "_SWF_PostMessageAtom", (long)ev.xexpose.window, WM_PAINT, 0);
             XFlush(d);
@@ -800,8 +801,10 @@ static void remember_rect(HWND h, wstate *s)
 static void map_top(HWND h, Window top)
 {
     /* Windows paints a window it shows wherever it is exposed; Mono paints on Expose only the forms it mapped
-       itself: the watch thread posts WM_PAINT on each Expose of the form, after the Expose reached Mono. */
-    if ((Window)h != top && watching) {
+       itself: the watch thread posts WM_PAINT on each Expose of a form whose client Mono never mapped, after
+       the Expose reached Mono. */
+    XWindowAttributes a;
+    if ((Window)h != top && watching && XGetWindowAttributes(stand_display(), (Window)h, &a) && a.map_state == IsUnmapped) {
         XSelectInput(watching, (Window)h, ExposureMask);
         XSelectInput(watching, top, ExposureMask);
         XSync(watching, False);
