@@ -380,6 +380,8 @@ static void raise_topmost(void)
 
 static Display *watching; /* the watch thread's connection */
 static Window focus_on_map; /* a window activated before it was mapped (activate) */
+static Window focused_top; /* the top-level the stand-in gave the keyboard last */
+static HWND foreground(void);
 
 /* A form at Opacity 0 is a layered window of alpha 0 on Windows: nothing of it is drawn, clicks pass through it,
    and a program in the background (the single instance that a later start hands its command line) cannot
@@ -446,6 +448,17 @@ static void *watch(void *unused)
                 XChangeProperty(d, DefaultRootWindow(d), atom("_NET_ACTIVE_WINDOW"), XA_WINDOW, 32, PropModeReplace, (unsigned char *)&active, 1);
                 XFlush(d);
             }
+            /* Windows activates the next window when the one that had the keyboard goes (a window manager would). */
+            Window focus;
+            int revert;
+            HWND next;
+            if (gone == focused_top && XGetInputFocus(d, &focus, &revert) && focus <= PointerRoot &&
+                !stand_has_property(DefaultRootWindow(d), "_NET_SUPPORTING_WM_CHECK") && (next = foreground())) {
+                XSetInputFocus(d, (Window)next, RevertToPointerRoot, CurrentTime);
+                XFlush(d);
+            }
+            if (gone == focused_top)
+                focused_top = 0;
             stand_unlock();
         } else if (ev.type == Expose && ev.xexpose.count == 0) {
             /* Mono sizes a form's client window (its HWND) only for a show of its own: the top-level of a form
@@ -606,6 +619,7 @@ static void activate(HWND h, Window top)
     XSync(d, False);
     /* A form that Mono is still mapping on its own connection gets the keyboard when it is mapped. */
     focus_on_map = is_viewable((Window)h) ? 0 : (Window)h;
+    focused_top = top;
     if (!focus_on_map)
         XSetInputFocus(d, (Window)h, RevertToPointerRoot, CurrentTime);
     long w = (long)top;
