@@ -449,16 +449,17 @@ static void *watch(void *unused)
                 XFlush(d);
             }
             /* Windows activates the next window when the one that had the keyboard goes (a window manager would). */
-            Window focus;
-            int revert;
-            HWND next;
-            if (gone == focused_top && XGetInputFocus(d, &focus, &revert) && focus <= PointerRoot &&
-                !stand_has_property(DefaultRootWindow(d), "_NET_SUPPORTING_WM_CHECK") && (next = foreground())) {
-                XSetInputFocus(d, (Window)next, RevertToPointerRoot, CurrentTime);
-                XFlush(d);
-            }
-            if (gone == focused_top)
+            if (gone == focused_top) {
+                Window focus;
+                int revert;
+                HWND next;
                 focused_top = 0;
+                if (XGetInputFocus(d, &focus, &revert) && focus <= PointerRoot &&
+                    !stand_has_property(DefaultRootWindow(d), "_NET_SUPPORTING_WM_CHECK") && (next = foreground())) {
+                    XSetInputFocus(d, (Window)next, RevertToPointerRoot, CurrentTime);
+                    XFlush(d);
+                }
+            }
             stand_unlock();
         } else if (ev.type == Expose && ev.xexpose.count == 0) {
             /* Mono sizes a form's client window (its HWND) only for a show of its own: the top-level of a form
@@ -521,8 +522,6 @@ static int top_hwnds(HWND **out)
     *out = list;
     return m;
 }
-
-static HWND foreground(void);
 
 HWND stand_hwnd_of_top(Window top) { return hwnd_of_top(top); }
 
