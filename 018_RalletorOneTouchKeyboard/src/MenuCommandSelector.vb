@@ -109,11 +109,6 @@ Public Class MenuCommandSelector
         End If
     End Sub
 
-    ''' <summary>
-    ''' An item holds a command setting (bookmark menus) or a command (command menus) to run as it is.
-    ''' Any other item belongs to the menu of the nearest command above it, which runs with the item's
-    ''' Tag as ParameterKeys.MenuTag.
-    ''' </summary>
     ' Disposes a menu with its items' drop-downs, as .NET's Dispose does (Mono's leaves the drop-downs and their windows).
     Private Shared Sub DisposeMenu(ByVal menu As ToolStrip)
         For Each item As ToolStripItem In menu.Items
@@ -124,6 +119,11 @@ Public Class MenuCommandSelector
         menu.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' An item holds a command setting (bookmark menus) or a command (command menus) to run as it is.
+    ''' Any other item belongs to the menu of the nearest command above it, which runs with the item's
+    ''' Tag as ParameterKeys.MenuTag.
+    ''' </summary>
     Private Function CreateCommandSetting(ByVal item As ToolStripItem) As CommandSetting
         If TypeOf item.Tag Is CommandSetting Then Return DirectCast(item.Tag, CommandSetting)
         If TypeOf item.Tag Is Plugin.CommandBase Then Return CreateCommandSetting(DirectCast(item.Tag, Plugin.CommandBase), New Dictionary(Of String, String))
