@@ -101,12 +101,19 @@ Public Class MenuCommandSelector
         MainBackgroundForm.GetInstance().Hide()
         ' The menu and the items made for this showing go with it (their windows too), once its own events are done.
         MainBackgroundForm.GetInstance().BeginInvoke(New MethodInvoker(Sub() DisposeMenu(Me.selectMenu)))
-
-        If Me.selectedSetting Is Nothing Then
-            RaiseEvent MenuSelected(Me, New MenuSelectedEventArgs(True))
-        Else
-            RaiseEvent MenuSelected(Me, New MenuSelectedEventArgs(Me.selectedSetting))
-        End If
+        ' As in CommandExecuter.ExecuteCommand, the choice runs 135 ms after the form is hidden, when the window active
+        ' before the menu is the foreground again; a timer, so that the hide reaches the screen meanwhile (Mono sends it
+        ' from the message loop).
+        Dim wait As New System.Windows.Forms.Timer With {.Interval = 135}
+        AddHandler wait.Tick, Sub()
+                                  wait.Dispose()
+                                  If Me.selectedSetting Is Nothing Then
+                                      RaiseEvent MenuSelected(Me, New MenuSelectedEventArgs(True))
+                                  Else
+                                      RaiseEvent MenuSelected(Me, New MenuSelectedEventArgs(Me.selectedSetting))
+                                  End If
+                              End Sub
+        wait.Start()
     End Sub
 
     ' Disposes a menu with its items' drop-downs, as .NET's Dispose does (Mono's leaves the drop-downs and their windows).
