@@ -622,7 +622,10 @@ static void activate(HWND h, Window top)
     if (!focus_on_map)
         XSetInputFocus(d, (Window)h, RevertToPointerRoot, CurrentTime);
     long w = (long)top;
-    XChangeProperty(d, DefaultRootWindow(d), atom("_NET_ACTIVE_WINDOW"), XA_WINDOW, 32, PropModeReplace, (unsigned char *)&w, 1);
+    /* A window manager sets the active window itself when the focus comes: set ahead of it, it went back to none on
+       the way, and Mono, which follows it, deactivated the form (the command menu closed as it opened). */
+    if (!stand_has_property(DefaultRootWindow(d), "_NET_SUPPORTING_WM_CHECK"))
+        XChangeProperty(d, DefaultRootWindow(d), atom("_NET_ACTIVE_WINDOW"), XA_WINDOW, 32, PropModeReplace, (unsigned char *)&w, 1);
     XFlush(d);
 }
 
