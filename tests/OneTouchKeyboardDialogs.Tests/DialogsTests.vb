@@ -1,6 +1,7 @@
 Imports System.Net
 Imports Ralletor.OneTouchKeyboard
 Imports Ralletor.OneTouchKeyboard.Plugin
+Imports Ralletor.Runtime.InteropServices
 Imports Ralletor.Windows.Forms
 
 Public Class DialogsTests
@@ -220,6 +221,36 @@ Public Class DialogsTests
         items(0).PerformClick()
         Assert.True(TestApp.Pump(Function() chosen IsNot Nothing AndAlso subMenu.IsDisposed, 5000))
         Assert.Same(first, chosen.CommandSetting)
+    End Sub
+
+    ''' <summary>
+    ''' A window command picked from a command menu acts on the window that was active before the menu, not on the
+    ''' program's background form that the menu took the foreground with (the window plug-in as the program loads it).
+    ''' </summary>
+    <Fact()> _
+    Public Sub CommandPickedFromTheMenuActsOnTheWindowActiveBeforeIt()
+        TestApp.Start()
+        Dim plugins As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "Plugin")
+        Dim topMost As Type = Ralletor.IO.PluginReader.GetPlugins(GetType(CommandBase), plugins).SelectMany(Function(p) p.Types).Single(Function(t) t.Name = "WindowTopMost")
+        Dim bookmark As CommandSetting = TestApp.NewSetting(GetType(BookmarkMenuCommand))
+        bookmark.BookmarkParameter = New List(Of KeyValuePair(Of String, List(Of CommandSetting))) From { _
+            New KeyValuePair(Of String, List(Of CommandSetting))("ルート", New List(Of CommandSetting) From {TestApp.NewSetting(topMost)})}
+        Dim other As New Form With {.Text = "other"}
+        other.Show()
+        NativeMethodManaged.SetForegroundWindow(other.Handle)
+        Assert.True(TestApp.Pump(Function() NativeMethodManaged.GetForegroundWindow() = other.Handle, 5000))
+
+        Dim executed As CommandExecutedEventArgs = Nothing
+        Dim commandItem As New ExecuteCommandItem(bookmark, Point.Empty, String.Empty)
+        AddHandler commandItem.CommandExecuted, Sub(s, e) executed = e
+        commandItem.Exeucte()
+        ' The menu's first item is clicked once the menu is on the screen.
+        Assert.True(TestApp.Pump(Function() TypeOf Control.FromHandle(NativeMethod.WindowFromPoint(New Point(30, 10))) Is ContextMenuStrip, 5000))
+        Process.Start("xdotool", "mousemove 30 10 click 1").WaitForExit()
+        Assert.True(TestApp.Pump(Function() executed IsNot Nothing, 5000))
+        Dim onTop As Boolean = NativeMethodManaged.IsTopMost(other.Handle)
+        other.Close()
+        Assert.True(onTop)
     End Sub
 
     ''' <summary>
