@@ -101,19 +101,21 @@ Public Class MenuCommandSelector
         MainBackgroundForm.GetInstance().Hide()
         ' The menu and the items made for this showing go with it (their windows too), once its own events are done.
         MainBackgroundForm.GetInstance().BeginInvoke(New MethodInvoker(Sub() DisposeMenu(Me.selectMenu)))
-
-        If Me.selectedSetting Is Nothing Then
-            RaiseEvent MenuSelected(Me, New MenuSelectedEventArgs(True))
-        Else
-            RaiseEvent MenuSelected(Me, New MenuSelectedEventArgs(Me.selectedSetting))
-        End If
+        ' As in CommandExecuter.ExecuteCommand, the choice runs 135 ms after the form is hidden, when the window active
+        ' before the menu is the foreground again; a timer, so that the hide reaches the screen meanwhile (Mono sends it
+        ' from the message loop).
+        Dim wait As New System.Windows.Forms.Timer With {.Interval = 135}
+        AddHandler wait.Tick, Sub()
+                                  wait.Dispose()
+                                  If Me.selectedSetting Is Nothing Then
+                                      RaiseEvent MenuSelected(Me, New MenuSelectedEventArgs(True))
+                                  Else
+                                      RaiseEvent MenuSelected(Me, New MenuSelectedEventArgs(Me.selectedSetting))
+                                  End If
+                              End Sub
+        wait.Start()
     End Sub
 
-    ''' <summary>
-    ''' An item holds a command setting (bookmark menus) or a command (command menus) to run as it is.
-    ''' Any other item belongs to the menu of the nearest command above it, which runs with the item's
-    ''' Tag as ParameterKeys.MenuTag.
-    ''' </summary>
     ' Disposes a menu with its items' drop-downs, as .NET's Dispose does (Mono's leaves the drop-downs and their windows).
     Private Shared Sub DisposeMenu(ByVal menu As ToolStrip)
         For Each item As ToolStripItem In menu.Items
@@ -124,6 +126,11 @@ Public Class MenuCommandSelector
         menu.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' An item holds a command setting (bookmark menus) or a command (command menus) to run as it is.
+    ''' Any other item belongs to the menu of the nearest command above it, which runs with the item's
+    ''' Tag as ParameterKeys.MenuTag.
+    ''' </summary>
     Private Function CreateCommandSetting(ByVal item As ToolStripItem) As CommandSetting
         If TypeOf item.Tag Is CommandSetting Then Return DirectCast(item.Tag, CommandSetting)
         If TypeOf item.Tag Is Plugin.CommandBase Then Return CreateCommandSetting(DirectCast(item.Tag, Plugin.CommandBase), New Dictionary(Of String, String))
