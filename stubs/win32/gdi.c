@@ -1,7 +1,8 @@
 /* Stand-in for Windows on this machine (no Windows here): gdi32 device contexts and user32 layered
    windows. A DC is a small record of this library; an HBITMAP is what Mono's Bitmap.GetHbitmap
-   gives, a libgdiplus GpBitmap, read through libgdiplus.so.0. UpdateLayeredWindow paints the bitmap
-   into a child X window of the form (marked _WIN32STAND_LAYER, taking no input) as its background
+   gives, a libgdiplus GpBitmap, read through libgdiplus.so.0. UpdateLayeredWindow gives the whole window the
+   bitmap's point and size and paints the bitmap into a child X window of the top-level window at (0,0), above the
+   form's client window wherever Mono puts that (marked _WIN32STAND_LAYER, taking no input), as its background
    pixmap, so the X server paints it again on every Expose and the form's own painting stays below it; transparent
    pixels are cut out of the top-level window with the SHAPE extension, the others are blended on
    black, as a premultiplied bitmap shows. */
@@ -232,7 +233,7 @@ static Window layer_of(Display *d, Window parent, int w, int h)
     return layer;
 }
 
-static void paint_layer(Display *d, HWND hwnd, const uint32_t *px, int w, int h, const BLENDFUNCTION *blend,
+static void paint_layer(Display *d, Window top, const uint32_t *px, int w, int h, const BLENDFUNCTION *blend,
                         uint32_t key, DWORD flags)
 {
     int screen = DefaultScreen(d);
@@ -260,17 +261,13 @@ static void paint_layer(Display *d, HWND hwnd, const uint32_t *px, int w, int h,
     XPutImage(d, pm, gc, img, 0, 0, 0, 0, w, h);
     XFreeGC(d, gc);
     XDestroyImage(img); /* frees out */
-    Window layer = layer_of(d, (Window)hwnd, w, h);
+    Window layer = layer_of(d, top, w, h);
     XSetWindowBackgroundPixmap(d, layer, pm);
     XFreePixmap(d, pm);
     XClearWindow(d, layer);
-    Window top = stand_toplevel((Window)hwnd);
-    int sx = 0, sy = 0;
-    Window child;
-    XTranslateCoordinates(d, (Window)hwnd, top, 0, 0, &sx, &sy, &child);
     if (cut) {
         Pixmap shape = XCreateBitmapFromData(d, top, (char *)mask, w, h);
-        XShapeCombineMask(d, top, ShapeBounding, sx, sy, shape, ShapeSet);
+        XShapeCombineMask(d, top, ShapeBounding, 0, 0, shape, ShapeSet);
         XFreePixmap(d, shape);
     } else
         XShapeCombineMask(d, top, ShapeBounding, 0, 0, None, ShapeSet);
@@ -289,7 +286,7 @@ BOOL UpdateLayeredWindow(HWND h, void *hdcDst, const POINT *dst, const SIZE *siz
     if (d && h) {
         Window top = stand_toplevel((Window)h);
         if (dst || size)
-            stand_place(h, top, dst ? dst->x : 0, dst ? dst->y : 0, size ? size->cx : 0, size ? size->cy : 0, dst != NULL,
+            stand_place(top, dst ? dst->x : 0, dst ? dst->y : 0, size ? size->cx : 0, size ? size->cy : 0, dst != NULL,
                         size != NULL);
         if (px) {
             int ox = src ? src->x : 0, oy = src ? src->y : 0;
@@ -300,7 +297,7 @@ BOOL UpdateLayeredWindow(HWND h, void *hdcDst, const POINT *dst, const SIZE *siz
                 uint32_t *part = malloc((size_t)cw * ch * 4);
                 for (int y = 0; y < ch; y++)
                     memcpy(part + (size_t)y * cw, px + (size_t)(y + oy) * w + ox, (size_t)cw * 4);
-                paint_layer(d, h, part, cw, ch, blend, key, flags);
+                paint_layer(d, top, part, cw, ch, blend, key, flags);
                 free(part);
                 ok = 1;
             }

@@ -57,9 +57,9 @@ void stand_work_area(RECT *r);
 void stand_add_exstyle(HWND h, long bits);
 /* The X keysym of a Windows virtual-key code, NoSymbol (0) for none (input.c). */
 KeySym stand_vk_keysym(UINT vk);
-/* Moves and/or sizes the top-level window top of HWND h so that h's window rectangle becomes
-   (x, y, w, h); for a Mono form the frame Mono assumes is kept (windows.c). */
-void stand_place(HWND h, Window top, int x, int y, int w, int hh, int move, int size);
+/* Moves and/or sizes the top-level window top (its frame under a window manager) to (x, y, w, h): a
+   layered window's picture is the whole window (windows.c). */
+void stand_place(Window top, int x, int y, int w, int hh, int move, int size);
 /* A function of libgdiplus.so.0 (Mono's System.Drawing: an HBITMAP or HICON here is a GpBitmap), NULL if missing (gdi.c). */
 void *stand_gdip(const char *name);
 /* The small (or big) icon of a window as an HICON (a GpBitmap), from its _NET_WM_ICON; NULL if none (shell.c). */

@@ -170,15 +170,27 @@ static Window mono_client(Window top)
     if (stand_recall(2, top, &client))
         return client;
     int classed = stand_has_property(top, "WM_CLASS");
-    /* Mono maps the client at Mono's frame offset first and moves it to (0,0) a moment later. */
-    if (!classed && parent_of(top, &kids, &n) && n == 1 && !is_layer(kids[0]))
-        client = kids[0];
+    /* Mono maps the client at Mono's frame offset first and moves it to (0,0) a moment later. The other child a
+       form may have is the picture of UpdateLayeredWindow (gdi.c). */
+    if (!classed && parent_of(top, &kids, &n) && (n == 1 || n == 2) && is_layer(kids[0]) + is_layer(kids[n - 1]) == (int)n - 1)
+        client = kids[is_layer(kids[0])];
     if (kids)
         XFree(kids);
     /* A Mono window is known once its client is there. */
     if (classed || n)
         stand_remember(2, top, client, gen);
     return client;
+}
+
+/* Mono raises the client window of a topmost form as it maps it: the picture of UpdateLayeredWindow goes back above it. */
+static void raise_layer(Window top)
+{
+    Window *kids = NULL;
+    unsigned int n = 0;
+    if (parent_of(top, &kids, &n) && n == 2 && is_layer(kids[0]))
+        XRaiseWindow(stand_display(), kids[0]);
+    if (kids)
+        XFree(kids);
 }
 
 /* The HWND of an X top-level window (or of the frame a window manager put around it). */
@@ -345,9 +357,9 @@ static void place(HWND h, Window top, int x, int y, int w, int hh, int move, int
         XResizeWindow(d, top, nw, nh);
 }
 
-void stand_place(HWND h, Window top, int x, int y, int w, int hh, int move, int size)
+void stand_place(Window top, int x, int y, int w, int hh, int move, int size)
 {
-    place(norm(h), top, x, y, w, hh, move, size);
+    place(top, top, x, y, w, hh, move, size);
 }
 
 /* Raises the topmost windows when a window that is not topmost lies above one of them. */
@@ -479,8 +491,10 @@ static void *watch(void *unused)
             stand_unlock();
         } else if (ev.type == MapNotify || ev.type == ConfigureNotify) {
             stand_lock();
-            if (ev.type == MapNotify)
+            if (ev.type == MapNotify) {
                 clear_transparent(ev.xmap.window);
+                raise_layer(stand_toplevel(ev.xmap.window));
+            }
             if (ev.type == MapNotify && focus_on_map && is_viewable(focus_on_map)) {
                 XSetInputFocus(stand_display(), focus_on_map, RevertToPointerRoot, CurrentTime);
                 focus_on_map = 0;
