@@ -15,6 +15,7 @@
 #include <stdlib.h>
 #include <string.h>
 #include <fcntl.h>
+#include <dlfcn.h>
 #include <unistd.h>
 #include <sys/mman.h>
 #include <pthread.h>
@@ -46,6 +47,7 @@
 #define WS_CHILD 0x40000000
 #define WS_POPUP 0x80000000
 #define WS_EX_TOPMOST 0x8
+#define WS_EX_TRANSPARENT 0x20
 #define WS_EX_TOOLWINDOW 0x80
 #define WS_EX_APPWINDOW 0x40000
 #define WS_EX_LAYERED 0x80000
@@ -823,6 +825,28 @@ static void remember_rect(HWND h, wstate *s)
     }
 }
 
+/* Windows lets the mouse fall through a window made with WS_EX_LAYERED and WS_EX_TRANSPARENT, styles that Mono
+   keeps in its Hwnd object alone: they are read there through Mono's embedding API (the caller is a thread of the
+   form's process), and such a window gets an empty input shape, as in clear_transparent. */
+static void clear_input(HWND h, Window top)
+{
+    void *(*image)(const char *) = dlsym(RTLD_DEFAULT, "mono_image_loaded");
+    void *(*find)(void *, const char *, const char *) = dlsym(RTLD_DEFAULT, "mono_class_from_name");
+    void *(*method)(void *, const char *, int) = dlsym(RTLD_DEFAULT, "mono_class_get_method_from_name");
+    void *(*field)(void *, const char *) = dlsym(RTLD_DEFAULT, "mono_class_get_field_from_name");
+    void *(*invoke)(void *, void *, void **, void **) = dlsym(RTLD_DEFAULT, "mono_runtime_invoke");
+    void (*get)(void *, void *, void *) = dlsym(RTLD_DEFAULT, "mono_field_get_value");
+    void *forms = image && find && method && field && invoke && get ? image("System.Windows.Forms") : NULL;
+    void *cls = forms ? find(forms, "System.Windows.Forms", "Hwnd") : NULL, *exc = NULL, *arg = &h;
+    void *from = cls ? method(cls, "ObjectFromHandle", 1) : NULL, *style = cls ? field(cls, "initial_ex_style") : NULL;
+    void *hwnd = from && style ? invoke(from, NULL, &arg, &exc) : NULL;
+    int32_t ex = 0;
+    if (hwnd && !exc)
+        get(hwnd, style, &ex);
+    if ((ex & (WS_EX_LAYERED | WS_EX_TRANSPARENT)) == (WS_EX_LAYERED | WS_EX_TRANSPARENT))
+        XShapeCombineRectangles(stand_display(), top, ShapeInput, 0, 0, NULL, 0, ShapeSet, Unsorted);
+}
+
 /* Maps a top-level window and, for a Mono form, its client window (the HWND), which Mono leaves
    unmapped until the form's own Show: on Windows the form's HWND is the top-level window itself. */
 static void map_top(HWND h, Window top)
@@ -836,6 +860,7 @@ static void map_top(HWND h, Window top)
         XSelectInput(watching, top, ExposureMask);
         XSync(watching, False);
     }
+    clear_input(h, top);
     XMapWindow(stand_display(), top);
     if ((Window)h != top)
         XMapWindow(stand_display(), (Window)h);
