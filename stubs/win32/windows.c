@@ -15,6 +15,7 @@
 #include <stdlib.h>
 #include <string.h>
 #include <fcntl.h>
+#include <dlfcn.h>
 #include <unistd.h>
 #include <sys/mman.h>
 #include <pthread.h>
@@ -46,6 +47,7 @@
 #define WS_CHILD 0x40000000
 #define WS_POPUP 0x80000000
 #define WS_EX_TOPMOST 0x8
+#define WS_EX_TRANSPARENT 0x20
 #define WS_EX_TOOLWINDOW 0x80
 #define WS_EX_APPWINDOW 0x40000
 #define WS_EX_LAYERED 0x80000
@@ -170,15 +172,27 @@ static Window mono_client(Window top)
     if (stand_recall(2, top, &client))
         return client;
     int classed = stand_has_property(top, "WM_CLASS");
-    /* Mono maps the client at Mono's frame offset first and moves it to (0,0) a moment later. */
-    if (!classed && parent_of(top, &kids, &n) && n == 1 && !is_layer(kids[0]))
-        client = kids[0];
+    /* Mono maps the client at Mono's frame offset first and moves it to (0,0) a moment later. The other child a
+       form may have is the picture of UpdateLayeredWindow (gdi.c). */
+    if (!classed && parent_of(top, &kids, &n) && (n == 1 || n == 2) && is_layer(kids[0]) + is_layer(kids[n - 1]) == (int)n - 1)
+        client = kids[is_layer(kids[0])];
     if (kids)
         XFree(kids);
     /* A Mono window is known once its client is there. */
     if (classed || n)
         stand_remember(2, top, client, gen);
     return client;
+}
+
+/* Mono raises the client window of a topmost form as it maps it: the picture of UpdateLayeredWindow goes back above it. */
+static void raise_layer(Window top)
+{
+    Window *kids = NULL;
+    unsigned int n = 0;
+    if (parent_of(top, &kids, &n) && n == 2 && is_layer(kids[0]))
+        XRaiseWindow(stand_display(), kids[0]);
+    if (kids)
+        XFree(kids);
 }
 
 /* The HWND of an X top-level window (or of the frame a window manager put around it). */
@@ -345,9 +359,9 @@ static void place(HWND h, Window top, int x, int y, int w, int hh, int move, int
         XResizeWindow(d, top, nw, nh);
 }
 
-void stand_place(HWND h, Window top, int x, int y, int w, int hh, int move, int size)
+void stand_place(Window top, int x, int y, int w, int hh, int move, int size)
 {
-    place(norm(h), top, x, y, w, hh, move, size);
+    place(top, top, x, y, w, hh, move, size);
 }
 
 /* Raises the topmost windows when a window that is not topmost lies above one of them. */
@@ -479,8 +493,10 @@ static void *watch(void *unused)
             stand_unlock();
         } else if (ev.type == MapNotify || ev.type == ConfigureNotify) {
             stand_lock();
-            if (ev.type == MapNotify)
+            if (ev.type == MapNotify) {
                 clear_transparent(ev.xmap.window);
+                raise_layer(stand_toplevel(ev.xmap.window));
+            }
             if (ev.type == MapNotify && focus_on_map && is_viewable(focus_on_map)) {
                 XSetInputFocus(stand_display(), focus_on_map, RevertToPointerRoot, CurrentTime);
                 focus_on_map = 0;
@@ -812,6 +828,28 @@ static void remember_rect(HWND h, wstate *s)
     }
 }
 
+/* Windows lets the mouse fall through a window made with WS_EX_LAYERED and WS_EX_TRANSPARENT, styles that Mono
+   keeps in its Hwnd object alone: they are read there through Mono's embedding API (the caller is a thread of the
+   form's process), and such a window gets an empty input shape, as in clear_transparent. */
+static void clear_input(HWND h, Window top)
+{
+    void *(*image)(const char *) = dlsym(RTLD_DEFAULT, "mono_image_loaded");
+    void *(*find)(void *, const char *, const char *) = dlsym(RTLD_DEFAULT, "mono_class_from_name");
+    void *(*method)(void *, const char *, int) = dlsym(RTLD_DEFAULT, "mono_class_get_method_from_name");
+    void *(*field)(void *, const char *) = dlsym(RTLD_DEFAULT, "mono_class_get_field_from_name");
+    void *(*invoke)(void *, void *, void **, void **) = dlsym(RTLD_DEFAULT, "mono_runtime_invoke");
+    void (*get)(void *, void *, void *) = dlsym(RTLD_DEFAULT, "mono_field_get_value");
+    void *forms = image && find && method && field && invoke && get ? image("System.Windows.Forms") : NULL;
+    void *cls = forms ? find(forms, "System.Windows.Forms", "Hwnd") : NULL, *exc = NULL, *arg = &h;
+    void *from = cls ? method(cls, "ObjectFromHandle", 1) : NULL, *style = cls ? field(cls, "initial_ex_style") : NULL;
+    void *hwnd = from && style ? invoke(from, NULL, &arg, &exc) : NULL;
+    int32_t ex = 0;
+    if (hwnd && !exc)
+        get(hwnd, style, &ex);
+    if ((ex & (WS_EX_LAYERED | WS_EX_TRANSPARENT)) == (WS_EX_LAYERED | WS_EX_TRANSPARENT))
+        XShapeCombineRectangles(stand_display(), top, ShapeInput, 0, 0, NULL, 0, ShapeSet, Unsorted);
+}
+
 /* Maps a top-level window and, for a Mono form, its client window (the HWND), which Mono leaves
    unmapped until the form's own Show: on Windows the form's HWND is the top-level window itself. */
 static void map_top(HWND h, Window top)
@@ -825,6 +863,7 @@ static void map_top(HWND h, Window top)
         XSelectInput(watching, top, ExposureMask);
         XSync(watching, False);
     }
+    clear_input(h, top);
     XMapWindow(stand_display(), top);
     if ((Window)h != top)
         XMapWindow(stand_display(), (Window)h);
