@@ -611,7 +611,7 @@ Partial Public NotInheritable Class ClipboardHelper
 			' default rendering.
 			text = DateTime.Now.ToString(param(ClipboardDateTimeParameterKey.Format), cultureInfo)
 		Catch ex As Exception
-			text = DateTime.Now.ToString(DateTime.Now.ToString())
+			text = DateTime.Now.ToString()
 		End Try
 		Return text
 	End Function
