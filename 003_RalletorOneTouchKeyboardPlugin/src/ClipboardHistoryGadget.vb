@@ -445,7 +445,7 @@ Partial Public Class ClipboardHistoryGadget
 
             ' Moves to a new 142 px column when the next entry would pass the bottom of the
             ' gadget.
-            If gadgetHeight >= gadgetHstHeight OrElse lastLocationY <> 0 Then
+            If gadgetHeight >= gadgetHstHeight OrElse lastLocationY <> 1 Then
                 If gadgetHeight < lastLocationY + gadgetHstHeight Then
                     verticalValue += hWidth
                     lastLocationY = 1
