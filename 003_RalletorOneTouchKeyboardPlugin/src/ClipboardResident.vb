@@ -576,6 +576,8 @@ Public Class ClipboardResident
 
         Private nextViewerHandle As IntPtr
 
+        Private isViewerRegistered As Boolean
+
         <DllImport("user32.dll", CharSet:=CharSet.Auto, SetLastError:=True)> _
         Private Shared Function GetClipboardViewer() As System.IntPtr
         End Function
@@ -595,6 +597,7 @@ Public Class ClipboardResident
         ''' </summary>
         Public Sub SetClipboardViewer()
             nextViewerHandle = NativeMethod.SetClipboardViewer(Me.Handle)
+            isViewerRegistered = True
             Return
         End Sub
 
@@ -602,9 +605,10 @@ Public Class ClipboardResident
         ''' クリップボードビューアから登録解除
         ''' </summary>
         Public Sub CloseClipboardViewer()
-            If nextViewerHandle <> IntPtr.Zero Then
+            If isViewerRegistered Then
                 NativeMethod.ChangeClipboardChain(Me.Handle, nextViewerHandle)
                 nextViewerHandle = IntPtr.Zero
+                isViewerRegistered = False
             End If
             Return
         End Sub
