@@ -99,6 +99,10 @@ Public Class ClipboardResidentSettingControl
     Private Sub ClipboardResidentSettingControl_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         RemoveHandler ClipboardResident.Instance.ClipboardChanged, AddressOf Me.Clipboard_ClipboardChanged
         RemoveHandler ClipboardResident.Instance.ClipboardSlotChanged, AddressOf Me.Clipboard_ClipboardSlotChanged
+        If Me.listViewFont IsNot Nothing Then
+            Me.listViewFont.Dispose()
+            Me.listViewFont = Nothing
+        End If
     End Sub
 
     ''' <summary>
