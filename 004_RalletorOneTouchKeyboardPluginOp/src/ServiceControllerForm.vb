@@ -186,8 +186,7 @@ Public Class ServiceControllerForm
           If serviceItem.Service.Status = ServiceControllerStatus.Stopped OrElse serviceItem.Service.Status = ServiceControllerStatus.StopPending Then
             Try
               WaitServiceStatus(serviceItem.Service)
-              serviceItem.Service.Start()
-              serviceItem.Service.WaitForStatus(ServiceControllerStatus.Running)
+              StartService(serviceItem)
             Catch ex As Exception
               serviceItem.ErrorMessage = ex.Message
             End Try
@@ -311,8 +310,7 @@ Public Class ServiceControllerForm
           Try
             If serviceItem.Service.Status = ServiceControllerStatus.Stopped OrElse serviceItem.Service.Status = ServiceControllerStatus.StopPending Then
               WaitServiceStatus(serviceItem.Service)
-              serviceItem.Service.Start()
-              serviceItem.Service.WaitForStatus(ServiceControllerStatus.Running)
+              StartService(serviceItem)
             End If
           Catch ex As Exception
             serviceItem.ErrorMessage = ex.Message
@@ -364,6 +362,22 @@ Public Class ServiceControllerForm
   End Function
 
   '関数群
+
+  Private Sub StartService(ByVal serviceItem As ServiceItem)
+    If String.IsNullOrEmpty(serviceItem.StartParameter) Then
+      serviceItem.Service.Start()
+    Else
+      serviceItem.Service.Start(serviceItem.StartParameter.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
+    End If
+    '開始に失敗したサービスは停止に戻るので、開始待ちが終わるまで待つ
+    Do
+      System.Threading.Thread.Sleep(250)
+      serviceItem.Service.Refresh()
+    Loop While serviceItem.Service.Status = ServiceControllerStatus.StartPending
+    If serviceItem.Service.Status <> ServiceControllerStatus.Running Then
+      serviceItem.ErrorMessage = "サービスを開始できませんでした。"
+    End If
+  End Sub
 
   Private Sub WaitServiceStatus(ByVal service As ServiceController)
 

@@ -64,6 +64,16 @@ Public Class ServiceController
         Control("start", Status = ServiceControllerStatus.Stopped, ServiceControllerStatus.Running)
     End Sub
 
+    ''' <summary>Starts as Start does; the arguments go to the stand-in programs' log (WINPROGRAMS_LOG).</summary>
+    Public Sub Start(ByVal args As String())
+        Start()
+        File.AppendAllText(Environment.GetEnvironmentVariable("WINPROGRAMS_LOG"), "service " & ServiceName & " " & String.Join(" ", args) & Environment.NewLine)
+    End Sub
+
+    ''' <summary>Every read takes the state from the table: nothing is cached to discard.</summary>
+    Public Sub Refresh()
+    End Sub
+
     Public Sub [Stop]()
         Control("stop", CanStop AndAlso Status <> ServiceControllerStatus.Stopped, ServiceControllerStatus.Stopped)
     End Sub
