@@ -245,12 +245,13 @@ Public Class FileNameStartParameterControl : Inherits CommandParameterControl
                     txtPath.Text = shellItems(0).Path
                     txtPath.Focus()
                 Else
-                    txtPath.Text = shellItems(0).DisplayName
-                    specialFolderPath = shellItems(0).Path
                     ' Rewound so ToShellItemDrop reads from the start, whatever position
                     ' CreateShellItems left.
                     stream.Seek(0, SeekOrigin.Begin)
-                    specialFolderEncBytes = ShellItem.ToShellItemDrop(stream)(0)
+                    Dim encBytes As String = ShellItem.ToShellItemDrop(stream)(0)
+                    txtPath.Text = shellItems(0).DisplayName
+                    specialFolderPath = shellItems(0).Path
+                    specialFolderEncBytes = encBytes
                     OnSpecialFolderMode()
                 End If
             Catch ex As Exception
