@@ -72,7 +72,12 @@ Public Class OperationService
             If CommandHelper.IsWindowsVistaOver() Then
                 psi.Verb = "RunAs"
             End If
-            Process.Start(psi)
+            Try
+                Process.Start(psi)
+            Catch
+                f.Close()
+                Throw
+            End Try
         End Using
 
         ' This is raised right after the helper starts. The result arrives later through the
