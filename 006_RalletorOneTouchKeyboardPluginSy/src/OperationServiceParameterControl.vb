@@ -19,7 +19,7 @@ Public Class OperationServiceParameterControl
         For Each item As ListViewItem In lvwServiceList.Items
             ' Each entry keeps three slots because loading reads service(2); a shorter array would
             ' fail on the next load.
-            Dim service As String() = New String(2) {item.SubItems(0).Text, item.SubItems(1).Text, ""}
+            Dim service As String() = New String(2) {item.SubItems(0).Text, item.SubItems(1).Text, item.SubItems(2).Text}
             serviceList.Add(service)
         Next
         Parameter(OperationServiceParameterKey.ServiceList) = CommandHelper.ToBase64(serviceList)
@@ -108,6 +108,7 @@ Public Class OperationServiceParameterControl
         Dim newItem As ListViewItem = New ListViewItem(New String() {"", "", ""})
         newItem.SubItems(0).Text = serviceName
         newItem.SubItems(1).Text = operation
+        newItem.SubItems(2).Text = startParameter
         lvwServiceList.Items.Add(newItem)
     End Sub
 
@@ -115,6 +116,7 @@ Public Class OperationServiceParameterControl
         Dim target As ListViewItem = lvwServiceList.Items(index)
         target.SubItems(0).Text = serviceName
         target.SubItems(1).Text = operation
+        target.SubItems(2).Text = startParameter
     End Sub
 
     Private Sub DeleteService(ByVal index As Integer)
