@@ -215,7 +215,7 @@ Friend NotInheritable Class MouseHelper
         If index = 0 Then
             Return Screen.AllScreens(Screen.AllScreens.Length - 1)
         End If
-        Return Screen.AllScreens(index - 1)
+        Return ScreenFromIndex(index - 1)
     End Function
     ''' <summary>
     ''' Matches by Bounds, so any Screen object with the same rectangle counts as that screen.
