@@ -119,7 +119,6 @@ Public Class ExplorerHistory
                     })
             Else
                 ' PIDLの取得
-                ShellItem.GetPidlFromPath(item.Path)
                 Dim pidl As IntPtr = ExplorerHelper.GetPidl(item.Path)
 
                 ' The icon must be taken here, before the PIDL is freed below.
