@@ -166,7 +166,6 @@ Public Class ExplorerHistoryGadget : Inherits OneTouchGadget
                 img = NativeMethodManaged.GetSmallIconBitmap(hi.Path)
             Else
                 'Directoryではない場合(特殊フォルダ)の場合、Pidlから取得する場合は自力でPidlの解放を行う
-                ShellItem.GetPidlFromPath(hi.Path)
                 Dim pidl As IntPtr = ExplorerHelper.GetPidl(hi.Path)
                 img = NativeMethodManaged.GetSmallIconBitmap(pidl)
                 ' The desktop pidl is compared here so that pointer is not freed by this method.
