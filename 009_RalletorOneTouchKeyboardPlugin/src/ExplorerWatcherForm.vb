@@ -99,13 +99,13 @@ Friend Class ExplorerWatcherForm
                         End If
                     End If
                 Case NativeMethod.ShellEvents.HSHELL_WINDOWDESTROYED
-                    If EndOnly Then
-                        If explorerHandles.ContainsKey(m.LParam) Then
+                    If explorerHandles.ContainsKey(m.LParam) Then
+                        If EndOnly Then
                             ' Built before removal because CreatePathChangedEventArgs reads the
                             ' entry that is removed next.
                             e = CreatePathChangedEventArgs(m.LParam)
-                            explorerHandles.Remove(m.LParam)
                         End If
+                        explorerHandles.Remove(m.LParam)
                     End If
                 Case NativeMethod.ShellEvents.HSHELL_REDRAW
                     If createdHandles.ContainsKey(m.LParam) Then
