@@ -86,10 +86,12 @@ Imports System.Drawing
 	Private _Value As Single
 
 	''' <summary>
-	''' Only the alpha changes. minColor, maxColor and _Value are left as they were.
+	''' Only the alpha changes. minColor and maxColor are left as they were, and _Value follows
+	''' the alpha only in Alpha mode.
 	''' </summary>
 	Public Sub SetAlpha(alpha As Integer)
 		_Color = Color.FromArgb(alpha, _Color)
+		If BarMode = ColorBarMode.Alpha Then _Value = _Color.A / 255
 		SetSliderRectangle()
 		Invalidate()
 		OnColorChanged(EventArgs.Empty)
@@ -281,7 +283,7 @@ Imports System.Drawing
 		Else
 			If BarMode = ColorBarMode.Alpha Then
 				Using block As New ConstValueBlock(g, "Clip")
-					g.Clip = New Region(barRectangle)
+					g.SetClip(barRectangle)
 
 					' The loops run to the quotient inclusive to cover the remainder. For example,
 					' width 100 and tile 64 give tiles at 0 and 64, and the clip cuts the second
