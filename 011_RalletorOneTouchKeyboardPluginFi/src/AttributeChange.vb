@@ -158,6 +158,8 @@ Public Class AttributeChange
         ' A missing or unparsable option throws inside the Try, so it is flagged per file like any
         ' other failure and the loop goes on to the next path.
         For Each tpath As String In paths
+            Dim dirinfo As DirectoryInfo = Nothing
+            Dim cancelReadOnly As Boolean = False
             Try
                 ' Cancellation is checked only between entries, so the current entry is always
                 ' finished; Result is left unset in that case.
@@ -172,11 +174,11 @@ Public Class AttributeChange
                 changeCount += 1
                 progress.Worker.ReportProgress(Convert.ToInt32(changeCount / allCount * 100), New AttributeChangeState(changeCount, allCount))
 
-                Dim dirinfo As New DirectoryInfo(tpath)
+                dirinfo = New DirectoryInfo(tpath)
                 Dim attr As FileAttributes = dirinfo.Attributes
 
                 '一時解除ができるかを記憶
-                Dim cancelReadOnly As Boolean = (attr And FileAttributes.ReadOnly) <> 0
+                cancelReadOnly = (attr And FileAttributes.ReadOnly) <> 0
                 If cancelReadOnly Then
                     dirinfo.Attributes = attr And (Not FileAttributes.ReadOnly)
                 End If
@@ -219,13 +221,22 @@ Public Class AttributeChange
                     dirinfo.Attributes = dirinfo.Attributes Or FileAttributes.ReadOnly
                 End If
             Catch ex As FileNotFoundException
+                If cancelReadOnly Then RestoreReadOnly(dirinfo)
                 notFoundFile = True
             Catch ex As Exception
+                If cancelReadOnly Then RestoreReadOnly(dirinfo)
                 parentNotFound = True
             End Try
         Next
 
         e.Result = New AttributeChangeResult(notFoundFile, parentNotFound)
+    End Sub
+
+    Private Shared Sub RestoreReadOnly(ByVal dirinfo As DirectoryInfo)
+        Try
+            dirinfo.Attributes = dirinfo.Attributes Or FileAttributes.ReadOnly
+        Catch ex As Exception
+        End Try
     End Sub
 
 #End Region
