@@ -8,8 +8,8 @@ Public Class FileListParameterControl
     Inherits CommandParameterControl
 
     Public Overrides Sub UpdateParameter()
-        ' An empty root folder removes the key instead of storing "", so Load can tell a new
-        ' command from a saved one.
+        ' An empty root folder removes the key instead of storing "", so Execute can tell that
+        ' no folder was given.
         If txtRootFolder.Text = String.Empty Then
             Parameter.Remove(FileListParameterKey.RootFolder)
         Else
@@ -170,18 +170,17 @@ Public Class FileListParameterControl
         If Parameter.ContainsKey(FileListParameterKey.RemoveHiddenFile) Then
             chkRemoveHiddenFile.Checked = True
         Else
-            ' No saved flag means checked only when RootFolder is also absent, which is the state
-            ' of a never-saved command. Because an empty root folder removes RootFolder, a command
-            ' saved with an empty root folder reloads with this box checked even if it was
-            ' cleared.
-            chkRemoveHiddenFile.Checked = Not Parameter.ContainsKey(FileListParameterKey.RootFolder)
+            ' No saved flag means checked only when OutputFormat is also absent, which is the state
+            ' of a never-saved command. OutputFormat is written on every save, so a cleared box
+            ' stays cleared even when the root folder was left empty.
+            chkRemoveHiddenFile.Checked = Not Parameter.ContainsKey(FileListParameterKey.OutputFormat)
         End If
         If Parameter.ContainsKey(FileListParameterKey.RemoveSystem) Then
             chkRemoveSystem.Checked = True
         Else
-            ' Same default rule as the hidden-file box: absent key plus absent RootFolder means
+            ' Same default rule as the hidden-file box: absent key plus absent OutputFormat means
             ' checked.
-            chkRemoveSystem.Checked = Not Parameter.ContainsKey(FileListParameterKey.RootFolder)
+            chkRemoveSystem.Checked = Not Parameter.ContainsKey(FileListParameterKey.OutputFormat)
         End If
         UpdateOutputItemControl()
     End Sub
