@@ -84,6 +84,8 @@ Public Class OutputItemForm
                 Me.lstOutputItem.Items.Add(New KeyValuePair(Of Integer, String)(Item.Key, Item.Value))
             Next
         End Using
+
+        Me.UpdateOutputItemControl()
     End Sub
     ''' <summary>
     ''' [出力項目]の選択された項目を削除します。
