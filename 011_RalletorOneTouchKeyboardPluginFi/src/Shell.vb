@@ -158,14 +158,21 @@ Public NotInheritable Class Shell
 
 								Next
 							Catch ex As Exception
+								If fileItems.Count = 0 Then
+									fileItems.Add(parentDirectory)
+									fileItems.Add(Path.GetFileName(entryPath))
+								End If
+								Do While fileItems.Count < outputItem.Count + 2
+									fileItems.Add(String.Empty)
+								Loop
 							Finally
 								If sf IsNot Nothing AndAlso Marshal.IsComObject(sf) Then
 									Marshal.ReleaseComObject(sf)
 								End If
 							End Try
 
-							' The row is added even when the shell lookup threw, so it may hold
-							' fewer than outputItem.Count + 2 cells.
+							' The row is added even when the shell lookup threw; cells that could
+							' not be read are left empty so the row keeps outputItem.Count + 2 cells.
 							result.Add(fileItems)
 
 						Catch ex As Exception
