@@ -83,10 +83,10 @@ Public Structure MouseLowLevelHookStructure
 				Else
 					ActionType = MouseActionType.Down
 				End If
-				' Each press is recorded, including one already reported as a DoubleClick. A
-				' third press at 1700 is 300 after 1400, so it is also reported as a
-				' DoubleClick.
-				lastButton = Button
+				' Each press is recorded, but a press reported as a DoubleClick clears
+				' lastButton. A third press at 1700 is then reported as a Down and starts a
+				' new click.
+				lastButton = If(ActionType = MouseActionType.DoubleClick, System.Windows.Forms.MouseButtons.None, Button)
 				lastTime = data.time
 				lastPoint = data.pt
 
