@@ -70,12 +70,12 @@ Public Class WindowAllScreenMaxSize
 
 		Dim bounds As Rectangle = WindowHelper.GetBoundsShowWindowRestore(hWnd)
 
-		' The extents start at 0, so the box always contains (0,0). For example, working areas
+		' The extents start empty, so the box spans only the working areas. For example, working areas
 		' (0,0)-(1920,1040) and (1920,0)-(3200,1024) give (0, 0, 3200, 1040).
-		Dim large_left As Integer = 0
-		Dim large_right As Integer = 0
-		Dim large_top As Integer = 0
-		Dim large_bottom As Integer = 0
+		Dim large_left As Integer = Integer.MaxValue
+		Dim large_right As Integer = Integer.MinValue
+		Dim large_top As Integer = Integer.MaxValue
+		Dim large_bottom As Integer = Integer.MinValue
 		For Each targetScreen As Screen In Screen.AllScreens
 			large_left = Math.Min(targetScreen.WorkingArea.Left, large_left)
 			large_right = Math.Max(targetScreen.WorkingArea.Right, large_right)
