@@ -57,7 +57,8 @@ Public Class WindowSwitcher
     Public Overrides Sub Execute(ByVal param As System.Collections.Generic.Dictionary(Of String, String))
         ' Process.Start throws if the path cannot be started. In that case OnExecuted is not
         ' reached.
-        System.Diagnostics.Process.Start(WindowHelper.WindowSwitcherPath)
+        Using System.Diagnostics.Process.Start(WindowHelper.WindowSwitcherPath)
+        End Using
         OnExecuted(ExecutedEventArgs.Empty)
     End Sub
 End Class
