@@ -167,6 +167,7 @@ Public Class ImeTipForm
                 End Using
             End Using
         End Using
+        bufferBitmap.Dispose()
 
         ' レイヤードウィンドウを作成する
         Dim bitmap = New Bitmap(size.Width + 3, size.Height + 3, PixelFormat.Format32bppArgb)
