@@ -173,6 +173,11 @@ Friend NotInheritable Class KeyboardHelper
         If key Is Nothing Then
             Return CType(0, NativeMethod.VirtualKeyStates)
         End If
+        ' Num Enter is listed as Separator, the key KeyComboBox gives for keypad Enter, and is sent
+        ' as Enter.
+        If key.Key = System.Windows.Forms.Keys.Separator Then
+            Return NativeMethod.VirtualKeyStates.VK_ENTER
+        End If
         ' The Keys value is turned into its number and parsed back as a VirtualKeyStates. This
         ' relies on the Keys values in the table equalling Windows virtual-key codes and
         ' carrying no modifier bits. Enum.Parse accepts a numeric string even when no member
