@@ -649,8 +649,8 @@ Public Class KeyboardResidentSettingControl
     End Sub
 
     ''' <summary>
-    ''' The large colour sample follows cbrRed. Only the swatch row of the mode being edited is
-    ''' invalidated.
+    ''' The large colour sample follows cbrRed. Only the swatches that show the colours of the mode
+    ''' being edited are invalidated.
     ''' </summary>
     Private Sub InvalidateImeColorPreview()
         'IME色のプレビュー更新
@@ -662,6 +662,9 @@ Public Class KeyboardResidentSettingControl
 
             Case rdbImeHiraganaForeColor.Checked, rdbImeHiraganaBackColor.Checked, rdbImeHiraganaBorderColor.Checked
                 picImeHiragana.Invalidate()
+                If chkImeKatakanaSame.Checked Then picImeKatakana.Invalidate()
+                If chkImeKatakanaHalfSame.Checked Then picImeKatakanaHalf.Invalidate()
+                If chkImeAlphaFullSame.Checked Then picImeAlphaFull.Invalidate()
 
             Case rdbImeKatakanaForeColor.Checked, rdbImeKatakanaBackColor.Checked, rdbImeKatakanaBorderColor.Checked
                 picImeKatakana.Invalidate()
