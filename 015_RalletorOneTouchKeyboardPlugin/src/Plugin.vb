@@ -194,8 +194,9 @@ Friend NotInheritable Class CaptureHelper
 
     Public Shared Function PrevScreen(ByVal scr As Screen) As Screen
         Dim idx As Integer = CaptureHelper.IndexOfScreen(scr)
-        ' Wraps from the first screen to the last.
-        If idx = 0 Then
+        ' Wraps from the first screen to the last. An unmatched screen (-1) also yields the
+        ' last screen.
+        If idx <= 0 Then
             Return Screen.AllScreens(Screen.AllScreens.Length - 1)
         End If
         Return Screen.AllScreens(idx - 1)
