@@ -103,20 +103,22 @@ Public Class ScreenCapture
         Dim outputType As String = param.Item(CaptureParameterKey.OutputType)
         ' OutputType is read without a ContainsKey check, so a missing key throws. An unrecognised
         ' value writes nothing, and the bitmap is still disposed after this Select.
-        Select Case outputType
-            Case "ファイル"
-                CaptureHelper.OutputFile(capturedImage, CaptureHelper.CaptureType.Screen, 0, path, thumbnail, width, height, layout)
-            Case "クリップボード"
-                CaptureHelper.OutputClipboard(capturedImage)
-            ' The file is written first and the clipboard set second. Both outputs use the same
-            ' bitmap, which must stay undisposed until both finish.
-            Case "ファイルとクリップボード"
-                CaptureHelper.OutputFile(capturedImage, CaptureHelper.CaptureType.Screen, 0, path, thumbnail, width, height, layout)
-                CaptureHelper.OutputClipboard(capturedImage)
-        End Select
-
-        'リソース解放
-        capturedImage.Dispose()
+        Try
+            Select Case outputType
+                Case "ファイル"
+                    CaptureHelper.OutputFile(capturedImage, CaptureHelper.CaptureType.Screen, 0, path, thumbnail, width, height, layout)
+                Case "クリップボード"
+                    CaptureHelper.OutputClipboard(capturedImage)
+                ' The file is written first and the clipboard set second. Both outputs use the same
+                ' bitmap, which must stay undisposed until both finish.
+                Case "ファイルとクリップボード"
+                    CaptureHelper.OutputFile(capturedImage, CaptureHelper.CaptureType.Screen, 0, path, thumbnail, width, height, layout)
+                    CaptureHelper.OutputClipboard(capturedImage)
+            End Select
+        Finally
+            'リソース解放
+            capturedImage.Dispose()
+        End Try
 
         MyBase.OnExecuted(ExecutedEventArgs.Empty)
     End Sub
