@@ -298,7 +298,7 @@ Class SnapShotList
                 Return i
             End If
         Next
-        For i As Integer = maxIndex To ShowIndex Step -1
+        For i As Integer = maxIndex To Math.Max(ShowIndex, 0) Step -1
             If Items(i) IsNot Nothing Then
                 Return i
             End If
