@@ -108,20 +108,22 @@ Public Class WindowCapture
 
         ' OutputType is indexed directly, so it must be present; an unrecognised value outputs
         ' nothing but still reports success.
-        If outputType = "ファイル" Then
-            ' ファイル
-            CaptureHelper.OutputFile(img, r.left, r.top, path, thumbnail, w, h, layout)
-        ElseIf outputType = "クリップボード" Then
-            ' クリップボード
-            CaptureHelper.OutputClipboard(img)
-        ElseIf outputType = "ファイルとクリップボード" Then
-            ' ファイルとクリップボード
-            CaptureHelper.OutputFile(img, r.left, r.top, path, thumbnail, w, h, layout)
-            CaptureHelper.OutputClipboard(img)
-        End If
-
-        ' Disposed only after every output has used it.
-        img.Dispose()
+        Try
+            If outputType = "ファイル" Then
+                ' ファイル
+                CaptureHelper.OutputFile(img, r.left, r.top, path, thumbnail, w, h, layout)
+            ElseIf outputType = "クリップボード" Then
+                ' クリップボード
+                CaptureHelper.OutputClipboard(img)
+            ElseIf outputType = "ファイルとクリップボード" Then
+                ' ファイルとクリップボード
+                CaptureHelper.OutputFile(img, r.left, r.top, path, thumbnail, w, h, layout)
+                CaptureHelper.OutputClipboard(img)
+            End If
+        Finally
+            ' Disposed only after every output has used it.
+            img.Dispose()
+        End Try
 
         ' アクティブ ウィンドウのキャプチャを行った
         MyBase.OnExecuted(ExecutedEventArgs.Empty)
