@@ -10,7 +10,7 @@ Friend Module ColorExtention
         Dim g As Double = 0
         Dim b As Double = 0
         If l = 0 Then
-            Return Color.FromArgb(0, 0, 0)
+            Return Color.FromArgb(CInt([me].A), 0, 0, 0)
         End If
         If s = 0 Then
             r = l
