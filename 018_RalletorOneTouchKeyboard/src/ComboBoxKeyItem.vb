@@ -19,7 +19,7 @@ Public Sub New(ByVal parent As KeyComboBox, ByVal source As KeyItem)
 
   Public Sub New()
     ' ToString reads Parent.KeyboardType, and Parent can only be given through the two-argument
-    ' constructor. Items built here have no Parent, so ToString cannot produce a name for them.
+    ' constructor. Items built here have no Parent, so ToString falls back to the romaji key name.
     Me.New(Nothing, Nothing)
   End Sub
 
@@ -59,6 +59,9 @@ Public ReadOnly Property Parent As KeyComboBox
   Public Overrides Function ToString() As String
     ' The display name depends on the parent's keyboard type, so the same key can show
     ' differently in combo boxes of different layouts.
+    If Me.Parent Is Nothing Then
+      Return If(Me.Source Is Nothing, String.Empty, KeyHelper.GetKeyName(Me.Source, KeyboardType.Romaji))
+    End If
     Return KeyHelper.GetKeyName(Me.Source, Me.Parent.KeyboardType)
   End Function
 
