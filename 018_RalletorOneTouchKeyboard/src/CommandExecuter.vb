@@ -353,7 +353,7 @@ Public Class ExecuteCommandItem
             Dim oneTouch As New OneTouchSetting()
             oneTouch.CommandSettings = cs.BookmarkParameter(0).Value
 
-            Dim executer As New CommandExecuter()
+            Dim executer As New CommandExecuter(True)
             AddHandler executer.CommandExecuted, AddressOf CommandExecuter_Executed
             executer.Execute(oneTouch, MousePosition, FileDropBase64)
 
