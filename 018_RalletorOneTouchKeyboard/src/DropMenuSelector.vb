@@ -202,7 +202,9 @@ Public Class DropMenuSelector(Of TDragData, TDropData)
 	''' </summary>
 	Private Sub selectMenu_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs) Handles selectMenu.Closed
 		Me.OnClosed(EventArgs.Empty)
+		Dim menu As ContextMenuStrip = Me.selectMenu
 		Me.selectMenu = Nothing
+		menu.BeginInvoke(New MethodInvoker(AddressOf menu.Dispose))
 	End Sub
 
 	Private Sub selectMenu_ItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs) Handles selectMenu.ItemClicked
