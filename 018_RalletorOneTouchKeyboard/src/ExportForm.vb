@@ -770,7 +770,7 @@ Public Class ExportForm
         ' nothing to draw.
         Dim width As Integer = (16 + ((oneTouch.CommandSettings.Count - 1) * 18))
         width = Math.Min(width, Me.CommandColumn.Width)
-        If width = 0 Then Exit Sub
+        If width <= 0 Then Exit Sub
 
         Using screenShot As New Bitmap(width, 16, Imaging.PixelFormat.Format32bppArgb)
             Using g As Graphics = Graphics.FromImage(screenShot)
@@ -780,18 +780,18 @@ Public Class ExportForm
                     If Not c.Enabled Then Continue For
                     If c.Command.Image(c.Parameter) Is Nothing Then Continue For
                     g.DrawImage(c.Command.Image(c.Parameter), i * 18, 0, 16, 16)
-                    ' Holds the index of the last icon actually drawn, not a count. Disabled
-                    ' commands and commands without an image are skipped, but later icons still
-                    ' keep their slot at i * 18.
-                    iconWidth = i
+                    ' Holds the number of slots up to and including the last icon actually drawn.
+                    ' Disabled commands and commands without an image are skipped, but later icons
+                    ' still keep their slot at i * 18.
+                    iconWidth = i + 1
                 Next
 
             End Using
             e.Graphics.DrawImage(screenShot, Me.ExportColumn.Width + Me.KeyColumn.Width, e.Bounds.Y + 1, width, 16)
         End Using
 
-        ' Text starts one pixel past the start of the last drawn icon's slot. If that icon is at
-        ' index 2, the offset is 2 * 18 + 1 = 37 pixels into the command column.
+        ' Text starts one pixel past the end of the last drawn icon's slot. If that icon is at
+        ' index 2, the offset is 3 * 18 + 1 = 55 pixels into the command column.
         Dim iconDrawWidth As Integer = (iconWidth * 18) + 1
         Dim drawBounds As New Rectangle(Me.ExportColumn.Width + Me.KeyColumn.Width + iconDrawWidth, e.Bounds.Y + 3, Me.CommandColumn.Width - iconDrawWidth, e.Bounds.Height - 3)
         If sender.SelectedIndices.Contains(e.ItemIndex) AndAlso sender.Enabled Then
