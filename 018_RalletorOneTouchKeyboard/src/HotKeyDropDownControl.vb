@@ -256,6 +256,8 @@ Public Class HotKeyDropDownControl
         ' The timer is stopped before the label is reset, so a pending tick cannot overwrite the
         ' stored trigger while it is being shown.
         Me.timJoy.Stop()
+        Me.joyNum = HotJoyNum
+        Me.joyPos = HotJoyPos
         Me.lblJoyButton.Text = String.Empty
         If HotJoyNum > 0 Then
             Me.lblJoyButton.Text = HotJoyNum.ToString()
@@ -303,7 +305,7 @@ Public Class HotKeyDropDownControl
         Me.rdbMouse.Checked = IsHotMouse()
         Me.rdbJoy.Checked = IsHotJoy()
         Me.rdbKeyboard.Checked = Not (Me.rdbMouse.Checked Or Me.rdbJoy.Checked)
-        Me.timJoy.Enabled = Me.rdbJoy.Checked
+        Me.timJoy.Enabled = Me.rdbJoy.Checked AndAlso joyResult = 0
 
     End Sub
 
@@ -523,7 +525,7 @@ Public Class HotKeyDropDownControl
         UpdateHotkeyCategoryControlState()
 
         ' The joystick is polled only while its tab is selected.
-        Me.timJoy.Enabled = Me.rdbJoy.Checked
+        Me.timJoy.Enabled = Me.rdbJoy.Checked AndAlso joyResult = 0
     End Sub
 
     ''' <summary>
