@@ -864,7 +864,7 @@ Public Partial Class ImportForm
     ' CommandColumn width.
     Dim w = 16 + (oneTouch.CommandSettings.Count - 1) * 18
     w = Math.Min(w, CommandColumn.Width)
-    If w = 0 Then
+    If w <= 0 Then
       Exit Sub
     End If
     Using bmp = New Bitmap(w, 16, Imaging.PixelFormat.Format32bppArgb)
