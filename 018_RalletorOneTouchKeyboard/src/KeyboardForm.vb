@@ -1288,6 +1288,10 @@ Public Class KeyboardForm
 
     Private Sub KeyboardForm_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DragLeave
         Me.containsDrag = False
+        If Not Me.dropForm Is Nothing Then
+            Me.dropForm.Close()
+            Me.dropForm = Nothing
+        End If
     End Sub
 
     Private Sub KeyboardForm_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
