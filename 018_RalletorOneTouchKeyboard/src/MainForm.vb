@@ -2414,7 +2414,7 @@ Public Class MainForm
         App.ApplicationUpgrading = True
         'キーボードを隠す
         If KeyboardForm.IsNothingOrDisposed = False Then KeyboardForm.GetInstance.Hide()
-        If MainBackgroundForm.IsNothingOrDisposed = False Then PluginManagerForm.GetInstance.Hide()
+        If MainBackgroundForm.IsNothingOrDisposed = False Then MainBackgroundForm.GetInstance.Hide()
         'プラグイン管理を隠す
         If PluginManagerForm.IsNothingOrDisposed = False Then PluginManagerForm.GetInstance.Close()
         'バージョン情報を隠す
