@@ -95,10 +95,12 @@ Public Class NotifyStateForm
 			 Or NativeMethod.SWP.SWP_NOSIZE Or NativeMethod.SWP.SWP_NOACTIVATE)
 		If (Not forever) Then
 			' Restarting resets the countdown on every new show. Interval is in milliseconds and
-			' throws for values below 1. A forever show leaves any running countdown as it is.
+			' throws for values below 1. A forever show stops any running countdown.
 			Me.TimeoutTimer.Stop()
 			Me.TimeoutTimer.Interval = value.Timeout
 			Me.TimeoutTimer.Start()
+		Else
+			Me.TimeoutTimer.Stop()
 		End If
 	End Sub
 
