@@ -160,7 +160,12 @@ Partial Public Class OneTouchBarSettingForm
             ' The stored fraction is scaled back to 0 to 255 and kept only in the alpha of
             ' black. Convert.ToInt32 rounds rather than truncates, so 0.1960784 returns to 50
             ' and not 49.
-            itemColors(2) = Color.FromArgb(Convert.ToInt32(Single.Parse(theme(OneTouchBarSettingKey.BackImageAlpha)) * 255), 0, 0, 0)
+            Dim alpha As Single
+            If Single.TryParse(theme(OneTouchBarSettingKey.BackImageAlpha), alpha) AndAlso alpha >= 0 AndAlso alpha <= 1 Then
+                itemColors(2) = Color.FromArgb(Convert.ToInt32(alpha * 255), 0, 0, 0)
+            Else
+                itemColors(2) = Color.FromArgb(Convert.ToInt32(defaultDesign.BackImageAlpha * 255), 0, 0, 0)
+            End If
         Else
             itemColors(2) = Color.FromArgb(Convert.ToInt32(defaultDesign.BackImageAlpha * 255), 0, 0, 0)
         End If
@@ -971,7 +976,9 @@ Partial Public Class OneTouchBarSettingForm
                     e.Graphics.DrawImage(transparentColorImage, r.X, r.Y, transparentColorImageSize.Width, transparentColorImageSize.Height)
                 End Using
                 e.Graphics.FillRectangle(b, New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8))
-                e.Graphics.DrawRectangle(New Pen(Color.Black), New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8))
+                Using p As New Pen(Color.Black)
+                    e.Graphics.DrawRectangle(p, New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8))
+                End Using
             End Using
         End If
         ' The text starts 55 px in, past the 3 px margin and the 40 px swatch.
@@ -1144,6 +1151,7 @@ Partial Public Class OneTouchBarSettingForm
         Else
             g.DrawImage(oneTouchKeyboardImage, New Rectangle(layoutLocation.X, layoutLocation.Y, stretchSize.Width, stretchSize.Height), 0, 0, keyboardImageSize.Width, keyboardImageSize.Height, GraphicsUnit.Pixel, ia)
         End If
+        ia.Dispose()
     End Sub
 
 #End Region
