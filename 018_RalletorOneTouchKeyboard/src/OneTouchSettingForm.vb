@@ -2084,8 +2084,9 @@ Public Partial Class OneTouchSettingForm
 
         drawIconsWidth = Math.Min(drawIconsWidth, Me.CommandColumn.Width)
         ' For one or more commands the width is at least 16, so 0 here means the command column
-        ' has been dragged to zero width. Nothing is drawn then, not even the text.
-        If drawIconsWidth = 0 Then Return
+        ' has been dragged to zero width, and a key without commands gives -2. Nothing is drawn
+        ' then, not even the text.
+        If drawIconsWidth <= 0 Then Return
 
         Using bmp As Bitmap = New Bitmap(drawIconsWidth, 16, Imaging.PixelFormat.Format32bppArgb)
             Using g As Graphics = System.Drawing.Graphics.FromImage(bmp)
