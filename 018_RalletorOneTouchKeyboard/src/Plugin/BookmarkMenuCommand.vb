@@ -270,6 +270,8 @@ Public Class BookmarkMenuCommand
 		' detach the earlier menu's Click and MenuSelected handlers.
 		privateMenuItems.Clear()
 		createCommands.Clear()
+		doubleClickMenuItems.Clear()
+		dropDownMenuItems.Clear()
 
 		allMenuItems = CreateBookmarkMenu(setting)
 
