@@ -63,12 +63,14 @@ Public Class CommandMenuCommand : Inherits CommandBase
     End Property
 
     ''' <summary>
-    ''' Each call rebuilds the menu. privateMenuItems and createCommands are cleared first;
-    ''' doubleClickMenuItems and dropDownMenuItems are not cleared here.
+    ''' Each call rebuilds the menu. privateMenuItems, createCommands, doubleClickMenuItems and
+    ''' dropDownMenuItems are cleared first.
     ''' </summary>
     Public Overrides Function CreateMenu(ByVal param As Collections.Generic.Dictionary(Of String, String)) As System.Windows.Forms.ToolStripItem()
         privateMenuItems.Clear()
         createCommands.Clear()
+        doubleClickMenuItems.Clear()
+        dropDownMenuItems.Clear()
         allMenuItems = CreateCommandMenu()
 
         Return allMenuItems
