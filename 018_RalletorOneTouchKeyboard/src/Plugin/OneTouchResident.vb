@@ -581,6 +581,9 @@ Partial Public Class OneTouchResident
             startSpotTime.Stop()
             startSpotTime.Reset()
         Catch ex As Exception
+            startSpotTime.Stop()
+            startSpotTime.Reset()
+            Trace.WriteLine(ex.ToString())
 
         End Try
     End Sub
