@@ -289,7 +289,9 @@ Partial Public Class OneTouchResidentSettingControl
 		' Tiling ignores srcSize and srcPos and always draws at the image's own size.
 		If (cmbBackImageStretch.Text = "並べて表示") Then
 			Using New ConstValueBlock(g, "Clip")
-				g.Clip = New Region(imgArea)
+				Using clipRegion As New Region(imgArea)
+					g.Clip = clipRegion
+				End Using
 				' Integer division counts whole tiles only. The loops run to the count inclusive,
 				' so one extra partial tile fills each row and column, and the clip trims it. For
 				' example, a 368 width with 100-pixel tiles draws 4 tiles.
@@ -305,6 +307,7 @@ Partial Public Class OneTouchResidentSettingControl
 		Else
 			g.DrawImage(oneTouchKeyboardImage, New Rectangle(srcPos.X, srcPos.Y, srcSize.Width, srcSize.Height), 0, 0, layoutSize.Width, layoutSize.Height, GraphicsUnit.Pixel, att)
 		End If
+		att.Dispose()
 	End Sub
 #End Region
 
