@@ -30,6 +30,10 @@ Namespace Plugin
 				e.Graphics.FillRectangle(backBrush, e.Bounds)
 			End Using
 
+			If e.Index = -1 Then
+				Return
+			End If
+
 			Dim combo As ComboBox = DirectCast(sender, ComboBox)
 			' DrawItemState is a flag set, so the Selected bit is masked out rather than compared
 			' directly.
@@ -56,7 +60,9 @@ Namespace Plugin
 						e.Graphics.DrawImage(transparentColorImage, colorRect.X, colorRect.Y, transparentColorImageSize.Width, transparentColorImageSize.Height)
 					End Using
 					e.Graphics.FillRectangle(colorBrush, New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8))
-					e.Graphics.DrawRectangle(New Pen(Color.Black), New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8))
+					Using blackPen As New Pen(Color.Black)
+						e.Graphics.DrawRectangle(blackPen, New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8))
+					End Using
 				End Using
 			End If
 
@@ -428,6 +434,11 @@ Namespace Plugin
 		Private Sub picNotifyPointDrag_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picNotifyPointDrag.MouseUp
 
 			If e.Button <> MouseButtons.Left Then
+				CancelVolumeFormDrag()
+				Return
+			End If
+
+			If Not draging Then
 				CancelVolumeFormDrag()
 				Return
 			End If
