@@ -236,7 +236,7 @@ Partial Class PluginManagerForm
 		Me.lblPluginList.Name = "lblPluginList"
 		Me.lblPluginList.Size = New System.Drawing.Size(114, 12)
 		Me.lblPluginList.TabIndex = 8
-		Me.lblPluginList.Text = "見つかったプラグイン(P&):"
+		Me.lblPluginList.Text = "見つかったプラグイン(&P):"
 		'
 		'lnkCommandHomePage
 		'
