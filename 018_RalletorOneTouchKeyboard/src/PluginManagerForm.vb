@@ -72,7 +72,7 @@ Public Class PluginManagerForm
 				' directly: 1 = latest, 2 = file name, 3 = description, 4 = version.
 				Dim item As New ListViewItem(New String() {"", "", "", "", ""})
 
-				SetPluginToListViewItem(Path.GetFileName(plugin.FilePath), description.Description, plugin.Assembly.GetName.Version, item)
+				SetPluginToListViewItem(Path.GetFileName(plugin.FilePath), If(description Is Nothing, "", description.Description), plugin.Assembly.GetName.Version, item)
 
 				lvwPluginList.Items.Add(item)
 
@@ -269,6 +269,8 @@ Public Class PluginManagerForm
 	''' 終了時、状態を保存します。
 	''' </summary>
 	Private Sub PluginManagerForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+
+		RemoveHandler VersionChecker.VersionChecked, AddressOf VersionChecker_VersionChecked
 
 		' Layout is saved only for these close reasons. Closings such as Windows shutdown skip
 		' saving.
