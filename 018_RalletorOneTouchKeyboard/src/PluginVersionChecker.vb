@@ -51,6 +51,9 @@ Public NotInheritable Class PluginVersionChecker
     Public Shared Sub LoadVersionAsync(ByVal uri As Uri)
         ' Reading Handle creates the window handle on the calling thread, which Invoke needs to
         ' raise VersionChecked back on that thread.
+        If uiThreadForm IsNot Nothing Then
+            uiThreadForm.Dispose()
+        End If
         uiThreadForm = New Form
         Dim temp As IntPtr = uiThreadForm.Handle
 
