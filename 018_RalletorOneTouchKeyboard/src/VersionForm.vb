@@ -51,6 +51,7 @@ Public Class VersionForm
                 lblUpgrade.Text = String.Format("新しいバージョン {0}.{1} が公開されています。", ver.Major, ver.Minor)
                 lblUpgrade.ForeColor = Color.Red
                 btnUpgrade.Enabled = True
+                btnUpgrade.Show()
                 btnReVersionCheck.Hide()
             End If
         End If
@@ -170,8 +171,8 @@ Public Class VersionForm
 
     Private iconRandom As New System.Random
     Private Sub ChangeOneTouchIcon96()
-        ' Next(1, 6) returns 1 to 5, because the upper bound is exclusive.
-        Dim bitmap As Bitmap = GetOneTouchIcon96(iconRandom.Next(1, 6))
+        ' Next(1, 7) returns 1 to 6, because the upper bound is exclusive.
+        Dim bitmap As Bitmap = GetOneTouchIcon96(iconRandom.Next(1, 7))
         Dim oldImage As Image = Me.picIcon.Image
         Me.picIcon.Image = bitmap
         ' Dispose the old image only after the box holds the new one, so the box never paints a
