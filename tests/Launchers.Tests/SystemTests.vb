@@ -92,11 +92,25 @@ Public Class SystemTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ServiceStartsWithItsStartParameter()
+        Dim table = IO.Path.Combine(Environment.GetEnvironmentVariable("SystemRoot"), "services.txt"), saved = IO.File.ReadAllLines(table)
+        IO.File.WriteAllLines(table, {"Up" & vbTab & "Up Service" & vbTab & "Stopped" & vbTab & "True" & vbTab & "True"})
+        Try
+            Dim text As String = Nothing
+            Dim lines = LogLines("WINPROGRAMS_LOG", "service Up", Sub() text = Operate({"Up", "開始", "-a  b"}))
+            Assert.Equal("サービスの操作を完了しました。", text)
+            Assert.Contains("service Up -a b", lines)
+        Finally
+            IO.File.WriteAllLines(table, saved)
+        End Try
+    End Sub
+
     ''' <summary>Runs the service command on the services and operations given, and waits for the balloon it shows.</summary>
     Private Shared Function Operate(ParamArray services As String()()) As String
         Dim text As String = Nothing
         BalloonTip.Register(Sub(timeout, title, message, icon) text = message)
-        Dim list = services.Select(Function(s) New String() {s(0), s(1), ""}).ToList()
+        Dim list = services.Select(Function(s) New String() {s(0), s(1), If(s.Length > 2, s(2), "")}).ToList()
         Execute(SystemPlugin, "OperationService", New Dictionary(Of String, String) From {{"0_ServiceListHidden", CommandHelper.ToBase64(list)}})
         Dim until = DateTime.Now.AddSeconds(20)
         Do While text Is Nothing AndAlso DateTime.Now < until
