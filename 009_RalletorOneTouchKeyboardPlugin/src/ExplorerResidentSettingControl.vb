@@ -104,6 +104,9 @@ Partial Public Class ExplorerResidentSettingControl
         Else
             Dim pPidl As IntPtr = ExplorerHelper.GetPidl(historyItem.Path)
             icon = NativeMethodManaged.GetSmallIconBitmap(pPidl)
+            If pPidl <> IntPtr.Zero AndAlso ShellItem.GetDeskTop().Pidl <> pPidl Then
+                System.Runtime.InteropServices.Marshal.FreeCoTaskMem(pPidl)
+            End If
         End If
 
         ' The icon belongs to this ListDrawItem and is disposed in ShowHistoryItems or on
