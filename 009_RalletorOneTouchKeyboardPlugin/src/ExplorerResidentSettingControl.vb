@@ -124,6 +124,10 @@ Partial Public Class ExplorerResidentSettingControl
                 list.Image.Dispose()
             End If
         Next
+        If Me.listViewFont IsNot Nothing Then
+            Me.listViewFont.Dispose()
+            Me.listViewFont = Nothing
+        End If
     End Sub
 
     Private Sub ExplorerResidentSettingControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
