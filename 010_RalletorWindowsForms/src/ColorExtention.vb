@@ -12,8 +12,8 @@ Module ColorExtention
 	Function FromHsl(ByVal [me] As Color, ByVal h As Double, ByVal s As Double, ByVal l As Double) As Color
 		Dim r As Double, g As Double, b As Double
 		r = 0 : g = 0 : b = 0
-		' Zero luminance returns opaque black without reading me.A.
-		If (l = 0) Then Return Color.FromArgb(0, 0, 0)
+		' Zero luminance returns black with the alpha of me.
+		If (l = 0) Then Return Color.FromArgb([me].A, 0, 0, 0)
 		If (s = 0) Then
 			r = l
 			g = l
