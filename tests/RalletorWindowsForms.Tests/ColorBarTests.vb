@@ -39,4 +39,17 @@ Public Class ColorBarTests
             Assert.Equal(Color.FromArgb(a, r, g, b).ToArgb(), bar.Color.ToArgb())
         End Using
     End Sub
+
+    ''' <summary>
+    ''' The theme editors pass a new alpha to every bar through SetAlpha; the alpha bar's slider follows it.
+    ''' </summary>
+    <Fact()> _
+    Public Sub SetAlphaMovesTheAlphaBarsSlider()
+        Using bar As New ColorBar()
+            bar.BarMode = ColorBarMode.Alpha
+            bar.Color = Color.FromArgb(51, 204, 102, 0)
+            bar.SetAlpha(204)
+            Assert.Equal(0.8F, bar.Value, 3)
+        End Using
+    End Sub
 End Class
