@@ -89,4 +89,23 @@ Public Class ExplorerTests
         resident.Shutdown(setting)
     End Sub
 
+    <Fact>
+    Public Sub AClosedWindowIsForgottenAlsoWhenOnlyPathChangesAreRecorded()
+        Dim resident = CType(PluginReader.GetPlugins(GetType(ResidentBase), IO.Path.Combine(Root, "out", "Plugin")).
+            Single(Function(p) IO.Path.GetFileNameWithoutExtension(p.FilePath) = Explorer).Types.Single().GetProperty("Instance").GetValue(Nothing), ResidentBase)
+        Dim setting = resident.CreateDefaultSetting()
+        setting("EndOnly") = "False"
+        setting("PathChange") = "True"
+        resident.Run(setting)
+
+        Dim window = OpenExplorer(Folder("changed"))
+        WaitFor(Function() CObj(resident).IsExplorerHandle(window))
+        Assert.True(CObj(resident).IsExplorerHandle(window))
+        NativeMethod.PostMessage(window, NativeMethod.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
+        WaitFor(Function() Not CObj(resident).IsExplorerHandle(window))
+        Dim tracked As Boolean = CObj(resident).IsExplorerHandle(window)
+        resident.Shutdown(setting)
+        Assert.False(tracked)
+    End Sub
+
 End Class
