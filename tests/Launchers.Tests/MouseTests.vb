@@ -63,4 +63,33 @@ Public Class MouseTests
         End Using
     End Sub
 
+    Private ReadOnly rightPresses As New List(Of MouseActionType)
+
+    Private Sub RecordRightPress(wParam As IntPtr, ByRef lParam As MouseLowLevelHookStructure, ByRef handled As Boolean)
+        If lParam.Button = MouseButtons.Right AndAlso lParam.ActionType <> MouseActionType.Up Then
+            SyncLock rightPresses
+                rightPresses.Add(lParam.ActionType)
+            End SyncLock
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub AThirdQuickPressAtOneSpotStartsANewClick()
+        Dim proc As LowLevelMouseProcHooker.LowLevelMouseProc = AddressOf RecordRightPress
+        GlobalHooker.Install()
+        LowLevelMouseProcHooker.AddProc(proc)
+        Cursor.Position = New Point(1000, 900)
+        For i = 1 To 3
+            NativeMethodManaged.SendMouseRightClick()
+        Next
+        Dim until = DateTime.Now.AddSeconds(10)
+        Do While rightPresses.Count < 3 AndAlso DateTime.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        LowLevelMouseProcHooker.RemoveProc(proc)
+        GlobalHooker.Uninstall()
+        Assert.Equal(New MouseActionType() {MouseActionType.Down, MouseActionType.DoubleClick, MouseActionType.Down}, rightPresses.ToArray())
+    End Sub
+
 End Class
