@@ -566,12 +566,12 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = NativeMethodManaged.GetWindowBounds(wi.Handle)
-        Dim left = 0
-        Dim right = 0
-        Dim top = 0
-        Dim bottom = 0
-        ' The result is the union of all monitors' working areas. The bounds start at 0, so
-        ' the union always contains (0,0). Working areas (0,0,1920,1040) and (1920,0,1280,984)
+        Dim left = Integer.MaxValue
+        Dim right = Integer.MinValue
+        Dim top = Integer.MaxValue
+        Dim bottom = Integer.MinValue
+        ' The result is the union of all monitors' working areas. The bounds start empty, so
+        ' the union spans only the working areas. Working areas (0,0,1920,1040) and (1920,0,1280,984)
         ' give (0,0,3200,1040). Adding a monitor at (-1280,0,1280,1024) to the first gives
         ' (-1280,0,3200,1040).
         For Each each_screen As Screen In Screen.AllScreens
@@ -590,11 +590,11 @@ Friend NotInheritable Class WindowResidentCommands
         End If
         Dim current As Rectangle
         current = WindowHelper.GetBoundsShowWindowRestore(wi.Handle)
-        Dim left = 0
-        Dim right = 0
-        Dim top = 0
-        Dim bottom = 0
-        ' Same union as the preview, seeded at 0, so (0,0) is always inside the result.
+        Dim left = Integer.MaxValue
+        Dim right = Integer.MinValue
+        Dim top = Integer.MaxValue
+        Dim bottom = Integer.MinValue
+        ' Same union as the preview, seeded empty, so it spans only the working areas.
         For Each each_screen As Screen In Screen.AllScreens
             left = Math.Min(each_screen.WorkingArea.Left, left)
             right = Math.Max(each_screen.WorkingArea.Right, right)
