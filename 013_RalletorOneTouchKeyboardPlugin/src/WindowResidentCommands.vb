@@ -1053,7 +1053,8 @@ Friend NotInheritable Class WindowResidentCommands
 #Region "WindowSwitcher"
     Public Shared Sub WindowSwitcher(ByVal wi As WindowInfo)
         ' Process.Start throws when the file at WindowSwitcherPath cannot be started.
-        Process.Start(WindowHelper.WindowSwitcherPath)
+        Using Process.Start(WindowHelper.WindowSwitcherPath)
+        End Using
     End Sub
 #End Region
 #Region "WindowMarking"
