@@ -93,4 +93,19 @@ Public Class FileTests
         Assert.Equal({"a.txt" & vbTab & "1 バイト", "b.txt" & vbTab & "2 バイト"}, lines.Skip(1).OrderBy(Function(l) l))
     End Sub
 
+    <Fact>
+    Public Sub FileListPageKeepsClearedExclusionsWithoutARootFolder()
+        ' Saved before with no root folder and the hidden and system file boxes cleared.
+        Dim page = Create(FilePlugin, "FileList").CreateParameterControl()
+        page.Parameter = New Dictionary(Of String, String) From {{"1_Save", "list.csv"}, {"3_OutputFormat", "カンマ"}}
+        Using form As New Form
+            form.Controls.Add(page)
+            form.Show()
+            Application.DoEvents()
+            page.UpdateParameter()
+        End Using
+        Assert.False(page.Parameter.ContainsKey("8_RemoveHiddenFile"))
+        Assert.False(page.Parameter.ContainsKey("9_RemoveSystem"))
+    End Sub
+
 End Class
