@@ -116,7 +116,7 @@ Partial Class ExportForm
         Me.btnNext.Name = "btnNext"
         Me.btnNext.Size = New System.Drawing.Size(86, 30)
         Me.btnNext.TabIndex = 1
-        Me.btnNext.Text = "次へ(N) ＞"
+        Me.btnNext.Text = "次へ(&N) ＞"
         Me.btnNext.UseVisualStyleBackColor = True
         '
         'btnPrev
