@@ -88,4 +88,19 @@ Public Class CommandExecuterTests
         Assert.Equal("failed", result.Error.Message)
     End Sub
 
+    <Fact>
+    Public Sub ErrorInAMultiCommandChosenFromAMenuReachesTheMenuCommand()
+        Dim multi As CommandSetting = Entry(New MultiCommand)
+        multi.BookmarkParameter = New List(Of KeyValuePair(Of String, List(Of CommandSetting))) From {
+            New KeyValuePair(Of String, List(Of CommandSetting))("マルチ", New List(Of CommandSetting) From {Entry(New RecordCommand, "1"), Entry(New FailCommand), Entry(New RecordCommand, "2")})}
+        Dim item As New ExecuteCommandItem(multi, Point.Empty, String.Empty)
+        Dim result As CommandExecutedEventArgs = Nothing
+        AddHandler item.CommandExecuted, Sub(s, e) result = e
+        Ran.Clear()
+        GetType(ExecuteCommandItem).GetMethod("commandMenuManager_MenuSelected", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(item,
+            {New MenuCommandSelector(multi, New ToolStripItem() {}, Point.Empty), New Ralletor.OneTouchKeyboard.MenuSelectedEventArgs(multi)})
+        Assert.Equal({"1"}, Ran)
+        Assert.Equal("failed", result.Error.Message)
+    End Sub
+
 End Class
