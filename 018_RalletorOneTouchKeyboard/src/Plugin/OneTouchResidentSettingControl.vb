@@ -167,9 +167,14 @@ Partial Public Class OneTouchResidentSettingControl
         If theme.ContainsKey(OneTouchResidentSettingKey.BackImageAlpha) Then
             ' The stored alpha is a fraction from 0 to 1, not a byte. It is scaled back to 0 to
             ' 255 and kept in the A channel of black. For example, "0.5" gives 127.5, which
-            ' Convert.ToInt32 rounds to even as 128. A value outside 0 to 1 makes Color.FromArgb
-            ' throw ArgumentException.
-            itemColors(2) = Color.FromArgb(Convert.ToInt32(Single.Parse(theme(OneTouchResidentSettingKey.BackImageAlpha)) * 255), 0, 0, 0)
+            ' Convert.ToInt32 rounds to even as 128. A value that is no number or lies outside 0
+            ' to 1 gives the default alpha.
+            Dim alpha As Single
+            If Single.TryParse(theme(OneTouchResidentSettingKey.BackImageAlpha), alpha) AndAlso alpha >= 0 AndAlso alpha <= 1 Then
+                itemColors(2) = Color.FromArgb(Convert.ToInt32(alpha * 255), 0, 0, 0)
+            Else
+                itemColors(2) = Color.FromArgb(Convert.ToInt32(defaultDesign.BackImageAlpha * 255), 0, 0, 0)
+            End If
         Else
             itemColors(2) = Color.FromArgb(Convert.ToInt32(defaultDesign.BackImageAlpha * 255), 0, 0, 0)
         End If
