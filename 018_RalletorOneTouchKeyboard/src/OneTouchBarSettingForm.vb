@@ -947,6 +947,7 @@ Partial Public Class OneTouchBarSettingForm
         Using b1 As New SolidBrush(cmbItem.BackColor)
             e.Graphics.FillRectangle(b1, e.Bounds)
         End Using
+        If e.Index = -1 Then Return
 
         Dim cmb As ComboBox = DirectCast(sender, ComboBox)
 
