@@ -973,7 +973,9 @@ Partial Public Class OneTouchBarSettingForm
             Using b As New SolidBrush(itemColors(e.Index))
                 Dim r As New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8)
                 Using c As New ConstValueBlock(e.Graphics, "Clip")
-                    e.Graphics.Clip = New Region(r)
+                    Using clipRegion As New Region(r)
+                        e.Graphics.Clip = clipRegion
+                    End Using
                     e.Graphics.DrawImage(transparentColorImage, r.X, r.Y, transparentColorImageSize.Width, transparentColorImageSize.Height)
                 End Using
                 e.Graphics.FillRectangle(b, New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8))
@@ -1031,7 +1033,9 @@ Partial Public Class OneTouchBarSettingForm
         DrawPreviewBackColor(e.Graphics, rect)
         If Not txtBackImagePath.Text = String.Empty Then
             Using c As New ConstValueBlock(e.Graphics, "Clip")
-                e.Graphics.Clip = New Region(rect)
+                Using clipRegion As New Region(rect)
+                    e.Graphics.Clip = clipRegion
+                End Using
                 DrawPreviewBackImage(e.Graphics, rect)
             End Using
         End If
