@@ -56,7 +56,9 @@ Namespace Plugin
 					' transparent colour is seen over it.
 					Dim colorRect As New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8)
 					Using clipBlock As New Ralletor.ConstValueBlock(e.Graphics, "Clip")
-						e.Graphics.Clip = New Region(colorRect)
+						Using clipRegion As New Region(colorRect)
+							e.Graphics.Clip = clipRegion
+						End Using
 						e.Graphics.DrawImage(transparentColorImage, colorRect.X, colorRect.Y, transparentColorImageSize.Width, transparentColorImageSize.Height)
 					End Using
 					e.Graphics.FillRectangle(colorBrush, New Rectangle(e.Bounds.X + 3, e.Bounds.Y + 4, 40, e.Bounds.Height - 8))
