@@ -1572,6 +1572,7 @@ Partial Public Class OneTouchBar
                         GraphicsUnit.Pixel,
                         ia)
         End If
+        ia.Dispose()
 
     End Sub
 
