@@ -234,7 +234,7 @@ Friend NotInheritable Class WindowHelper
 
     Public Shared Function PrevScreen(ByVal scr As Screen) As Screen
         Dim index As Int32 = IndexOfScreen(scr)
-        If index = 0 Then
+        If index <= 0 Then
             Return Screen.AllScreens(Screen.AllScreens.Length - 1)
         End If
         Return Screen.AllScreens(index - 1)
