@@ -55,6 +55,13 @@ Public Class KeyboardTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub NumEnterIsSentAsEnter()
+        ' Keypad Enter, listed as Separator for the key box, goes out as Enter (VK_RETURN 0xd).
+        Dim lines = LogLines("WIN32STAND_LOG", "SendInput(", Sub() Execute(Keyboard, "KeyboardKey", New Dictionary(Of String, String) From {{"0_Key", "Num Enter"}}))
+        Assert.Contains(lines, Function(l) l.Contains("key {vk 0xd,"))
+    End Sub
+
     <Theory>
     <InlineData("全角カタカナ", ImeMode.Katakana)>
     <InlineData("半角カタカナ", ImeMode.KatakanaHalf)>
