@@ -42,6 +42,8 @@ Public Class CaptureTests
         resident.Run(setting)
         Try
             friendCall("AllDeleteSnapShot", {})
+            ' With every slot empty there is no previous snapshot to move to.
+            Assert.False(CBool(friendCall("ExistsPrevSnapShot", {})))
             For Each width In {10, 20, 30, 40}
                 friendCall("AddSnapShot", {New Bitmap(width, 5)})
             Next
