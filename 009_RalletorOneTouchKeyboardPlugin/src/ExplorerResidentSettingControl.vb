@@ -104,6 +104,9 @@ Partial Public Class ExplorerResidentSettingControl
         Else
             Dim pPidl As IntPtr = ExplorerHelper.GetPidl(historyItem.Path)
             icon = NativeMethodManaged.GetSmallIconBitmap(pPidl)
+            If pPidl <> IntPtr.Zero AndAlso ShellItem.GetDeskTop().Pidl <> pPidl Then
+                System.Runtime.InteropServices.Marshal.FreeCoTaskMem(pPidl)
+            End If
         End If
 
         ' The icon belongs to this ListDrawItem and is disposed in ShowHistoryItems or on
@@ -121,6 +124,10 @@ Partial Public Class ExplorerResidentSettingControl
                 list.Image.Dispose()
             End If
         Next
+        If Me.listViewFont IsNot Nothing Then
+            Me.listViewFont.Dispose()
+            Me.listViewFont = Nothing
+        End If
     End Sub
 
     Private Sub ExplorerResidentSettingControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
