@@ -572,7 +572,7 @@ Public Class ClipboardResident
             RaiseEvent ClipboardChanged(Me, EventArgs.Empty)
         End Sub
 
-        Private rechaing As Boolean
+        Private rechaining As Boolean
 
         Private nextViewerHandle As IntPtr
 
@@ -625,9 +625,9 @@ Public Class ClipboardResident
                     NativeMethod.SendMessage(Me.nextViewerHandle, m.Msg, m.WParam, m.LParam)
                 End If
 
-                If Not rechaing Then
+                If Not rechaining Then
                     ' BeginInvoke posts the handler to run after this message returns, so the
-                    ' clipboard is read outside the notification. While rechaing is set, the
+                    ' clipboard is read outside the notification. While rechaining is set, the
                     ' WM_DRAWCLIPBOARD that Windows sends to a window joining the chain is
                     ' forwarded but not reported as a change.
                     Me.BeginInvoke(New MethodInvoker(AddressOf OnClipboardChanged))
@@ -666,12 +666,12 @@ Public Class ClipboardResident
         ''' <summary>
         ''' Every 60 seconds, if this window is no longer the first in the clipboard viewer
         ''' chain, it leaves and rejoins so that it is first again. Failures while rejoining are
-        ''' ignored, and rechaing is cleared either way.
+        ''' ignored, and rechaining is cleared either way.
         ''' </summary>
         Private Sub rechainTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rechainTimer.Tick
             Dim nowViewer As IntPtr = GetClipboardViewer()
             If nowViewer <> Me.Handle Then
-                rechaing = True
+                rechaining = True
 
                 Try
                     CloseClipboardViewer()
@@ -680,7 +680,7 @@ Public Class ClipboardResident
 
                 End Try
 
-                rechaing = False
+                rechaining = False
             End If
         End Sub
     End Class
