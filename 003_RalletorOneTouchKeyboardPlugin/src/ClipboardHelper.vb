@@ -745,11 +745,11 @@ Partial Public NotInheritable Class ClipboardHelper
 		' only found in a URL built with that encoding.
 		Dim replaceText As String = System.Web.HttpUtility.UrlEncode("ワンタッチキーボード", encodeType)
 
-		searchUrl = EncodeSerachUrl(searchUrl, System.Web.HttpUtility.UrlEncode(text, encodeType), replaceText, 0, 50)
+		searchUrl = EncodeSearchUrl(searchUrl, System.Web.HttpUtility.UrlEncode(text, encodeType), replaceText, 0, 50)
 		Return searchUrl
 	End Function
 
-	Private Shared Function EncodeSerachUrl(ByVal searchUrl As String, ByVal encodeText As String, ByVal replaceText As String, ByVal count As Integer, ByVal max As Integer) As String
+	Private Shared Function EncodeSearchUrl(ByVal searchUrl As String, ByVal encodeText As String, ByVal replaceText As String, ByVal count As Integer, ByVal max As Integer) As String
 		' The cap allows at most 51 replacements. It also ends the recursion if the encoded
 		' text itself contains the placeholder, because each search starts again at index 0.
 		If count > max Then
@@ -764,7 +764,7 @@ Partial Public NotInheritable Class ClipboardHelper
 			searchUrl = searchUrl.Remove(index, replaceText.Length)
 			searchUrl = searchUrl.Insert(index, encodeText)
 
-			Return EncodeSerachUrl(searchUrl, encodeText, replaceText, count + 1, max)
+			Return EncodeSearchUrl(searchUrl, encodeText, replaceText, count + 1, max)
 		End If
 
 		Return searchUrl
