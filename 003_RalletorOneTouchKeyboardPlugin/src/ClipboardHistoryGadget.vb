@@ -584,13 +584,13 @@ Partial Public Class ClipboardHistoryGadget
         Me.menuHistory = GetOverHistory()
 
         ' Off an entry, only the settings item stays visible.
-        Dim vsible As Boolean = (Me.menuHistory <> -1)
+        Dim visible As Boolean = (Me.menuHistory <> -1)
 
-        Me.実行ToolStripMenuItem.Visible = vsible
-        Me.ToolStripSeparator1.Visible = vsible
-        Me.クリップボードに設定ToolStripMenuItem.Visible = vsible
-        Me.削除ToolStripMenuItem.Visible = vsible
-        Me.ToolStripSeparator2.Visible = vsible
+        Me.実行ToolStripMenuItem.Visible = visible
+        Me.ToolStripSeparator1.Visible = visible
+        Me.クリップボードに設定ToolStripMenuItem.Visible = visible
+        Me.削除ToolStripMenuItem.Visible = visible
+        Me.ToolStripSeparator2.Visible = visible
 
         GadgetHelper.AllowScreenArea(Me.GadgetContextMenu)
     End Sub
