@@ -699,10 +699,10 @@ Public Class FileNameStart
         CreateParentLevelMenus(parentLevels, parentDir)
     End Sub
 
-    Private Sub AddChildDirectoryMenu(ByVal parentMenu As ToolStripMenuItem, ByVal directorys As String())
+    Private Sub AddChildDirectoryMenu(ByVal parentMenu As ToolStripMenuItem, ByVal directories As String())
         Dim parentLevels As New List(Of ToolStripMenuItem)
 
-        For Each itemPath In directorys
+        For Each itemPath In directories
             Dim xInfo As New System.IO.DirectoryInfo(itemPath)
 
             ' Hidden and system folders are left out of the menu.
