@@ -159,7 +159,7 @@ Public Class ServiceControllerForm
       serviceItems.Add(serviceItem)
     Next
 
-    OperationService1()
+    OperateServices()
 
   End Sub
 
@@ -167,7 +167,7 @@ Public Class ServiceControllerForm
 #End Region
 
   'サービスを操作する処理
-  Private Sub OperationService1()
+  Private Sub OperateServices()
 
     For Each serviceItem As ServiceItem In serviceItems
       If serviceItem.Service Is Nothing Then
@@ -278,12 +278,12 @@ Public Class ServiceControllerForm
 
     Next
 
-    OperationService2()
+    RestartServicesAndReport()
 
   End Sub
 
   '起動処理
-  Private Sub OperationService2()
+  Private Sub RestartServicesAndReport()
 
     '起動処理
     For Each serviceItem As ServiceItem In serviceItems
