@@ -327,12 +327,12 @@ Public Class ClipboardResidentSettingControl
 
         ' The fill starts at x = 1 and follows the column width, not the sub-item bounds, so the
         ' highlight spans the whole column.
-        Dim newRect1 As New Rectangle( _
+        Dim rowRect As New Rectangle( _
             1, e.Bounds.Y, HistoryItemColumn.Width - 1, e.Bounds.Height)
         If sender.SelectedIndices.Contains(e.ItemIndex) Then
             ' 選択されている項目の背景を塗りつぶす。
             Using newBrush As New SolidBrush(SystemColors.Highlight)
-                e.Graphics.FillRectangle(newBrush, newRect1)
+                e.Graphics.FillRectangle(newBrush, rowRect)
             End Using
         End If
         If sender.Focused AndAlso sender.Items(e.ItemIndex).Focused Then
@@ -341,9 +341,9 @@ Public Class ClipboardResidentSettingControl
                 p.DashStyle = Drawing2D.DashStyle.Dot
                 ' DrawRectangle covers one pixel more than the width and height, so both are
                 ' reduced by 1 to keep the dotted frame inside the fill.
-                newRect1 = New Rectangle( _
-                    newRect1.X, newRect1.Y, newRect1.Width - 1, newRect1.Height - 1)
-                e.Graphics.DrawRectangle(p, newRect1) '外枠を描画する
+                rowRect = New Rectangle( _
+                    rowRect.X, rowRect.Y, rowRect.Width - 1, rowRect.Height - 1)
+                e.Graphics.DrawRectangle(p, rowRect) '外枠を描画する
             End Using
         End If
     End Sub
@@ -356,20 +356,20 @@ Public Class ClipboardResidentSettingControl
         End If
         ' The text starts 23 pixels in, clear of the 16-pixel icon drawn at x + 4, which ends at x
         ' + 20. For bounds 157 wide, the text area is 132 wide.
-        Dim newRect1 As New Rectangle(e.Bounds.X + 23, e.Bounds.Y + 3, e.Bounds.Width - 25, e.Bounds.Height - 3)
+        Dim textRect As New Rectangle(e.Bounds.X + 23, e.Bounds.Y + 3, e.Bounds.Width - 25, e.Bounds.Height - 3)
         ' 選択されている項目の文字色を変更する。
         If sender.SelectedIndices.Contains(e.ItemIndex) Then
             TextRenderer.DrawText(e.Graphics, _
                 e.Item.SubItems(0).Text, _
                 Me.listViewFont, _
-                newRect1, _
+                textRect, _
                 SystemColors.HighlightText, _
                 TextFormatFlags.EndEllipsis)
         Else
             TextRenderer.DrawText(e.Graphics, _
                 e.Item.SubItems(0).Text, _
                 Me.listViewFont, _
-                newRect1, _
+                textRect, _
                 SystemColors.ControlText, _
                 TextFormatFlags.EndEllipsis)
         End If
@@ -449,21 +449,21 @@ Public Class ClipboardResidentSettingControl
     Private Sub DrawBackgroundSlotItem( _
         ByVal sender As ListView, ByVal e As DrawListViewSubItemEventArgs)
 
-        Dim newRect1 As New Rectangle( _
+        Dim rowRect As New Rectangle( _
             1, e.Bounds.Y, Me.SlotItemColumn.Width - 1, e.Bounds.Height)
         If sender.SelectedIndices.Contains(e.ItemIndex) Then
             ' 選択されている項目の背景を塗りつぶす。
             Using newBrush As New SolidBrush(SystemColors.Highlight)
-                e.Graphics.FillRectangle(newBrush, newRect1)
+                e.Graphics.FillRectangle(newBrush, rowRect)
             End Using
         End If
         If sender.Focused AndAlso sender.Items(e.ItemIndex).Focused Then
             ' フォーカスのある項目の外枠を表示する。
             Using p As New Pen(Color.Black)
                 p.DashStyle = Drawing2D.DashStyle.Dot
-                newRect1 = New Rectangle( _
-                    newRect1.X, newRect1.Y, newRect1.Width - 1, newRect1.Height - 1)
-                e.Graphics.DrawRectangle(p, newRect1) '外枠を描画する
+                rowRect = New Rectangle( _
+                    rowRect.X, rowRect.Y, rowRect.Width - 1, rowRect.Height - 1)
+                e.Graphics.DrawRectangle(p, rowRect) '外枠を描画する
             End Using
         End If
     End Sub
@@ -474,20 +474,20 @@ Public Class ClipboardResidentSettingControl
         If Not item.Image Is Nothing Then
             e.Graphics.DrawImage(item.Image, e.Bounds.X + 4, e.Bounds.Y + 1, 16, 16)
         End If
-        Dim newRect1 As New Rectangle(e.Bounds.X + 23, e.Bounds.Y + 3, e.Bounds.Width - 25, e.Bounds.Height - 3)
+        Dim textRect As New Rectangle(e.Bounds.X + 23, e.Bounds.Y + 3, e.Bounds.Width - 25, e.Bounds.Height - 3)
         ' 選択されている項目の文字色を変更する。
         If sender.SelectedIndices.Contains(e.ItemIndex) Then
             TextRenderer.DrawText(e.Graphics, _
                 e.Item.SubItems(0).Text, _
                 Me.listViewFont, _
-                newRect1, _
+                textRect, _
                 SystemColors.HighlightText, _
                 TextFormatFlags.EndEllipsis)
         Else
             TextRenderer.DrawText(e.Graphics, _
                 e.Item.SubItems(0).Text, _
                 Me.listViewFont, _
-                newRect1, _
+                textRect, _
                 SystemColors.ControlText, _
                 TextFormatFlags.EndEllipsis)
         End If
