@@ -627,10 +627,10 @@ Partial Public NotInheritable Class ClipboardHelper
 	Public Shared Function GetNumberingText(ByVal text As String, ByVal param As Dictionary(Of String, String)) As String
 		Dim lines As String() = text.Split(New String() {vbCrLf}, StringSplitOptions.None)
 		Dim newLines As New List(Of String)
-		Dim b As Boolean = True
+		Dim numberFirst As Boolean = True
 		If param.ContainsKey(ClipboardNumberingParameterKey.LeftOrRight) Then
 			' "前" puts the number before the line text; any other value appends it after.
-			b = (param(ClipboardNumberingParameterKey.LeftOrRight)) = "前"
+			numberFirst = (param(ClipboardNumberingParameterKey.LeftOrRight)) = "前"
 		End If
 		Dim startNum As Decimal = Decimal.One
 		If param.ContainsKey((ClipboardNumberingParameterKey.StartNum)) Then
@@ -676,7 +676,7 @@ Partial Public NotInheritable Class ClipboardHelper
 			length = Math.Max(startNum.ToString().Length, level.ToString().Length)
 
 		End If
-		Dim isCalc As Boolean = False
+		Dim overflowed As Boolean = False
 		For Each s As String In lines
 			Dim num As String = startNum.ToString()
 			If Not isHankaku Then
@@ -684,18 +684,18 @@ Partial Public NotInheritable Class ClipboardHelper
 				' stays valid and full-width spaces are used for padding.
 				num = StrConv(startNum.ToString(), VbStrConv.Wide)
 			End If
-			Dim wid As Integer = length - num.Length
+			Dim padWidth As Integer = length - num.Length
 			num = String.Format("{1}{0}{2}", num, left, right)
 			If isIndent Then
 				If isHankaku Then
 					' The padding goes before the left string, so brackets line up after the
 					' spaces.
-					num = New String(CChar(" "), wid) & num
+					num = New String(CChar(" "), padWidth) & num
 				Else
-					num = New String(CChar("　"), wid) & num
+					num = New String(CChar("　"), padWidth) & num
 				End If
 			End If
-			If b Then
+			If numberFirst Then
 				newLines.Add(String.Format("{0}{1}", num, s))
 			Else
 				newLines.Add(String.Format("{1}{0}", num, s))
@@ -703,11 +703,11 @@ Partial Public NotInheritable Class ClipboardHelper
 
 			' On decimal overflow, every remaining line gets 0 and no further additions are
 			' tried.
-			If Not isCalc Then
+			If Not overflowed Then
 				Try
 					startNum = startNum + increment
 				Catch ex As Exception
-					isCalc = True
+					overflowed = True
 					startNum = 0
 				End Try
 			End If
