@@ -690,9 +690,9 @@ Partial Public NotInheritable Class ClipboardHelper
 				If isHankaku Then
 					' The padding goes before the left string, so brackets line up after the
 					' spaces.
-					num = New String(CChar(" "), padWidth) & num
+					num = New String(" "c, padWidth) & num
 				Else
-					num = New String(CChar("　"), padWidth) & num
+					num = New String("　"c, padWidth) & num
 				End If
 			End If
 			If numberFirst Then
