@@ -78,8 +78,8 @@ Public Class VolumeMixer
                     Dim volXPPath As String = Environment.ExpandEnvironmentVariables("%SystemRoot%\system32\sndvol32.exe")
                     Process.Start(volXPPath)
                 Case Else
-                    Dim volVistaXPPath As String = Environment.ExpandEnvironmentVariables("%SystemRoot%\system32\sndvol.exe")
-                    Process.Start(volVistaXPPath)
+                    Dim volVistaPath As String = Environment.ExpandEnvironmentVariables("%SystemRoot%\system32\sndvol.exe")
+                    Process.Start(volVistaPath)
             End Select
         End Using
         MyBase.OnExecuted(ExecutedEventArgs.Empty)
