@@ -184,8 +184,7 @@ Public Class OperationService
             ' This is the helper's failure report; its data is a null-terminated UTF-16 error
             ' message.
             If m.Msg = NativeMethod.WM_COPYDATA AndAlso m.WParam = &H8000 Then
-                Dim o As Object = Marshal.PtrToStructure(m.LParam, GetType(NativeMethod.COPYDATASTRUCT))
-                Dim cds As NativeMethod.COPYDATASTRUCT = CType(o, NativeMethod.COPYDATASTRUCT)
+                Dim cds As NativeMethod.COPYDATASTRUCT = CType(Marshal.PtrToStructure(m.LParam, GetType(NativeMethod.COPYDATASTRUCT)), NativeMethod.COPYDATASTRUCT)
                 Dim errorMessage As String = Marshal.PtrToStringUni(cds.lpData)
                 Me.command.EndOperationService(Me, errorMessage)
             End If
