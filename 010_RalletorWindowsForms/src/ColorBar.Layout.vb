@@ -6,7 +6,7 @@ Partial Public Class ColorBar
 		SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or _
 		  ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.SupportsTransparentBackColor, True)
 		' Colors and Positions are filled by SetColor in Hue mode.
-		hubColors = New ColorBlend()
+		hueColors = New ColorBlend()
 		' The checker image is drawn in tiles of its own size.
 		transparentImageSize = New Size(64, 64)
 		_Color = Color.FromArgb(0, 0, 0)

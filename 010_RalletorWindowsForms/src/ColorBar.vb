@@ -17,7 +17,7 @@ Imports System.Drawing
 
 	Private minColor As Color
 	Private maxColor As Color
-	Private hubColors As ColorBlend
+	Private hueColors As ColorBlend
 
 	Private mousePress As Boolean
 
@@ -210,7 +210,7 @@ Imports System.Drawing
 				maxColor = ColorExtention.FromHsv(c, 360, sat, val)
 				' The bar always shows the full spectrum at full saturation and value: 11 stops,
 				' 36 degrees apart, at positions 0.1 apart.
-				hubColors.Colors = New Color() {minColor, _
+				hueColors.Colors = New Color() {minColor, _
 				  ColorExtention.FromHsv(c, 36, sat, val), _
 				  ColorExtention.FromHsv(c, 72, sat, val), _
 				  ColorExtention.FromHsv(c, 108, sat, val), _
@@ -221,7 +221,7 @@ Imports System.Drawing
 				  ColorExtention.FromHsv(c, 288, sat, val), _
 				  ColorExtention.FromHsv(c, 324, sat, val), _
 				  maxColor}
-				hubColors.Positions = New Single() {0, _
+				hueColors.Positions = New Single() {0, _
 				  0.1F, 0.2F, 0.3F, 0.4F, 0.5F, 0.6F, 0.7F, 0.8F, 0.9F, 1}
 				Dim tmpHue = 0R
 				Dim tmpSat = 0R
@@ -277,7 +277,7 @@ Imports System.Drawing
 
 		If BarMode = ColorBarMode.Hue Then
 			Using lb As New LinearGradientBrush(rect, minColor, maxColor, LinearGradientMode.Horizontal)
-				lb.InterpolationColors = hubColors
+				lb.InterpolationColors = hueColors
 				g.FillRectangle(lb, barRectangle)
 			End Using
 		Else
