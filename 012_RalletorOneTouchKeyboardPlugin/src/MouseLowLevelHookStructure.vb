@@ -179,7 +179,7 @@ Public Structure MouseLowLevelHookStructure
 	''' <remarks></remarks>
 	Public ActionType As MouseActionType
 
-#Region "【参考】System.Winddows.Forms.MouseEventArgs#DoubleClick() 判定"
+#Region "【参考】System.Windows.Forms.MouseEventArgs#DoubleClick() 判定"
 
 	''' <summary>
 	''' These start at None, 0 and (0,0), so the first press is never a DoubleClick, because
