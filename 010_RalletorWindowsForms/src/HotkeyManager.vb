@@ -57,20 +57,17 @@ Public Class HotkeyManager
     ''' Returns Nothing when no tracked hotkey matches.
     ''' </summary>
     Public Function GetHotkey(ByVal lPamam As IntPtr) As HotKey
-        Dim rslt As HotKey
-        rslt = registHotkeys.Values.FirstOrDefault( _
+        Return registHotkeys.Values.FirstOrDefault( _
             Function(p)
                 Return p.lParam = lPamam
             End Function)
-
-        Return rslt
     End Function
 
     Public Function GetHotKeyByKeys(ByVal hotKey As Keys, _
                                     ByVal winModifier As Boolean) As HotKey
         ' Both the key combination and the Windows-key flag must match, since GetKeys leaves
         ' the Windows key out.
-        Dim rslt = registHotkeys.Values.FirstOrDefault( _
+        Return registHotkeys.Values.FirstOrDefault( _
             Function(p)
                 If Not p.GetKeys() = hotKey OrElse _
                     Not p.WinModifier = winModifier Then
@@ -79,7 +76,6 @@ Public Class HotkeyManager
 
                 Return True
             End Function)
-        Return rslt
     End Function
 
     Public Sub Clear()
