@@ -100,8 +100,7 @@ Friend NotInheritable Class MouseHelper
         Dim rshift As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_RSHIFT) And 32768)
         Dim rAlt As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_RMENU) And 32768)
         Dim rWin As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_RWIN) And 32768)
-        Dim ret As New ModifiersKeyState(lctrl, lshift, lAlt, lWin, rctrl, rshift, rAlt, rWin)
-        Return ret
+        Return New ModifiersKeyState(lctrl, lshift, lAlt, lWin, rctrl, rshift, rAlt, rWin)
     End Function
 
     ''' <summary>
