@@ -1,8 +1,5 @@
 Imports Ralletor.OneTouchKeyboard.Native
 
-Imports SystemRectangle = System.Drawing.Rectangle
-Imports SystemPoint = System.Drawing.Point
-
 ''' <summary>
 ''' WindowResidentのユーザーコントロールです。
 ''' </summary>
@@ -563,7 +560,7 @@ Partial Public Class WindowResidentSettingControl : Inherits ResidentSettingCont
 
                 ' The highlight uses the list box's full width rather than e.Bounds.Width, so
                 ' it covers the whole row.
-                Dim _Rectangle As New SystemRectangle(e.Bounds.X, e.Bounds.Y, _ListBox.Width, _ListBox.GetItemHeight(e.Index))
+                Dim _Rectangle As New Rectangle(e.Bounds.X, e.Bounds.Y, _ListBox.Width, _ListBox.GetItemHeight(e.Index))
                 Using _HighlightBrush As SolidBrush = New SolidBrush(SystemColors.Highlight)
                     e.Graphics.FillRectangle(_HighlightBrush, _Rectangle)
                 End Using
