@@ -209,8 +209,8 @@ Public Class FileToFolder
 							' succeed. A failure is ignored so the move is still tried and any
 							' error is caught below.
 							If File.Exists(toFile) Then
-								Dim toowf As New FileInfo(toFile)
-								toowf.Attributes = FileAttributes.Normal
+								Dim overwrittenFile As New FileInfo(toFile)
+								overwrittenFile.Attributes = FileAttributes.Normal
 							End If
 						Catch ex As Exception
 						End Try
