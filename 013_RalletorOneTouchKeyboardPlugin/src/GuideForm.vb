@@ -60,7 +60,7 @@ Public Partial Class GuideForm
             ' Clicks pass through the overlay to the windows below.
             cp.ExStyle = cp.ExStyle Or &H20 ' WS_EX_TRANSPARENT
             ' Keeps the overlay out of the task switcher.
-            cp.ExStyle = cp.ExStyle Or &H80 ' WS_EX_TOOLWINDOW
+            cp.ExStyle = cp.ExStyle Or NativeMethod.WS_EX_TOOLWINDOW
             cp.Style = cp.Style And Not &H800000 ' WS_BORDER
             cp.Style = cp.Style And Not &H40000 ' WS_THICKFRAME
             Return cp
