@@ -121,7 +121,7 @@ Public Class WindowSendToBack
                 End If
 
                 If NativeMethodManaged.IsMinimized(wnd) Then
-                    NativeMethod.ShowWindow(wnd, NativeMethod.SW.SW_RESTORE)    '#6
+                    NativeMethod.ShowWindow(wnd, NativeMethod.SW.SW_RESTORE)
                     NativeMethodManaged.SetForegroundWindow(wnd)
                     OnExecuted(ExecutedEventArgs.Empty)
                 Else
