@@ -209,8 +209,8 @@ Friend NotInheritable Class FileHelper
 		End If
 
 		' 倍率をもとめる
-		Dim scaleX As Double = CDbl(width) / CDbl(imgSize.Width)
-		Dim scaleY As Double = CDbl(height) / CDbl(imgSize.Height)
+		Dim scaleX As Double = width / imgSize.Width
+		Dim scaleY As Double = height / imgSize.Height
 
 		' スケール
 		Dim scale As Double = Math.Min(scaleX, scaleY)

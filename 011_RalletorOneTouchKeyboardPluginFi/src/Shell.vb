@@ -114,19 +114,19 @@ Public NotInheritable Class Shell
 							' The count goes up before the filters, so skipped entries still
 							' advance progress. allFileCount must be above zero.
 							createdFileCount += 1
-							worker.ReportProgress(Convert.ToInt32(CDbl(createdFileCount) / CDbl(allFileCount) * 100.0), New FileListState(createdFileCount, allFileCount))
+							worker.ReportProgress(Convert.ToInt32(createdFileCount / allFileCount * 100.0), New FileListState(createdFileCount, allFileCount))
 
 							Dim dirInfo As New DirectoryInfo(entryPath)
 
-							If removeFolder AndAlso (CInt(dirInfo.Attributes) And CInt(FileAttributes.Directory)) > 0 Then
+							If removeFolder AndAlso (dirInfo.Attributes And FileAttributes.Directory) > 0 Then
 								Continue For
 							End If
 
-							If removeHiddenFile AndAlso (CInt(dirInfo.Attributes) And CInt(FileAttributes.Hidden)) > 0 Then
+							If removeHiddenFile AndAlso (dirInfo.Attributes And FileAttributes.Hidden) > 0 Then
 								Continue For
 							End If
 
-							If removeSystemFile AndAlso (CInt(dirInfo.Attributes) And CInt(FileAttributes.System)) > 0 Then
+							If removeSystemFile AndAlso (dirInfo.Attributes And FileAttributes.System) > 0 Then
 								Continue For
 							End If
 
