@@ -153,25 +153,25 @@ Friend NotInheritable Class FileHelper
 				Return Path.GetDirectoryName(filePath)
 			Else
 				Dim folders() As String = Path.GetDirectoryName(filePath).Split("\"c)
-				Dim path2 As String = String.Empty
+				Dim grandParentPath As String = String.Empty
 
 				If (folders.Length > 1) Then
 					' This drops the last folder. For "C:\x\y\a.txt" the array becomes {"C:", "x"}
 					' and the result is "y (C:\x)".
 					ReDim Preserve folders(folders.Length - 2)
 
-					path2 = String.Join("\", folders)
+					grandParentPath = String.Join("\", folders)
 
 					' Only the drive is left, as in "C:\x\a.txt", so the separator is restored to
 					' give "x (C:\)".
 					If (folders.Length = 1) Then
-						path2 += "\"
+						grandParentPath += "\"
 					End If
 				Else
-					path2 = folders(0)
+					grandParentPath = folders(0)
 				End If
 
-				Return String.Format("{0} ({1})", Path.GetFileName(Path.GetDirectoryName(filePath)), path2)
+				Return String.Format("{0} ({1})", Path.GetFileName(Path.GetDirectoryName(filePath)), grandParentPath)
 
 			End If
 

@@ -232,11 +232,11 @@ Public Class ImageSizeFormatChange
           ' 出力先のフォーマットとピクセルフォーマット
           Dim format As ImageFormat = Img.RawFormat
           Dim pixFormat As PixelFormat = Img.PixelFormat
-          Dim s As String = String.Empty
+          Dim formatName As String = String.Empty
           If param.ContainsKey(ImageSizeFormatChangeParameterKey.Format) = True Then
-            s = param(ImageSizeFormatChangeParameterKey.Format)
+            formatName = param(ImageSizeFormatChangeParameterKey.Format)
           End If
-          Select Case s
+          Select Case formatName
             Case "BMP に変換"
               ' When the source is already in the target format, its extension and pixel format
               ' are kept.
