@@ -1066,17 +1066,17 @@ Friend NotInheritable Class WindowResidentCommands
         ' Both lists are cleared first, so no slot survives from an earlier marking.
         markWindows.Clear()
         NativeMethod.EnumWindows(AddressOf WindowResidentCommands.WindowMarkingWindowCallback, 0)
-        Dim mwi As WindowResident = WindowResident.Instance
-        mwi.MarkWindowList.Clear()
+        Dim resident As WindowResident = WindowResident.Instance
+        resident.MarkWindowList.Clear()
         For Each handle As IntPtr In markWindows
-            mwi.MarkWindowList.Add(handle)
+            resident.MarkWindowList.Add(handle)
             ' Nine slots match WindowMarkActive1-9.
-            If mwi.MarkWindowList.Count = 9 Then
+            If resident.MarkWindowList.Count = 9 Then
                 Exit For
             End If
         Next
         Global.Ralletor.OneTouchKeyboard.Plugin.WindowMarking.ShowNotifyState()
-        mwi.WindowMarkingExecute()
+        resident.WindowMarkingExecute()
     End Sub
     Shared markWindows As New List(Of IntPtr)()
     Private Shared Function WindowMarkingWindowCallback(ByVal handle As IntPtr, ByVal lParam As Integer) As Integer ' EnumWindowsProc
@@ -1101,11 +1101,11 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub WindowMarkActive1(ByVal wi As WindowInfo)
         Dim handle As IntPtr
         Dim num As Integer = 1
-        Dim mwi As WindowResident = WindowResident.Instance
-        If mwi.MarkWindowList.Count < num Then
+        Dim resident As WindowResident = WindowResident.Instance
+        If resident.MarkWindowList.Count < num Then
             Exit Sub
         End If
-        handle = mwi.MarkWindowList.Item(num - 1)
+        handle = resident.MarkWindowList.Item(num - 1)
         If NativeMethod.IsWindow(handle) = 0 Then
             Exit Sub
         End If
@@ -1119,11 +1119,11 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub WindowMarkActive2(ByVal wi As WindowInfo)
         Dim handle As IntPtr
         Dim num As Integer = 2
-        Dim mwi As WindowResident = WindowResident.Instance
-        If mwi.MarkWindowList.Count < num Then
+        Dim resident As WindowResident = WindowResident.Instance
+        If resident.MarkWindowList.Count < num Then
             Exit Sub
         End If
-        handle = mwi.MarkWindowList.Item(num - 1)
+        handle = resident.MarkWindowList.Item(num - 1)
         If NativeMethod.IsWindow(handle) = 0 Then
             Exit Sub
         End If
@@ -1137,11 +1137,11 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub WindowMarkActive3(ByVal wi As WindowInfo)
         Dim handle As IntPtr
         Dim num As Integer = 3
-        Dim mwi As WindowResident = WindowResident.Instance
-        If mwi.MarkWindowList.Count < num Then
+        Dim resident As WindowResident = WindowResident.Instance
+        If resident.MarkWindowList.Count < num Then
             Exit Sub
         End If
-        handle = mwi.MarkWindowList.Item(num - 1)
+        handle = resident.MarkWindowList.Item(num - 1)
         If NativeMethod.IsWindow(handle) = 0 Then
             Exit Sub
         End If
@@ -1155,11 +1155,11 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub WindowMarkActive4(ByVal wi As WindowInfo)
         Dim handle As IntPtr
         Dim num As Integer = 4
-        Dim mwi As WindowResident = WindowResident.Instance
-        If mwi.MarkWindowList.Count < num Then
+        Dim resident As WindowResident = WindowResident.Instance
+        If resident.MarkWindowList.Count < num Then
             Exit Sub
         End If
-        handle = mwi.MarkWindowList.Item(num - 1)
+        handle = resident.MarkWindowList.Item(num - 1)
         If NativeMethod.IsWindow(handle) = 0 Then
             Exit Sub
         End If
@@ -1173,11 +1173,11 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub WindowMarkActive5(ByVal wi As WindowInfo)
         Dim handle As IntPtr
         Dim num As Integer = 5
-        Dim mwi As WindowResident = WindowResident.Instance
-        If mwi.MarkWindowList.Count < num Then
+        Dim resident As WindowResident = WindowResident.Instance
+        If resident.MarkWindowList.Count < num Then
             Exit Sub
         End If
-        handle = mwi.MarkWindowList.Item(num - 1)
+        handle = resident.MarkWindowList.Item(num - 1)
         If NativeMethod.IsWindow(handle) = 0 Then
             Exit Sub
         End If
@@ -1191,11 +1191,11 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub WindowMarkActive6(ByVal wi As WindowInfo)
         Dim handle As IntPtr
         Dim num As Integer = 6
-        Dim mwi As WindowResident = WindowResident.Instance
-        If mwi.MarkWindowList.Count < num Then
+        Dim resident As WindowResident = WindowResident.Instance
+        If resident.MarkWindowList.Count < num Then
             Exit Sub
         End If
-        handle = mwi.MarkWindowList.Item(num - 1)
+        handle = resident.MarkWindowList.Item(num - 1)
         If NativeMethod.IsWindow(handle) = 0 Then
             Exit Sub
         End If
@@ -1209,11 +1209,11 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub WindowMarkActive7(ByVal wi As WindowInfo)
         Dim handle As IntPtr
         Dim num As Integer = 7
-        Dim mwi As WindowResident = WindowResident.Instance
-        If mwi.MarkWindowList.Count < num Then
+        Dim resident As WindowResident = WindowResident.Instance
+        If resident.MarkWindowList.Count < num Then
             Exit Sub
         End If
-        handle = mwi.MarkWindowList.Item(num - 1)
+        handle = resident.MarkWindowList.Item(num - 1)
         If NativeMethod.IsWindow(handle) = 0 Then
             Exit Sub
         End If
@@ -1227,11 +1227,11 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub WindowMarkActive8(ByVal wi As WindowInfo)
         Dim handle As IntPtr
         Dim num As Integer = 8
-        Dim mwi As WindowResident = WindowResident.Instance
-        If mwi.MarkWindowList.Count < num Then
+        Dim resident As WindowResident = WindowResident.Instance
+        If resident.MarkWindowList.Count < num Then
             Exit Sub
         End If
-        handle = mwi.MarkWindowList.Item(num - 1)
+        handle = resident.MarkWindowList.Item(num - 1)
         If NativeMethod.IsWindow(handle) = 0 Then
             Exit Sub
         End If
@@ -1245,11 +1245,11 @@ Friend NotInheritable Class WindowResidentCommands
     Public Shared Sub WindowMarkActive9(ByVal wi As WindowInfo)
         Dim handle As IntPtr
         Dim num As Integer = 9
-        Dim mwi As WindowResident = WindowResident.Instance
-        If mwi.MarkWindowList.Count < num Then
+        Dim resident As WindowResident = WindowResident.Instance
+        If resident.MarkWindowList.Count < num Then
             Exit Sub
         End If
-        handle = mwi.MarkWindowList.Item(num - 1)
+        handle = resident.MarkWindowList.Item(num - 1)
         If NativeMethod.IsWindow(handle) = 0 Then
             Exit Sub
         End If
