@@ -674,13 +674,10 @@ Friend NotInheritable Class WindowHelper
     ''' </summary>
     Public Shared Sub BringToFront(ByVal handle As IntPtr)
 
-        Const SWP_NOSIZE As Int32 = 1
-        Const SWP_NOMOVE As Int32 = 2
-
         If IsTopMost(handle) Then
-            SetWindowPos(handle, HWND_TOPMOST, 0, 0, 0, 0, SWP_NOMOVE Or SWP_NOSIZE) ' 最前面
+            SetWindowPos(handle, HWND_TOPMOST, 0, 0, 0, 0, SWP.SWP_NOMOVE Or SWP.SWP_NOSIZE) ' 最前面
         Else
-            SetWindowPos(handle, HWND_TOP, 0, 0, 0, 0, SWP_NOMOVE Or SWP_NOSIZE) ' Bring-To-Frontの動作
+            SetWindowPos(handle, HWND_TOP, 0, 0, 0, 0, SWP.SWP_NOMOVE Or SWP.SWP_NOSIZE) ' Bring-To-Frontの動作
         End If
 
     End Sub
