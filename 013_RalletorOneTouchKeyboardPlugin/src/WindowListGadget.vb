@@ -582,7 +582,7 @@ Public Class WindowListGadget
     Private Sub 閉じるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 閉じるToolStripMenuItem.Click
         ' PostMessage returns without waiting, so the target may still prompt or refuse and the
         ' gadget is not blocked.
-        NativeMethod.PostMessage(menuWindow, 16, IntPtr.Zero, IntPtr.Zero) 'WM_CLOSE
+        NativeMethod.PostMessage(menuWindow, NativeMethod.WM_CLOSE, IntPtr.Zero, IntPtr.Zero)
     End Sub
 
     Private Sub 設定ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 設定ToolStripMenuItem.Click
