@@ -79,7 +79,7 @@ Public Class ImeTipForm
             param.ExStyle = param.ExStyle Or &H80000 ' WS_EX_LAYERED
             param.ExStyle = param.ExStyle Or &H20 ' WS_EX_TRANSPARENT: turn off Generate WM_MOUSEACTIVATE problem.
             ' A tool window stays out of the taskbar and the Alt+Tab list.
-            param.ExStyle = param.ExStyle Or &H80 ' WS_EX_TOOLWINDOW
+            param.ExStyle = param.ExStyle Or NativeMethod.WS_EX_TOOLWINDOW
             ' With the border and frame styles cleared, the window size matches the bitmap
             ' exactly.
             param.Style = param.Style And Not &H800000 ' WS_BORDER

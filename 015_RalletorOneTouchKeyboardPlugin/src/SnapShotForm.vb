@@ -190,8 +190,7 @@ Public Partial Class SnapShotForm
     Protected Overrides ReadOnly Property CreateParams() As System.Windows.Forms.CreateParams
         Get
             Dim cp As CreateParams = MyBase.CreateParams
-            'WS_EX_TOOLWINDOW
-            cp.ExStyle = cp.ExStyle Or &H80
+            cp.ExStyle = cp.ExStyle Or NativeMethod.WS_EX_TOOLWINDOW
             Return cp
         End Get
     End Property
