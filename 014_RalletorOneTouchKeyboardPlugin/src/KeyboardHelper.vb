@@ -203,8 +203,7 @@ Friend NotInheritable Class KeyboardHelper
         Dim rAlt As Boolean = ((NativeMethod.GetAsyncKeyState(NativeMethod.VirtualKeyStates.VK_RMENU) And &H8000US) = &H8000)
         Dim rWin As Boolean = ((NativeMethod.GetAsyncKeyState(NativeMethod.VirtualKeyStates.VK_RWIN) And &H8000US) = &H8000)
 
-        Dim state As New ModifiersKeyState(lControl, lShift, lAlt, lWin, rControl, rShift, rAlt, rWin)
-        Return state
+        Return New ModifiersKeyState(lControl, lShift, lAlt, lWin, rControl, rShift, rAlt, rWin)
     End Function
 
     ''' <summary>

@@ -64,8 +64,7 @@ Friend NotInheritable Class CaptureHelper
     ''' The match ignores case. An unknown or empty extension falls back to Bmp.
     ''' </summary>
     Public Shared Function ConvertToImageFormat(ByVal extension As String) As ImageFormat
-        Dim ex As String = extension.ToLowerInvariant
-        Select Case ex
+        Select Case extension.ToLowerInvariant
             Case ".gif"
                 Return ImageFormat.Gif
             Case ".jpg", ".jpeg", ".jpe", ".jfif"

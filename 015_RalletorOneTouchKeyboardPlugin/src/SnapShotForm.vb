@@ -327,8 +327,7 @@ Public Partial Class SnapShotForm
     Private Sub クリップボードにコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles クリップボードにコピーToolStripMenuItem.Click
 
         Try
-            Dim bmp As Image = Me.BackgroundImage
-            Clipboard.SetImage(bmp)
+            Clipboard.SetImage(Me.BackgroundImage)
         Catch ex As Exception
             BalloonTip.Show(5000, "クリップボードにコピーできませんでした。", ex.Message, ToolTipIcon.Warning)
         End Try
