@@ -401,7 +401,7 @@ Public Class KeyboardResidentSettingControl
 
         ' The up-down is updated before ChangeRgb runs. Its handler writes an equal colour back to
         ' the bar.
-        Me.nudRed.Value = CInt(Me.cbrRed.Color.R)
+        Me.nudRed.Value = Me.cbrRed.Color.R
         Me.ChangeRgb(Me.cbrRed.Color)
     End Sub
 
@@ -416,7 +416,7 @@ Public Class KeyboardResidentSettingControl
     Private Sub cbrGreen_ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbrGreen.ColorChanged
         If IsImeColorEditing = False Then Exit Sub
 
-        Me.nudGreen.Value = CInt(Me.cbrGreen.Color.G)
+        Me.nudGreen.Value = Me.cbrGreen.Color.G
         Me.ChangeRgb(Me.cbrGreen.Color)
     End Sub
 
@@ -429,7 +429,7 @@ Public Class KeyboardResidentSettingControl
     Private Sub cbrBlue_ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbrBlue.ColorChanged
         If IsImeColorEditing = False Then Exit Sub
 
-        Me.nudBlue.Value = CInt(Me.cbrBlue.Color.B)
+        Me.nudBlue.Value = Me.cbrBlue.Color.B
         Me.ChangeRgb(Me.cbrBlue.Color)
     End Sub
 
@@ -442,7 +442,7 @@ Public Class KeyboardResidentSettingControl
     Private Sub cbrAlpha_ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbrAlpha.ColorChanged
         If IsImeColorEditing = False Then Exit Sub
 
-        Me.nudAlpha.Value = CInt(Me.cbrAlpha.Color.A)
+        Me.nudAlpha.Value = Me.cbrAlpha.Color.A
         Me.ChangeAlpha(Me.cbrAlpha.Color.A)
     End Sub
 

@@ -147,8 +147,8 @@ Friend NotInheritable Class CaptureHelper
         End If
         ' The / operator divides as floating point here, so ratios below 1 are not truncated
         ' to 0.
-        Dim widthRatio As Double = CDbl(width / imgSize.Width)
-        Dim heightRatio As Double = CDbl(height / imgSize.Height)
+        Dim widthRatio As Double = width / imgSize.Width
+        Dim heightRatio As Double = height / imgSize.Height
         ' The smaller ratio fits both sides in the box. A 1600x1200 image in a 200x200 box
         ' uses 0.125 and gives 200x150.
         Dim ratio As Double = Math.Min(widthRatio, heightRatio)
