@@ -369,11 +369,11 @@ Public Partial Class SnapShotForm
 
                     ' The image is copied into a new bitmap of the chosen pixel format, so the
                     ' displayed image is neither converted nor disposed by the save.
-                    Dim sizef As Size = Me.BackgroundImage.Size
+                    Dim imageSize As Size = Me.BackgroundImage.Size
 
-                    Using bmp As New Bitmap(sizef.Width, sizef.Height, pf)
+                    Using bmp As New Bitmap(imageSize.Width, imageSize.Height, pf)
                         Using g As Graphics = Graphics.FromImage(bmp)
-                            g.DrawImage(Me.BackgroundImage, 0, 0, sizef.Width, sizef.Height)
+                            g.DrawImage(Me.BackgroundImage, 0, 0, imageSize.Width, imageSize.Height)
                         End Using
                         If myformat.Equals(ImageFormat.Jpeg) Then
                             SaveJpegImage(bmp, sfd.FileName)
