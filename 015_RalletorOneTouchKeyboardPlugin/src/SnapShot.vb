@@ -83,12 +83,12 @@ Public Class SnapShot
         End If
 
         ' OneTouchキーボードが実行された時点で前面だったウィンドウ/画面
-        Dim driveHandle As IntPtr = NativeMethod.GetForegroundWindow
+        Dim foregroundHandle As IntPtr = NativeMethod.GetForegroundWindow
         Dim contextScreen As Screen = Nothing
         ' GetForegroundWindow can return zero. The screen then stays Nothing, and the current,
         ' next and previous choices all stay Nothing.
-        If driveHandle <> IntPtr.Zero Then
-            contextScreen = Screen.FromHandle(driveHandle)
+        If foregroundHandle <> IntPtr.Zero Then
+            contextScreen = Screen.FromHandle(foregroundHandle)
         End If
 
         ' キャプチャ対象となる画面を選択する
@@ -120,8 +120,8 @@ Public Class SnapShot
         End If
 
         Dim showScreen As Screen = Nothing
-        If driveHandle <> IntPtr.Zero Then
-            showScreen = Screen.FromHandle(driveHandle)
+        If foregroundHandle <> IntPtr.Zero Then
+            showScreen = Screen.FromHandle(foregroundHandle)
         End If
 
         Select Case showScreenName
