@@ -58,8 +58,6 @@ Public Class WebPageCapture
         ' Execute has returned. A second Execute before the form closes replaces it.
         Me.parameter = param '→エラーを補足出来なくなるので、パラメーターは参照渡しとする。
 
-        Dim url As String = String.Empty
-
         Dim form As WebPageForm = Nothing
         Try
             form = New WebPageForm()
