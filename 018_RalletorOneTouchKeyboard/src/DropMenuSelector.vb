@@ -171,7 +171,7 @@ Public Class DropMenuSelector(Of TDragData, TDropData)
 	''' menu must already hold at least one item for Select.
 	''' </summary>
 	Public Overridable Sub Show()
-		'Note:現在表示している場所によってはコマンド選択メニューが表示できないので、メニューを表示できるウィンドウにする（Issue#39）
+		'Note:現在表示している場所によってはコマンド選択メニューが表示できないので、メニューを表示できるウィンドウにする
 		CType(Me.Owner.TopLevelControl, Form).Activate()
 
 		Me.selectMenu.AllowScreenArea()
