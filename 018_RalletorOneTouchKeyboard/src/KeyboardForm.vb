@@ -41,13 +41,13 @@ Public Class KeyboardForm
             Me.StartPosition = FormStartPosition.Manual
 
             '起動時にオフスクリーンの場合、画面内に移動する
-            Dim kh As KeyboardFormSetting = App.Settings.KeyboardFormSetting
+            Dim formSetting As KeyboardFormSetting = App.Settings.KeyboardFormSetting
             ' A ClientWidth above zero is taken as a saved layout; zero or less falls through to
             ' the default size below.
-            Me.Location = New Point(kh.Left, kh.Top)
+            Me.Location = New Point(formSetting.Left, formSetting.Top)
             ' The form has no frame, so its size is its client size. Setting Size keeps that true under Mono,
             ' which adds a frame to a ClientSize set before the window exists (the keyboard grew each start).
-            Me.Size = New Size(kh.ClientWidth, kh.ClientHeight)
+            Me.Size = New Size(formSetting.ClientWidth, formSetting.ClientHeight)
 
             Dim screenBounds As New Rectangle(0, 0, 0, 0)
             For Each scr As Screen In Screen.AllScreens
@@ -332,7 +332,7 @@ Public Class KeyboardForm
         Me.pinButton.Owner = Me
         Me.dragPosition = Point.Empty
 
-        Me.InitLayerdBitmap(True)
+        Me.InitLayeredBitmap(True)
 
         NativeMethodManaged.SetLayeredWindow(Me.LayeredBitmap, Me)
     End Sub
@@ -340,7 +340,7 @@ Public Class KeyboardForm
     ''' <summary>
     ''' The pin button is drawn over the keys only while pinned.
     ''' </summary>
-    Private Sub InitLayerdBitmap(ByVal activate As Boolean)
+    Private Sub InitLayeredBitmap(ByVal activate As Boolean)
         Using g As Graphics = Graphics.FromImage(Me.LayeredBitmap)
             For Each drawKeySet As KeySet In Me.settingKeySets
                 KeyHelper.DrawKey(g, drawKeySet, Me.KeyboardType, activate, False)
@@ -588,7 +588,7 @@ Public Class KeyboardForm
         Me.LayeredBitmap = If(activeFlag, _
             KeyHelper.CreateKeyboardActive(New Rectangle(0, 0, Me.Width, Me.Height)), _
             KeyHelper.CreateKeyboardDeactive(New Rectangle(0, 0, Me.Width, Me.Height)))
-        Me.InitLayerdBitmap(activeFlag)
+        Me.InitLayeredBitmap(activeFlag)
 
         NativeMethodManaged.SetLayeredWindow(Me.LayeredBitmap, Me)
     End Sub
@@ -598,7 +598,7 @@ Public Class KeyboardForm
         Me.LayeredBitmap = If(activeFlag, _
             KeyHelper.CreateKeyboardActive(New Rectangle(0, 0, Me.Width, Me.Height)), _
             KeyHelper.CreateKeyboardDeactive(New Rectangle(0, 0, Me.Width, Me.Height)))
-        Me.InitLayerdBitmap(activeFlag)
+        Me.InitLayeredBitmap(activeFlag)
         NativeMethodManaged.SetLayeredWindow(Me.LayeredBitmap, Me)
     End Sub
 
@@ -674,7 +674,7 @@ Public Class KeyboardForm
             End If
 
             Me.LayeredBitmap = KeyHelper.CreateKeyboardActive(New Rectangle(0, 0, Me.Width, Me.Height))
-            Me.InitLayerdBitmap(True)
+            Me.InitLayeredBitmap(True)
             NativeMethodManaged.SetLayeredWindow(Me.LayeredBitmap, Me)
         End If
     End Sub
@@ -684,7 +684,7 @@ Public Class KeyboardForm
         If Me.PinPush Then
             Me.hoverKeySet = Nothing
             Me.LayeredBitmap = KeyHelper.CreateKeyboardDeactive(New Rectangle(0, 0, Me.Width, Me.Height))
-            Me.InitLayerdBitmap(False)
+            Me.InitLayeredBitmap(False)
             NativeMethodManaged.SetLayeredWindow(Me.LayeredBitmap, Me)
         Else
             ' BeginInvoke defers Hide until the deactivation message has been handled. Hiding is
@@ -789,7 +789,7 @@ Public Class KeyboardForm
                 KeyHelper.CreateKeyboardActive(New Rectangle(0, 0, Me.Width, Me.Height)), _
                 KeyHelper.CreateKeyboardDeactive(New Rectangle(0, 0, Me.Width, Me.Height)))
 
-            Me.InitLayerdBitmap(flag)
+            Me.InitLayeredBitmap(flag)
 
             NativeMethodManaged.SetLayeredWindow(Me.LayeredBitmap, Me)
             Return
@@ -1067,12 +1067,12 @@ Public Class KeyboardForm
     ''' </summary>
     Private Sub KeyboardForm_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
         Dim keySetDragOver As KeySet = KeyHelper.ContainsKeyItem(Me.PointToClient(New Point(e.X, e.Y)), Me.settingKeySets, Me.noSettingKeySets)
-        Dim movedeCommand As OneTouchSetting = Nothing
+        Dim movedCommand As OneTouchSetting = Nothing
         If e.Data.GetDataPresent(GetType(OneTouchSetting)) Then
-            movedeCommand = CType(e.Data.GetData(GetType(OneTouchSetting)), OneTouchSetting)
+            movedCommand = CType(e.Data.GetData(GetType(OneTouchSetting)), OneTouchSetting)
             ' Dragging a key over its own key counts as no target, so a key cannot be dropped on
             ' itself.
-            If Not keySetDragOver Is Nothing AndAlso movedeCommand.Key = keySetDragOver.KeyItem.Key Then
+            If Not keySetDragOver Is Nothing AndAlso movedCommand.Key = keySetDragOver.KeyItem.Key Then
                 keySetDragOver = Nothing
             End If
         End If
@@ -1114,7 +1114,7 @@ Public Class KeyboardForm
         ' is on.
         If e.Data.GetDataPresent(GetType(OneTouchSetting)) Then
             If Not keySetDragOver.OneTouchSetting Is Nothing AndAlso _
-                movedeCommand.Key = keySetDragOver.OneTouchSetting.Key Then
+                movedCommand.Key = keySetDragOver.OneTouchSetting.Key Then
                 e.Effect = DragDropEffects.None
                 Me.dragForm.DragMode = DragImageMode.Nomal
             Else
@@ -1224,10 +1224,10 @@ Public Class KeyboardForm
             ' A cancelled drag clears the highlight that DragOver left.
             Using g As Graphics = Graphics.FromImage(Me.LayeredBitmap)
                 'ホバー処理
-                Dim actvieFlag As Boolean = (Form.ActiveForm Is Me)
+                Dim activeFlag As Boolean = (Form.ActiveForm Is Me)
                 If Not Me.hoverKeySet Is Nothing Then
                     Me.KeyboardToolTip.Hide(Me)
-                    KeyHelper.DrawKey(g, Me.hoverKeySet, Me.KeyboardType, actvieFlag, True)
+                    KeyHelper.DrawKey(g, Me.hoverKeySet, Me.KeyboardType, activeFlag, True)
                 End If
                 Me.hoverKeySet = Nothing
             End Using
@@ -1306,33 +1306,33 @@ Public Class KeyboardForm
         End If
 
         ' Both the moved copy and the kept copy are made from the dropped setting, so the dragged
-        ' object itself is never changed. updeCommand keeps the source key and movedeCommand takes
+        ' object itself is never changed. sourceCommand keeps the source key and movedCommand takes
         ' the target key.
         If e.Data.GetDataPresent(GetType(OneTouchSetting)) Then
-            Dim sourceCommand As OneTouchSetting = (From p In Me.OneTouchSettings Where p.Key = keySetDragOver.KeyItem.Key).FirstOrDefault
-            Dim movedeCommand As OneTouchSetting = CType(e.Data.GetData(GetType(OneTouchSetting)), OneTouchSetting)
-            movedeCommand = movedeCommand.Copy
+            Dim targetCommand As OneTouchSetting = (From p In Me.OneTouchSettings Where p.Key = keySetDragOver.KeyItem.Key).FirstOrDefault
+            Dim movedCommand As OneTouchSetting = CType(e.Data.GetData(GetType(OneTouchSetting)), OneTouchSetting)
+            movedCommand = movedCommand.Copy
             'Key を Target の Key に置き換える
-            Dim updeCommand As OneTouchSetting = movedeCommand.Copy
-            movedeCommand.Key = keySetDragOver.KeyItem.Key
+            Dim sourceCommand As OneTouchSetting = movedCommand.Copy
+            movedCommand.Key = keySetDragOver.KeyItem.Key
             ' Onto an empty key, the move happens at once and the source's hot key is
             ' unregistered. Onto a set key, the choice is left to the OneTouchKeyDropSelector.
-            If sourceCommand Is Nothing Then
+            If targetCommand Is Nothing Then
                 '移動先にCommand がない場合
-                App.PluginManager.SetToCommandSettings(movedeCommand.CommandSettings)
+                App.PluginManager.SetToCommandSettings(movedCommand.CommandSettings)
 
-                If updeCommand.HotKey <> Keys.None Then
+                If sourceCommand.HotKey <> Keys.None Then
                     '移動元のホットキー    
-                    Dim oh As HotKey = App.HotkeyManager.GetHotKeyByKeys(updeCommand.HotKey, updeCommand.HotKeyWin)
-                    If Not oh Is Nothing Then
+                    Dim sourceHotKey As HotKey = App.HotkeyManager.GetHotKeyByKeys(sourceCommand.HotKey, sourceCommand.HotKeyWin)
+                    If Not sourceHotKey Is Nothing Then
                         'ホットキー登録解除
-                        App.HotkeyManager.Unregister(oh)
+                        App.HotkeyManager.Unregister(sourceHotKey)
                     End If
                 End If
 
-                App.OneTouchEditHelper.UpdateOneTouchSetting(movedeCommand, updeCommand.Key, False, False)
+                App.OneTouchEditHelper.UpdateOneTouchSetting(movedCommand, sourceCommand.Key, False, False)
             Else
-                Dim keyValue As New KeyValuePair(Of OneTouchSetting, OneTouchSetting)(movedeCommand, updeCommand)
+                Dim keyValue As New KeyValuePair(Of OneTouchSetting, OneTouchSetting)(movedCommand, sourceCommand)
 
                 Me.oneTouchKeySelector = New OneTouchKeyDropSelector(Of KeySet)(keyValue, Me, Me.PointToClient(New Point(e.X, e.Y)))
                 Me.oneTouchKeySelector.DropData = keySetDragOver
@@ -1877,21 +1877,21 @@ Public Class KeyboardForm
         If e.Key = DropMenuSelector.KeyCancel Then Return
         Dim keyValue As KeyValuePair(Of OneTouchSetting, OneTouchSetting) = oneTouchKeySelector.DragData
 
-        Dim movedeCommand As OneTouchSetting = keyValue.Key
-        Dim updeCommand As OneTouchSetting = keyValue.Value
+        Dim movedCommand As OneTouchSetting = keyValue.Key
+        Dim sourceCommand As OneTouchSetting = keyValue.Value
         If e.Key = OneTouchKeyDropSelector.KeyOverride Then
-            App.PluginManager.SetToCommandSettings(movedeCommand.CommandSettings)
+            App.PluginManager.SetToCommandSettings(movedCommand.CommandSettings)
 
-            If updeCommand.HotKey <> Keys.None Then
+            If sourceCommand.HotKey <> Keys.None Then
                 '移動元のホットキー
-                Dim oh As HotKey = App.HotkeyManager.GetHotKeyByKeys(updeCommand.HotKey, updeCommand.HotKeyWin)
-                If Not oh Is Nothing Then
+                Dim sourceHotKey As HotKey = App.HotkeyManager.GetHotKeyByKeys(sourceCommand.HotKey, sourceCommand.HotKeyWin)
+                If Not sourceHotKey Is Nothing Then
                     'ホットキー登録解除
-                    App.HotkeyManager.Unregister(oh)
+                    App.HotkeyManager.Unregister(sourceHotKey)
                 End If
             End If
 
-            App.OneTouchEditHelper.UpdateOneTouchSetting(movedeCommand, updeCommand.Key, False, False)
+            App.OneTouchEditHelper.UpdateOneTouchSetting(movedCommand, sourceCommand.Key, False, False)
         End If
     End Sub
 
@@ -1927,8 +1927,8 @@ Public Class KeyboardForm
     ''' CommandMode is closed as well; otherwise only its DialogResult is set. If several dialogs
     ''' match, only the last one found is cancelled.
     ''' </summary>
-    Private Sub EditDragDropCommand(ByVal ketSet As KeySet, ByVal commandSettings As List(Of CommandSetting))
-        Dim targetOneTouch As OneTouchSetting = ketSet.OneTouchSetting
+    Private Sub EditDragDropCommand(ByVal targetKeySet As KeySet, ByVal commandSettings As List(Of CommandSetting))
+        Dim targetOneTouch As OneTouchSetting = targetKeySet.OneTouchSetting
 
         'EditDialogがある場合キャンセルする
         Dim editForm As OneTouchKeyEditForm = Nothing
@@ -2031,7 +2031,7 @@ Public Class KeyboardForm
                     KeyHelper.CreateKeyboardActive(New Rectangle(0, 0, Me.Width, Me.Height)), _
                     KeyHelper.CreateKeyboardDeactive(New Rectangle(0, 0, Me.Width, Me.Height)))
 
-        Me.InitLayerdBitmap(flag)
+        Me.InitLayeredBitmap(flag)
         NativeMethodManaged.SetLayeredWindow(Me.LayeredBitmap, Me)
     End Sub
     Private _KeyItems As List(Of KeyItem)
