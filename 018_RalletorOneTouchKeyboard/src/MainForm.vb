@@ -51,7 +51,7 @@ Public Class MainForm
     Dim joyCaps As NativeMethod.JOYCAPS
     Dim joyInfo As NativeMethod.JOYINFOEX
     Dim joyInfoLast As NativeMethod.JOYINFOEX
-    Dim cleanuped As Boolean = False
+    Dim cleanedUp As Boolean = False
 
 #End Region
 
@@ -353,20 +353,20 @@ Public Class MainForm
 
         Try
             Dim controlPanelPath As String
-            Dim allConstorlPanelName As String
+            Dim allControlPanelName As String
             ' The display name depends on XP versus later, and the path on Vista versus other
             ' versions. The two choices are independent.
             If CommandHelper.IsWindowsXP Then
-                allConstorlPanelName = "コントロール パネル"
+                allControlPanelName = "コントロール パネル"
             Else
-                allConstorlPanelName = "すべてのコントロール パネル項目"
+                allControlPanelName = "すべてのコントロール パネル項目"
             End If
             If CommandHelper.IsWindowsVista Then
                 controlPanelPath = "::{21EC2020-3AEA-1069-A2DD-08002B30309D}"
             Else
                 controlPanelPath = "::{20D04FE0-3AEA-1069-A2D8-08002B30309D}\::{21EC2020-3AEA-1069-A2DD-08002B30309D}"
             End If
-            Dim controlPanelCommand As CommandSetting = CommandSettingFactory.CreateFileNameStartCommandFromSpecial(allConstorlPanelName, controlPanelPath)
+            Dim controlPanelCommand As CommandSetting = CommandSettingFactory.CreateFileNameStartCommandFromSpecial(allControlPanelName, controlPanelPath)
             defaultBookmark.Add(controlPanelCommand)
         Catch ex As Exception
 
@@ -862,7 +862,7 @@ Public Class MainForm
         ' Repeat calls do nothing once the flag is set, so FormClosing and any other caller can
         ' both invoke CleanUp.
         Try
-            If cleanuped Then Exit Sub
+            If cleanedUp Then Exit Sub
         Catch ex As Exception
 
             Return
@@ -943,7 +943,7 @@ Public Class MainForm
         Try
             ' This is reached even when earlier steps fail, because every step swallows its own
             ' exception.
-            cleanuped = True
+            cleanedUp = True
         Catch ex As Exception
 
         End Try
@@ -1283,9 +1283,9 @@ Public Class MainForm
             ' Throttled to one trigger per 100 ms while the cursor moves inside a corner. Example:
             ' moves at 1000 and 1050 ms fire once; a move at 1100 ms fires again. The timestamp
             ' only advances when a corner is hit.
-            If sCorner <> MouseCorner.None AndAlso (lParam.time - lastMouseCurnerTime >= 100) Then
+            If sCorner <> MouseCorner.None AndAlso (lParam.time - lastMouseCornerTime >= 100) Then
                 'マウスカーソルの時間を更新する
-                lastMouseCurnerTime = lParam.time
+                lastMouseCornerTime = lParam.time
 
                 ' The keyboard trigger wins over a command bound to the same corner.
                 If App.Settings.KeyboardSetting.HotSpot = sCorner Then
@@ -1815,7 +1815,7 @@ Public Class MainForm
     Dim lastDownKey As Keys
     Dim lastKeyDownTime As Integer
     Dim lastKeyUp As Boolean
-    Dim lastMouseCurnerTime As Integer
+    Dim lastMouseCornerTime As Integer
     Dim lastMouseLeftHandled As Boolean = False
     Dim lastMouseMiddleHandled As Boolean = False
     Dim lastMouseRightHandled As Boolean = False
@@ -1966,10 +1966,10 @@ Public Class MainForm
 
                 ' A copy of the loop variable is used so the query lambda does not capture it.
                 Dim sNum As Integer = tNum
-                Dim oSatting As OneTouchSetting = (From cs As OneTouchSetting In oneTouchSettings Where cs.HotJoyNum = sNum AndAlso cs.HotJoyState = joyStates.Nums(sNum)).FirstOrDefault
-                If oSatting IsNot Nothing Then
+                Dim oSetting As OneTouchSetting = (From cs As OneTouchSetting In oneTouchSettings Where cs.HotJoyNum = sNum AndAlso cs.HotJoyState = joyStates.Nums(sNum)).FirstOrDefault
+                If oSetting IsNot Nothing Then
                     '設定されたコマンドを実行する
-                    Me.BeginInvoke(New System.Action(Of OneTouchSetting, Point)(AddressOf CommandExecuter.ExecuteCommand), oSatting, Control.MousePosition)
+                    Me.BeginInvoke(New System.Action(Of OneTouchSetting, Point)(AddressOf CommandExecuter.ExecuteCommand), oSetting, Control.MousePosition)
                 End If
             End If
         Next
@@ -2003,10 +2003,10 @@ Public Class MainForm
                 End If
 
                 Dim sPos As Integer = tNum
-                Dim oSatting As OneTouchSetting = (From cs As OneTouchSetting In oneTouchSettings Where cs.HotJoyPos = sPos AndAlso cs.HotJoyState = joyStates.Poss(sPos)).FirstOrDefault
-                If oSatting IsNot Nothing Then
+                Dim oSetting As OneTouchSetting = (From cs As OneTouchSetting In oneTouchSettings Where cs.HotJoyPos = sPos AndAlso cs.HotJoyState = joyStates.Poss(sPos)).FirstOrDefault
+                If oSetting IsNot Nothing Then
                     '設定されたコマンドを実行する
-                    Me.BeginInvoke(New System.Action(Of OneTouchSetting, Point)(AddressOf CommandExecuter.ExecuteCommand), oSatting, Control.MousePosition)
+                    Me.BeginInvoke(New System.Action(Of OneTouchSetting, Point)(AddressOf CommandExecuter.ExecuteCommand), oSetting, Control.MousePosition)
                 End If
             End If
         Next
@@ -2536,9 +2536,9 @@ Public Class MainForm
         App.Settings.Save()
 
         ' A background thread, so it never keeps the process alive at exit.
-        Dim pTread As New Thread(AddressOf WaitPluginUpdateNotify)
-        pTread.IsBackground = True
-        pTread.Start()
+        Dim pThread As New Thread(AddressOf WaitPluginUpdateNotify)
+        pThread.IsBackground = True
+        pThread.Start()
     End Sub
 
     ''' <summary>
