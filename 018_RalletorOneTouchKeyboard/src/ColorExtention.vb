@@ -10,7 +10,7 @@ Friend Module ColorExtention
         Dim g As Double = 0
         Dim b As Double = 0
         If l = 0 Then
-            Return Color.FromArgb(CInt([me].A), 0, 0, 0)
+            Return Color.FromArgb([me].A, 0, 0, 0)
         End If
         If s = 0 Then
             r = l
@@ -40,7 +40,7 @@ Friend Module ColorExtention
             If temp3 < 0 Then temp3 += 360
             b = FromHslPart(temp2, temp1, temp3)
         End If
-        Return Color.FromArgb(CInt([me].A), CInt(255 * r), CInt(255 * g), CInt(255 * b))
+        Return Color.FromArgb([me].A, CInt(255 * r), CInt(255 * g), CInt(255 * b))
     End Function
     ''' <summary>
     ''' Called as (low, high, angle): rises over 0-60, stays high to 180, falls until 240, then
@@ -85,17 +85,17 @@ Friend Module ColorExtention
 
 
         If hi = 0 Then
-            Return Color.FromArgb(CInt([me].A), v, t, p)
+            Return Color.FromArgb([me].A, v, t, p)
         ElseIf hi = 1 Then
-            Return Color.FromArgb(CInt([me].A), q, v, p)
+            Return Color.FromArgb([me].A, q, v, p)
         ElseIf hi = 2 Then
-            Return Color.FromArgb(CInt([me].A), p, v, t)
+            Return Color.FromArgb([me].A, p, v, t)
         ElseIf hi = 3 Then
-            Return Color.FromArgb(CInt([me].A), p, q, v)
+            Return Color.FromArgb([me].A, p, q, v)
         ElseIf hi = 4 Then
-            Return Color.FromArgb(CInt([me].A), t, p, v)
+            Return Color.FromArgb([me].A, t, p, v)
         Else
-            Return Color.FromArgb(CInt([me].A), v, p, q)
+            Return Color.FromArgb([me].A, v, p, q)
         End If
     End Function
 End Module

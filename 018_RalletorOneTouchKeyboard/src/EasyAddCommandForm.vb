@@ -355,7 +355,7 @@ Public Class EasyAddCommandForm
             If item.HasDropDownItems Then
                 SetIndentCategory(item, indent + 1)
             End If
-            item.Text = CType(New String(ChrW(&H3000), indent), String) & item.Text
+            item.Text = New String(ChrW(&H3000), indent) & item.Text
         Next
     End Sub
 
@@ -786,7 +786,7 @@ Public Class EasyAddCommandForm
         '選択されたコマンドの数を取得する
         Dim columnCount As Integer = Me.lvwCommand.SelectedIndices.Count
         '行数を取得する
-        Dim rowCount As Integer = CInt(columnCount \ 4)
+        Dim rowCount As Integer = columnCount \ 4
         '開始行を設定する
         Dim start As Integer
         If columnCount Mod 4 <> 0 Then

@@ -1884,8 +1884,8 @@ Partial Public NotInheritable Class KeyHelper
         ' ButtonDefaultRectangle width 860 and a keyboard 100 wider than default give ratioX = 960
         ' / 860, about 1.116. A ButtonDefaultRectangle width or height of zero makes the ratio
         ' infinite, and the conversions below then throw.
-        Dim ratioX As Double = CDbl((ButtonDefaultRectangle.Width + (KeyboardRectangle.Width - KeyboardDefaultRectangle.Width)) / CDbl(ButtonDefaultRectangle.Width))
-        Dim ratioY As Double = CDbl((ButtonDefaultRectangle.Height + (KeyboardRectangle.Height - KeyboardDefaultRectangle.Height)) / CDbl(ButtonDefaultRectangle.Height))
+        Dim ratioX As Double = (ButtonDefaultRectangle.Width + (KeyboardRectangle.Width - KeyboardDefaultRectangle.Width)) / CDbl(ButtonDefaultRectangle.Width)
+        Dim ratioY As Double = (ButtonDefaultRectangle.Height + (KeyboardRectangle.Height - KeyboardDefaultRectangle.Height)) / CDbl(ButtonDefaultRectangle.Height)
 
         ' Offsets are scaled from the ButtonDefaultRectangle origin, not from 0, so the top-left
         ' of the button area stays fixed. Example: X = 544 with origin 26 and ratioX 1.116 gives
