@@ -527,9 +527,8 @@ Partial Public Class HotComboBox
                 Dim alt As Boolean
                 Dim win As Boolean
 
-                Dim sm As New System.Text.StringBuilder
                 Dim kmod As Keys = keyData And Keys.Modifiers
-                Dim kundef As Keys
+                Dim newHotKey As Keys
                 ctrl = ((kmod And Keys.Control) = Keys.Control)
                 shift = ((kmod And Keys.Shift) = Keys.Shift)
                 alt = ((kmod And Keys.Alt) = Keys.Alt)
@@ -537,26 +536,26 @@ Partial Public Class HotComboBox
                 ' high bit of GetAsyncKeyState means the key is down now.
                 win = ((&H8000 = (NativeMethod.GetAsyncKeyState(91) And &H8000)) OrElse (&H8000 = (NativeMethod.GetAsyncKeyState(92) And &H8000)))
 
-                kundef = pressKey
-                kundef = If(ctrl, (kundef Or Keys.Control), kundef)
-                kundef = If(shift, (kundef Or Keys.Shift), kundef)
-                kundef = If(alt, (kundef Or Keys.Alt), kundef)
+                newHotKey = pressKey
+                newHotKey = If(ctrl, (newHotKey Or Keys.Control), newHotKey)
+                newHotKey = If(shift, (newHotKey Or Keys.Shift), newHotKey)
+                newHotKey = If(alt, (newHotKey Or Keys.Alt), newHotKey)
 
                 ' A bare key without Win gets Control and Alt added, so F5 alone is stored as
                 ' F5|Control|Alt and shown as "Control + Alt + F5".
-                If ((kundef And Keys.Modifiers) = 0) Then
+                If ((newHotKey And Keys.Modifiers) = 0) Then
                     If Not win Then
-                        kundef = (kundef Or Keys.Control Or Keys.Alt)
+                        newHotKey = (newHotKey Or Keys.Control Or Keys.Alt)
                     End If
                 End If
 
                 Me.HotKeyWin = win
-                Me.HotKey = kundef
+                Me.HotKey = newHotKey
                 ' Clearing the special fields makes IsSpecialHotKey False, so UpdateHotkeyText
                 ' later shows this keyboard hotkey.
                 Me.ClearSpecialHotKey()
 
-                Me.Text = HotKeyHelper.GetHotKeyText(kundef, Me.HotKeyWin, keyItem, Me.KeyboardType)
+                Me.Text = HotKeyHelper.GetHotKeyText(newHotKey, Me.HotKeyWin, keyItem, Me.KeyboardType)
 
                 Return True
             Else

@@ -15,9 +15,9 @@ Friend Module ListExtention
     <System.Runtime.CompilerServices.Extension()> _
     Public Sub Swap(ByVal [me] As List(Of CommandSetting), ByVal leftIndex As Integer, ByVal rightIndex As Integer)
         ' 値のスワップ
-        Dim dum As CommandSetting = [me](leftIndex)
+        Dim temp As CommandSetting = [me](leftIndex)
         [me](leftIndex) = [me](rightIndex)
-        [me](rightIndex) = dum
+        [me](rightIndex) = temp
     End Sub
 
     ''' <summary>
@@ -27,9 +27,9 @@ Friend Module ListExtention
     <System.Runtime.CompilerServices.Extension()> _
     Public Sub Swap(ByVal [me] As List(Of KeyValuePair(Of String, List(Of CommandSetting))), ByVal leftIndex As Integer, ByVal rightIndex As Integer)
         ' 値のスワップ
-        Dim dum As KeyValuePair(Of String, List(Of CommandSetting)) = [me](leftIndex)
+        Dim temp As KeyValuePair(Of String, List(Of CommandSetting)) = [me](leftIndex)
         [me](leftIndex) = [me](rightIndex)
-        [me](rightIndex) = dum
+        [me](rightIndex) = temp
     End Sub
 
     ''' <summary>
