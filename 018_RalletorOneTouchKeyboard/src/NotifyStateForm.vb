@@ -180,7 +180,7 @@ Public Class NotifyStateForm
 		Return bmp
 	End Function
 
-	Private Sub GuideForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+	Private Sub NotifyStateForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 		' Hiding instead of closing keeps the singleton alive. Closes for other reasons go ahead.
 		If (e.CloseReason = CloseReason.UserClosing) Then
 			e.Cancel = True
