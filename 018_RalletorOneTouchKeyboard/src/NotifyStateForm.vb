@@ -61,7 +61,7 @@ Public Class NotifyStateForm
 			' keeps the badge out of the taskbar and Alt+Tab.
 			param.ExStyle = param.ExStyle Or &H80000 'WS_EX_LAYERED
 			param.ExStyle = param.ExStyle Or &H20 'WS_EX_TRANSPARENT
-			param.ExStyle = param.ExStyle Or &H80 'WS_EX_TOOLWINDOW
+			param.ExStyle = param.ExStyle Or NativeMethod.WS_EX_TOOLWINDOW
 			param.Style = param.Style And Not &H800000 'WS_BORDER
 			param.Style = param.Style And Not &H400000 'WS_DLGFRAME
 			param.Style = param.Style And Not &H40000 'WS_THICKFRAME
