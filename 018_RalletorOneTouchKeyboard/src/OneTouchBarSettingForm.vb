@@ -1018,13 +1018,13 @@ Partial Public Class OneTouchBarSettingForm
         ' The transparency pattern is tiled with inclusive bounds, so a partial tile covers
         ' the remainder. For example, a 360 px width with 16 px tiles gives 360 \ 16 = 22 and
         ' draws 23 tiles, reaching 368.
-        Dim toy1 As Integer = picPreview.Width \ transparentKeyboardImageSize.Width
-        Dim toy2 As Integer = picPreview.Height \ transparentKeyboardImageSize.Height
-        For y As Integer = 0 To toy1
-            For x As Integer = 0 To toy2
-                e.Graphics.DrawImage(transparentKeyboardImage, transparentKeyboardImageSize.Width * y, transparentKeyboardImageSize.Height * x, transparentKeyboardImageSize.Width, transparentKeyboardImageSize.Height)
-            Next x
-        Next y
+        Dim countX As Integer = picPreview.Width \ transparentKeyboardImageSize.Width
+        Dim countY As Integer = picPreview.Height \ transparentKeyboardImageSize.Height
+        For x As Integer = 0 To countX
+            For y As Integer = 0 To countY
+                e.Graphics.DrawImage(transparentKeyboardImage, transparentKeyboardImageSize.Width * x, transparentKeyboardImageSize.Height * y, transparentKeyboardImageSize.Width, transparentKeyboardImageSize.Height)
+            Next y
+        Next x
 
         e.Graphics.DrawString("プレビューを表示しています。", Me.Font, Brushes.Black, New Rectangle(296, 1, 14, picPreview.ClientSize.Height))
 
