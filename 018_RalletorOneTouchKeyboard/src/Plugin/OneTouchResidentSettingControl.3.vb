@@ -389,7 +389,7 @@ Namespace Plugin
 
 			' Any button other than the left one aborts the drag state.
 			If e.Button <> MouseButtons.Left Then
-				CancelVolumeFormDrag()
+				CancelNotifyFormDrag()
 				Return
 			End If
 
@@ -411,7 +411,7 @@ Namespace Plugin
 			If Not draging Then
 				' Small movements around the press point are ignored, so a plain click never shows
 				' the notify form.
-				If Not CanDragVolumeForm(e.Location) Then
+				If Not CanDragNotifyForm(e.Location) Then
 					Return
 				End If
 
@@ -436,18 +436,18 @@ Namespace Plugin
 		Private Sub picNotifyPointDrag_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picNotifyPointDrag.MouseUp
 
 			If e.Button <> MouseButtons.Left Then
-				CancelVolumeFormDrag()
+				CancelNotifyFormDrag()
 				Return
 			End If
 
 			If Not draging Then
-				CancelVolumeFormDrag()
+				CancelNotifyFormDrag()
 				Return
 			End If
 
 			' Drag state is reset before the form position is read, so later moves no longer
 			' reposition the form.
-			CancelVolumeFormDrag()
+			CancelNotifyFormDrag()
 
 			Dim notifyForm As NotifyStateForm = NotifyStateForm.GetInstance()
 			' The form's final screen position becomes the stored point.
@@ -513,14 +513,14 @@ Namespace Plugin
 
 		End Function
 
-		Private Sub CancelVolumeFormDrag()
+		Private Sub CancelNotifyFormDrag()
 			notifyFormDown = False
 			draging = False
 			dragPosition = Point.Empty
 			dragDiffPosition = Point.Empty
 		End Sub
 
-		Private Function CanDragVolumeForm(ByVal mouseLocation As Point) As Boolean
+		Private Function CanDragNotifyForm(ByVal mouseLocation As Point) As Boolean
 
 			Dim dragRect As New Rectangle(dragPosition.X - CInt(SystemInformation.DragSize.Width / 2), dragPosition.Y - CInt(SystemInformation.DragSize.Height / 2), SystemInformation.DragSize.Width, SystemInformation.DragSize.Height)
 			If dragRect.Contains(mouseLocation.X, mouseLocation.Y) Then
