@@ -640,21 +640,21 @@ Public Partial Class OneTouchSettingForm
     Private Sub AddOneTouchKey(ByVal oneTouch As OneTouchSetting)
 
         ' Group の作成
-        Dim menuItem1 = New ListViewItem(New String() {"", "", ""})
+        Dim item = New ListViewItem(New String() {"", "", ""})
         ' This is needed for the per-subitem ForeColor below and the red hotkey text in
         ' SetOneTouchToListViewItem. With True, every subitem takes the item's style.
-        menuItem1.UseItemStyleForSubItems = False
+        item.UseItemStyleForSubItems = False
 
         Dim subItem As ListViewItem.ListViewSubItem
-        For Each subItem In menuItem1.SubItems
+        For Each subItem In item.SubItems
             subItem.ForeColor = SystemColors.ControlText
         Next
 
         ' ワンタッチ設定を ListViewItem に設定する
-        Me.SetOneTouchToListViewItem(oneTouch, menuItem1)
+        Me.SetOneTouchToListViewItem(oneTouch, item)
 
         ' 画面上にキーを設定する
-        Me.lvwOneTouch.Items.Add(menuItem1)
+        Me.lvwOneTouch.Items.Add(item)
 
     End Sub
 
@@ -666,10 +666,10 @@ Public Partial Class OneTouchSettingForm
     ''' <remarks></remarks>
     Private Sub EditOneTouchKey(ByVal index As Integer, ByVal oneTouch As OneTouchSetting)
 
-        Dim menuItem1 As ListViewItem = Me.lvwOneTouch.Items.Item(index)
+        Dim item As ListViewItem = Me.lvwOneTouch.Items.Item(index)
 
         ' ワンタッチ設定を ListViewItem に設定する
-        Me.SetOneTouchToListViewItem(oneTouch, menuItem1)
+        Me.SetOneTouchToListViewItem(oneTouch, item)
 
     End Sub
     ''' <summary>
