@@ -95,7 +95,6 @@ Public Class VersionForm
             AddHandler VersionChecker.VersionChecked, AddressOf VersionChecker_VersionChecked
         End If
 
-        Dim cursorHandle As System.IntPtr = System.IntPtr.Zero
         Try
             ' Use the system hand cursor, and fall back to Cursors.Hand if loading it throws.
             picIcon.Cursor = New Cursor(Ralletor.Runtime.InteropServices.NativeMethodManaged.LoadHandCursor())
