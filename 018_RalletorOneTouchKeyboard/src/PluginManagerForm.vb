@@ -251,8 +251,8 @@ Public Class PluginManagerForm
 		Dim t As Type = Me.lvwPluginList.GetType()
 		' DoubleBuffered is a non-public property of ListView, so it can only be set through
 		' reflection.
-		Dim flag As PropertyInfo = t.GetProperty("DoubleBuffered", BindingFlags.NonPublic Or BindingFlags.Instance)
-		flag.SetValue(Me.lvwPluginList, True, Nothing)
+		Dim doubleBufferedProperty As PropertyInfo = t.GetProperty("DoubleBuffered", BindingFlags.NonPublic Or BindingFlags.Instance)
+		doubleBufferedProperty.SetValue(Me.lvwPluginList, True, Nothing)
 
 		UpdatePlugin()
 
