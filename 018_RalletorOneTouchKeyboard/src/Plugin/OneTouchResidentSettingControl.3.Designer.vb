@@ -1,6 +1,0 @@
-Namespace Plugin
-Partial Public Class OneTouchResidentSettingControl
-    Inherits Ralletor.OneTouchKeyboard.Plugin.ResidentSettingControl
-
-End Class
-End Namespace
