@@ -470,14 +470,8 @@ Public Class BookmarkMenuCommand
 		' already removed, it is not built again on later openings.
 		If result IsNot Nothing Then
 			If result.Length > 0 Then
-				Dim list As New List(Of ToolStripItem)
-
-				For Each t As ToolStripItem In result
-					list.Add(t)
-				Next
-
 				'追加する
-				item.DropDownItems.AddRange(list.ToArray)
+				item.DropDownItems.AddRange(result)
 
 				'このコマンドのサブ メニューを追加済みリストに追加する
 				createCommands.Add(cs)
