@@ -281,7 +281,7 @@ Partial Public Class OneTouchResidentSettingControl
 		matrix.Matrix22 = 1
 		' The matrix is identity except for alpha, which is scaled by the opacity in slot 2. For
 		' example, A = 50 draws the image at about 0.196 opacity.
-		matrix.Matrix33 = Convert.ToSingle(CDbl(itemColors(2).A) / 255)
+		matrix.Matrix33 = Convert.ToSingle(itemColors(2).A / 255)
 		matrix.Matrix44 = 1
 		att = New ImageAttributes()
 		att.SetColorMatrix(matrix)
@@ -295,8 +295,8 @@ Partial Public Class OneTouchResidentSettingControl
 				' Integer division counts whole tiles only. The loops run to the count inclusive,
 				' so one extra partial tile fills each row and column, and the clip trims it. For
 				' example, a 368 width with 100-pixel tiles draws 4 tiles.
-				Dim horizCount As Integer = CInt((imgArea.Width \ layoutSize.Width))
-				Dim vertCount As Integer = CInt((imgArea.Height \ layoutSize.Height))
+				Dim horizCount As Integer = imgArea.Width \ layoutSize.Width
+				Dim vertCount As Integer = imgArea.Height \ layoutSize.Height
 
 				For h As Integer = 0 To horizCount
 					For v As Integer = 0 To vertCount
