@@ -1169,7 +1169,7 @@ Partial Public Class OneTouchBarSettingForm
         ' These handlers can fire before any item is selected, and itemColors(-1) would throw.
         If cmbItem.SelectedIndex = -1 Then Return
 
-        nudRed.Value = CType(cbrRed.Color.R, Decimal)
+        nudRed.Value = cbrRed.Color.R
         ChangeRgb(cbrRed.Color)
     End Sub
 
@@ -1182,7 +1182,7 @@ Partial Public Class OneTouchBarSettingForm
     Private Sub cbrGreen_ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbrGreen.ColorChanged
         If cmbItem.SelectedIndex = -1 Then Return
 
-        nudGreen.Value = CType(cbrGreen.Color.G, Decimal)
+        nudGreen.Value = cbrGreen.Color.G
         ChangeRgb(cbrGreen.Color)
     End Sub
 
@@ -1195,7 +1195,7 @@ Partial Public Class OneTouchBarSettingForm
     Private Sub cbrBlue_ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbrBlue.ColorChanged
         If cmbItem.SelectedIndex = -1 Then Return
 
-        nudBlue.Value = CType(cbrBlue.Color.B, Decimal)
+        nudBlue.Value = cbrBlue.Color.B
         ChangeRgb(cbrBlue.Color)
     End Sub
 
@@ -1208,7 +1208,7 @@ Partial Public Class OneTouchBarSettingForm
     Private Sub cbrAlpha_ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbrAlpha.ColorChanged
         If cmbItem.SelectedIndex = -1 Then Return
 
-        nudAlpha.Value = CType(cbrAlpha.Color.A, Decimal)
+        nudAlpha.Value = cbrAlpha.Color.A
         ChangeAlpha(cbrAlpha.Color.A)
     End Sub
 
@@ -1350,7 +1350,7 @@ Partial Public Class OneTouchBarSettingForm
 
         ' The up-down and the bar both range from 0 to 255 alpha. This keeps the number in
         ' step with the bar.
-        nudBackImageAlpha.Value = CType(cbrBackImageAlpha.Color.A, Decimal)
+        nudBackImageAlpha.Value = cbrBackImageAlpha.Color.A
         ChangeImageAlpha()
     End Sub
 
