@@ -532,13 +532,11 @@ Namespace Plugin
 		End Function
 
 		Private Function PlusPoint(ByVal p1 As Point, ByVal p2 As Point) As Point
-			Dim result As New Point(p1.X + p2.X, p1.Y + p2.Y)
-			Return result
+			Return New Point(p1.X + p2.X, p1.Y + p2.Y)
 		End Function
 
 		Private Function MinusPoint(ByVal p1 As Point, ByVal p2 As Point) As Point
-			Dim result As New Point(p1.X - p2.X, p1.Y - p2.Y)
-			Return result
+			Return New Point(p1.X - p2.X, p1.Y - p2.Y)
 		End Function
 
 		''' <summary>
