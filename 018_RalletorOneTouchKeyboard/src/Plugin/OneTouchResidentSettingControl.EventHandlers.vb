@@ -664,15 +664,12 @@ Namespace Plugin
 			End If
 
 			' 取得したディレクトリにアイコンパックが存在するかどうかをチェックする。
-			Dim tempLocation As New Ralletor.IO.IconLocation()
-
 			Try
 				' iconPackName is combined under the pack folder. An invalid name throws inside
 				' the Try and falls back to the default.
 				Dim tempFileName As String = Path.Combine(iconPackFolder, iconPackName)
 				If File.Exists(tempFileName) Then
-					tempLocation = New Ralletor.IO.IconLocation(tempFileName, iconIndex)
-					Return tempLocation
+					Return New Ralletor.IO.IconLocation(tempFileName, iconIndex)
 				End If
 			Catch ex As Exception
 				Return defaultLocation
