@@ -162,7 +162,7 @@ Public Class CommandExecuter
 
             executingCommandItem = New ExecuteCommandItem(cs, MousePosition, FileDropBase64)
             AddHandler executingCommandItem.CommandExecuted, AddressOf ExecuteCommandItem_CommandExecuted
-            executingCommandItem.Exeucte()
+            executingCommandItem.Execute()
 
         Catch ex As Exception
             If executingCommandItem IsNot Nothing Then
@@ -284,7 +284,7 @@ Public Class ExecuteCommandItem
     ''' <summary>
     ''' コマンドを実行します。
     ''' </summary>
-    Public Sub Exeucte()
+    Public Sub Execute()
         If CommandSetting.Command.UseMenu(CommandSetting.Parameter) Then
             Dim cs As CommandSetting = CopyCommandSetting(CommandSetting)
 

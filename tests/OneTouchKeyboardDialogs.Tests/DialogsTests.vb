@@ -243,7 +243,7 @@ Public Class DialogsTests
         Dim executed As CommandExecutedEventArgs = Nothing
         Dim commandItem As New ExecuteCommandItem(bookmark, Point.Empty, String.Empty)
         AddHandler commandItem.CommandExecuted, Sub(s, e) executed = e
-        commandItem.Exeucte()
+        commandItem.Execute()
         ' The menu's first item is clicked once the menu is on the screen.
         Assert.True(TestApp.Pump(Function() TypeOf Control.FromHandle(NativeMethod.WindowFromPoint(New Point(30, 10))) Is ContextMenuStrip, 5000))
         Process.Start("xdotool", "mousemove 30 10 click 1").WaitForExit()
