@@ -16,7 +16,7 @@ Public NotInheritable Class Upgrader
     Private Sub New()
     End Sub
 
-    Public Shared Sub Upgreade(ByVal info As OpenVersionInfo, ByVal icon As Icon, ByVal title As String)
+    Public Shared Sub Upgrade(ByVal info As OpenVersionInfo, ByVal icon As Icon, ByVal title As String)
         If info Is Nothing OrElse info.Uri Is Nothing Then Return
 
         Dim message As String = String.Format("バージョン {0}.{1} にアップグレードします。", info.Version.Major, info.Version.Minor)

@@ -2177,7 +2177,7 @@ Public Class MainForm
             End Try
 
             MainNotifyIcon.Tag = Nothing
-            Upgrader.Upgreade(VersionChecker.GetVersionInfo, My.Resources.OneTouchKeyboard16, String.Format("{0} のアップグレード", My.Application.Info.ProductName))
+            Upgrader.Upgrade(VersionChecker.GetVersionInfo, My.Resources.OneTouchKeyboard16, String.Format("{0} のアップグレード", My.Application.Info.ProductName))
         End If
 
         If CStr(MainNotifyIcon.Tag) = "プラグイン更新" Then

@@ -143,7 +143,7 @@ Public Class VersionForm
         Catch ex As Exception
         End Try
 
-        Ralletor.Windows.Forms.Upgrader.Upgreade(Ralletor.Windows.Forms.VersionChecker.GetVersionInfo, My.Resources.OneTouchKeyboard16, "" & My.Application.Info.ProductName & " のアップグレード")
+        Ralletor.Windows.Forms.Upgrader.Upgrade(Ralletor.Windows.Forms.VersionChecker.GetVersionInfo, My.Resources.OneTouchKeyboard16, "" & My.Application.Info.ProductName & " のアップグレード")
 
 
     End Sub
