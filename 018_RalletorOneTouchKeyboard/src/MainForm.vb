@@ -1950,7 +1950,7 @@ Public Class MainForm
         joyInfo = NativeMethodManaged.GetPosEx(0)
 
         '変更の更新
-        NativeMethodManaged.SetJoyPosModiied(joyInfoLast, joyInfo, joyCaps, joyStates)
+        NativeMethodManaged.SetJoyPosModified(joyInfoLast, joyInfo, joyCaps, joyStates)
 
         ' Button indices are 1-based, up to JoyMaxButtonNumber. The keyboard trigger and a command
         ' bound to the same button can both run from one change.

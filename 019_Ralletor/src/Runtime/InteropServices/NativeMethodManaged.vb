@@ -665,7 +665,7 @@ Namespace Runtime.InteropServices
         ''' Compares two polls: a button or an axis direction (1..12 = X-, X+, Y-, Y+, Z-, Z+, R-, R+,
         ''' U-, U+, V-, V+) that became pressed is JOYSTATE_ON, one that was released JOYSTATE_OFF.
         ''' </summary>
-        Public Shared Sub SetJoyPosModiied(ByVal last As NativeMethod.JOYINFOEX, ByVal current As NativeMethod.JOYINFOEX, ByVal caps As NativeMethod.JOYCAPS, ByVal states As JoyButtonsState)
+        Public Shared Sub SetJoyPosModified(ByVal last As NativeMethod.JOYINFOEX, ByVal current As NativeMethod.JOYINFOEX, ByVal caps As NativeMethod.JOYCAPS, ByVal states As JoyButtonsState)
             For i As Integer = 1 To JoyMaxButtonNumber
                 states.Nums(i) = Change((last.dwButtons And JoyButtonsArray(i)) <> 0, (current.dwButtons And JoyButtonsArray(i)) <> 0)
             Next
