@@ -91,7 +91,7 @@ Friend NotInheritable Class MouseHelper
     ''' <summary>
     ''' Takes a snapshot of eight modifier keys, with left and right sides kept separate.
     ''' </summary>
-    Public Shared Function GetModiriersKeyState() As ModifiersKeyState
+    Public Shared Function GetModifiersKeyState() As ModifiersKeyState
         Dim lctrl As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_LCONTROL) And 32768)
         Dim lshift As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_LSHIFT) And 32768)
         Dim lAlt As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_LMENU) And 32768)

@@ -60,7 +60,7 @@ Public Class MouseWheelDown
 
         ' Read the modifier state once, so the end sequence matches the start sequence even if
         ' keys change meanwhile.
-        Dim modifiersKeyState As ModifiersKeyState = MouseHelper.GetModiriersKeyState()
+        Dim modifiersKeyState As ModifiersKeyState = MouseHelper.GetModifiersKeyState()
         Dim keyDataList As New List(Of NativeMethodManaged.SendKeyData)()
 
         MouseHelper.AddSendKeyDataStart(keyDataList, modifiersKeyState)

@@ -83,7 +83,7 @@ Public Class KeyboardAutoInput
     ''' <summary>WindowsXPで文字列を自動入力</summary>
     Private Sub AutoInputXP(ByVal param As Dictionary(Of String, String))
         Dim sendKeyDataList As New List(Of NativeMethodManaged.SendKeyData)
-        Dim modState As ModifiersKeyState = GetModiriersKeyState()
+        Dim modState As ModifiersKeyState = GetModifiersKeyState()
         ' The modifier reset is sent once, before any field is typed.
         AddSendKeyDataStart(sendKeyDataList, modState)
         If sendKeyDataList.Count > 0 Then
@@ -128,7 +128,7 @@ Public Class KeyboardAutoInput
 
     ''' <summary>フォームに文字を入力します。(Vista、８環境)</summary>
     Private Sub AutoInputVistaOver(ByVal param As Dictionary(Of String, String))
-        Dim modState As ModifiersKeyState = GetModiriersKeyState()
+        Dim modState As ModifiersKeyState = GetModifiersKeyState()
         Dim maxNum As Integer = MaxItemNumber(param)
         For cnt As Integer = 1 To 5
             If cnt > maxNum Then

@@ -192,7 +192,7 @@ Friend NotInheritable Class KeyboardHelper
     ''' result names the exact side held. The eight reads are separate calls, so a key that
     ''' changes between them can give a mixed snapshot.
     ''' </summary>
-    Public Shared Function GetModiriersKeyState() As ModifiersKeyState
+    Public Shared Function GetModifiersKeyState() As ModifiersKeyState
         ' 各キーが押されているなら対応するフラグを True に設定します。
         Dim lControl As Boolean = ((NativeMethod.GetAsyncKeyState(NativeMethod.VirtualKeyStates.VK_LCONTROL) And &H8000US) = &H8000)
         Dim lShift As Boolean = ((NativeMethod.GetAsyncKeyState(NativeMethod.VirtualKeyStates.VK_LSHIFT) And &H8000US) = &H8000)
