@@ -77,7 +77,7 @@ Friend NotInheritable Class MouseHelper
     ''' Returns True if the window's style has either scroll-bar bit. Windows that draw their
     ''' own scroll bars return False.
     ''' </summary>
-    Public Shared Function IsNomalScrollWindow(ByVal handle As System.IntPtr) As Boolean
+    Public Shared Function IsNormalScrollWindow(ByVal handle As System.IntPtr) As Boolean
         Const WS_VSCROLL As Long = &H200000
         Const WS_HSCROLL As Long = &H100000
         ' Converting to Int64 keeps the same bit test working in 32-bit and 64-bit processes.

@@ -114,7 +114,7 @@ Public Class MouseResident
             'Shift + WM_MOUSEWHEEL => WM_MOUSEHWHEEL
             If vtoHScroll AndAlso (l OrElse r) Then
                 ' The delta is negated, so 120 (wheel up) becomes -120 and scrolls left.
-                If MouseHelper.IsNomalScrollWindow(h) OrElse Not hWheelToHScroll Then
+                If MouseHelper.IsNormalScrollWindow(h) OrElse Not hWheelToHScroll Then
                     HScrollNomal(h, -lParam.Delta, lParam.Location, True)
                 Else
                     HScrollSpecial(h, -lParam.Delta)
@@ -142,7 +142,7 @@ Public Class MouseResident
                 Return
             End If
             ' In this branch without scrollEnabled, the window receives its own tilt event.
-            If MouseHelper.IsNomalScrollWindow(h) OrElse Not hWheelToHScroll Then
+            If MouseHelper.IsNormalScrollWindow(h) OrElse Not hWheelToHScroll Then
                 If Not scrollEnabled Then Return
                 HScrollNomal(h, lParam.Delta, lParam.Location, False)
             Else
