@@ -101,9 +101,9 @@ Public Class ExplorerResident
 
         ' The watch stays registered only while at least one of the two modes is on.
         If watcherForm.EndOnly OrElse watcherForm.PathChange Then
-            watcherForm.RegisterExplorerWacth()
+            watcherForm.RegisterExplorerWatch()
         Else
-            watcherForm.UnregisterExplorerWacth()
+            watcherForm.UnregisterExplorerWatch()
         End If
 
         RemoveInMaxOverHistoryItems(inMaxItemCount)

@@ -20,7 +20,7 @@ Partial Class ExplorerWatcherForm
         End Try
         If disposing Then
             Try
-                UnregisterExplorerWacth()
+                UnregisterExplorerWatch()
             Catch ex As Exception
             End Try
         End If

@@ -32,7 +32,7 @@ Friend Class ExplorerWatcherForm
         End Set
     End Property
 
-    Public Sub RegisterExplorerWacth()
+    Public Sub RegisterExplorerWatch()
         ' A nonzero message id means registration already ran; returning early keeps the
         ' dictionaries from being replaced.
         If shellHookMessage <> 0 Then Return
@@ -45,7 +45,7 @@ Friend Class ExplorerWatcherForm
         If NativeMethod.RegisterShellHookWindow(Me.Handle) = 0 Then
         End If
     End Sub
-    Public Sub UnregisterExplorerWacth()
+    Public Sub UnregisterExplorerWatch()
         If shellHookMessage = 0 Then Return
 
         ' Cleared first so a repeated call returns early.
