@@ -28,7 +28,7 @@ Public Class HotkeyManager
 #Region "Public Method"
     Public Function Register(ByVal hotkey As HotKey) As Boolean
         ' A duplicate ID is refused without touching the existing registration.
-        If IsRegstryKey(hotkey) Then Return False
+        If IsRegistryKey(hotkey) Then Return False
 
         Dim rslt As Boolean = hotkey.Register()
 
@@ -56,10 +56,10 @@ Public Class HotkeyManager
     ''' <summary>
     ''' Returns Nothing when no tracked hotkey matches.
     ''' </summary>
-    Public Function GetHotkey(ByVal lPamam As IntPtr) As HotKey
+    Public Function GetHotkey(ByVal lParam As IntPtr) As HotKey
         Return registHotkeys.Values.FirstOrDefault( _
             Function(p)
-                Return p.lParam = lPamam
+                Return p.lParam = lParam
             End Function)
     End Function
 
@@ -91,7 +91,7 @@ Public Class HotkeyManager
     ''' <summary>
     ''' Matches by ID only, not by key combination.
     ''' </summary>
-    Public Function IsRegstryKey(ByVal key As HotKey) As Boolean
+    Public Function IsRegistryKey(ByVal key As HotKey) As Boolean
         For Each k In registHotkeys.Values
             If key.ID = k.ID Then
                 Return True
