@@ -191,7 +191,7 @@ Partial Public Class MouseEffectForm
     ''' A user close hides the form so the single instance survives. Other close reasons
     ''' proceed, and GetInstance builds a new form once this one is disposed.
     ''' </summary>
-    Private Sub GuideForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub MouseEffectForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If e.CloseReason = CloseReason.UserClosing Then
             e.Cancel = True
             Me.Hide()

@@ -224,7 +224,7 @@ Public Class ImeTipForm
         End If
     End Sub
 
-    Private Sub GuideForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub ImeTipForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' A user close only hides the form, keeping the shared instance alive; other close reasons
         ' still close it.
         If e.CloseReason = CloseReason.UserClosing Then
