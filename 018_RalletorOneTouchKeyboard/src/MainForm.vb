@@ -962,8 +962,7 @@ Public Class MainForm
     Protected Overrides ReadOnly Property CreateParams() As System.Windows.Forms.CreateParams
         Get
             Dim cp As System.Windows.Forms.CreateParams = MyBase.CreateParams
-            'WS_EX_TOOLWINDOW
-            cp.ExStyle = cp.ExStyle Or &H80
+            cp.ExStyle = cp.ExStyle Or NativeMethod.WS_EX_TOOLWINDOW
             Return cp
         End Get
     End Property
