@@ -77,7 +77,7 @@ Friend NotInheritable Class MouseHelper
     ''' Returns True if the window's style has either scroll-bar bit. Windows that draw their
     ''' own scroll bars return False.
     ''' </summary>
-    Public Shared Function IsNomalScrollWindow(ByVal handle As System.IntPtr) As Boolean
+    Public Shared Function IsNormalScrollWindow(ByVal handle As System.IntPtr) As Boolean
         Const WS_VSCROLL As Long = &H200000
         Const WS_HSCROLL As Long = &H100000
         ' Converting to Int64 keeps the same bit test working in 32-bit and 64-bit processes.
@@ -91,7 +91,7 @@ Friend NotInheritable Class MouseHelper
     ''' <summary>
     ''' Takes a snapshot of eight modifier keys, with left and right sides kept separate.
     ''' </summary>
-    Public Shared Function GetModiriersKeyState() As ModifiersKeyState
+    Public Shared Function GetModifiersKeyState() As ModifiersKeyState
         Dim lctrl As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_LCONTROL) And 32768)
         Dim lshift As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_LSHIFT) And 32768)
         Dim lAlt As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_LMENU) And 32768)
@@ -100,8 +100,7 @@ Friend NotInheritable Class MouseHelper
         Dim rshift As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_RSHIFT) And 32768)
         Dim rAlt As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_RMENU) And 32768)
         Dim rWin As Boolean = 32768 = (GetAsyncKeyState(VirtualKeyStates.VK_RWIN) And 32768)
-        Dim ret As New ModifiersKeyState(lctrl, lshift, lAlt, lWin, rctrl, rshift, rAlt, rWin)
-        Return ret
+        Return New ModifiersKeyState(lctrl, lshift, lAlt, lWin, rctrl, rshift, rAlt, rWin)
     End Function
 
     ''' <summary>

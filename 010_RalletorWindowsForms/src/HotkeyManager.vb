@@ -28,7 +28,7 @@ Public Class HotkeyManager
 #Region "Public Method"
     Public Function Register(ByVal hotkey As HotKey) As Boolean
         ' A duplicate ID is refused without touching the existing registration.
-        If IsRegstryKey(hotkey) Then Return False
+        If IsRegistryKey(hotkey) Then Return False
 
         Dim rslt As Boolean = hotkey.Register()
 
@@ -56,21 +56,18 @@ Public Class HotkeyManager
     ''' <summary>
     ''' Returns Nothing when no tracked hotkey matches.
     ''' </summary>
-    Public Function GetHotkey(ByVal lPamam As IntPtr) As HotKey
-        Dim rslt As HotKey
-        rslt = registHotkeys.Values.FirstOrDefault( _
+    Public Function GetHotkey(ByVal lParam As IntPtr) As HotKey
+        Return registHotkeys.Values.FirstOrDefault( _
             Function(p)
-                Return p.lParam = lPamam
+                Return p.lParam = lParam
             End Function)
-
-        Return rslt
     End Function
 
     Public Function GetHotKeyByKeys(ByVal hotKey As Keys, _
                                     ByVal winModifier As Boolean) As HotKey
         ' Both the key combination and the Windows-key flag must match, since GetKeys leaves
         ' the Windows key out.
-        Dim rslt = registHotkeys.Values.FirstOrDefault( _
+        Return registHotkeys.Values.FirstOrDefault( _
             Function(p)
                 If Not p.GetKeys() = hotKey OrElse _
                     Not p.WinModifier = winModifier Then
@@ -79,7 +76,6 @@ Public Class HotkeyManager
 
                 Return True
             End Function)
-        Return rslt
     End Function
 
     Public Sub Clear()
@@ -95,7 +91,7 @@ Public Class HotkeyManager
     ''' <summary>
     ''' Matches by ID only, not by key combination.
     ''' </summary>
-    Public Function IsRegstryKey(ByVal key As HotKey) As Boolean
+    Public Function IsRegistryKey(ByVal key As HotKey) As Boolean
         For Each k In registHotkeys.Values
             If key.ID = k.ID Then
                 Return True

@@ -79,7 +79,7 @@ Public Class ImeTipForm
             param.ExStyle = param.ExStyle Or &H80000 ' WS_EX_LAYERED
             param.ExStyle = param.ExStyle Or &H20 ' WS_EX_TRANSPARENT: turn off Generate WM_MOUSEACTIVATE problem.
             ' A tool window stays out of the taskbar and the Alt+Tab list.
-            param.ExStyle = param.ExStyle Or &H80 ' WS_EX_TOOLWINDOW
+            param.ExStyle = param.ExStyle Or NativeMethod.WS_EX_TOOLWINDOW
             ' With the border and frame styles cleared, the window size matches the bitmap
             ' exactly.
             param.Style = param.Style And Not &H800000 ' WS_BORDER
@@ -224,7 +224,7 @@ Public Class ImeTipForm
         End If
     End Sub
 
-    Private Sub GuideForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub ImeTipForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' A user close only hides the form, keeping the shared instance alive; other close reasons
         ' still close it.
         If e.CloseReason = CloseReason.UserClosing Then

@@ -190,8 +190,7 @@ Public Partial Class SnapShotForm
     Protected Overrides ReadOnly Property CreateParams() As System.Windows.Forms.CreateParams
         Get
             Dim cp As CreateParams = MyBase.CreateParams
-            'WS_EX_TOOLWINDOW
-            cp.ExStyle = cp.ExStyle Or &H80
+            cp.ExStyle = cp.ExStyle Or NativeMethod.WS_EX_TOOLWINDOW
             Return cp
         End Get
     End Property
@@ -328,8 +327,7 @@ Public Partial Class SnapShotForm
     Private Sub クリップボードにコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles クリップボードにコピーToolStripMenuItem.Click
 
         Try
-            Dim bmp As Image = Me.BackgroundImage
-            Clipboard.SetImage(bmp)
+            Clipboard.SetImage(Me.BackgroundImage)
         Catch ex As Exception
             BalloonTip.Show(5000, "クリップボードにコピーできませんでした。", ex.Message, ToolTipIcon.Warning)
         End Try
@@ -371,11 +369,11 @@ Public Partial Class SnapShotForm
 
                     ' The image is copied into a new bitmap of the chosen pixel format, so the
                     ' displayed image is neither converted nor disposed by the save.
-                    Dim sizef As Size = Me.BackgroundImage.Size
+                    Dim imageSize As Size = Me.BackgroundImage.Size
 
-                    Using bmp As New Bitmap(sizef.Width, sizef.Height, pf)
+                    Using bmp As New Bitmap(imageSize.Width, imageSize.Height, pf)
                         Using g As Graphics = Graphics.FromImage(bmp)
-                            g.DrawImage(Me.BackgroundImage, 0, 0, sizef.Width, sizef.Height)
+                            g.DrawImage(Me.BackgroundImage, 0, 0, imageSize.Width, imageSize.Height)
                         End Using
                         If myformat.Equals(ImageFormat.Jpeg) Then
                             SaveJpegImage(bmp, sfd.FileName)

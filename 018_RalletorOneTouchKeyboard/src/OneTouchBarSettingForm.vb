@@ -1018,13 +1018,13 @@ Partial Public Class OneTouchBarSettingForm
         ' The transparency pattern is tiled with inclusive bounds, so a partial tile covers
         ' the remainder. For example, a 360 px width with 16 px tiles gives 360 \ 16 = 22 and
         ' draws 23 tiles, reaching 368.
-        Dim toy1 As Integer = picPreview.Width \ transparentKeyboardImageSize.Width
-        Dim toy2 As Integer = picPreview.Height \ transparentKeyboardImageSize.Height
-        For y As Integer = 0 To toy1
-            For x As Integer = 0 To toy2
-                e.Graphics.DrawImage(transparentKeyboardImage, transparentKeyboardImageSize.Width * y, transparentKeyboardImageSize.Height * x, transparentKeyboardImageSize.Width, transparentKeyboardImageSize.Height)
-            Next x
-        Next y
+        Dim countX As Integer = picPreview.Width \ transparentKeyboardImageSize.Width
+        Dim countY As Integer = picPreview.Height \ transparentKeyboardImageSize.Height
+        For x As Integer = 0 To countX
+            For y As Integer = 0 To countY
+                e.Graphics.DrawImage(transparentKeyboardImage, transparentKeyboardImageSize.Width * x, transparentKeyboardImageSize.Height * y, transparentKeyboardImageSize.Width, transparentKeyboardImageSize.Height)
+            Next y
+        Next x
 
         e.Graphics.DrawString("プレビューを表示しています。", Me.Font, Brushes.Black, New Rectangle(296, 1, 14, picPreview.ClientSize.Height))
 
@@ -1169,7 +1169,7 @@ Partial Public Class OneTouchBarSettingForm
         ' These handlers can fire before any item is selected, and itemColors(-1) would throw.
         If cmbItem.SelectedIndex = -1 Then Return
 
-        nudRed.Value = CType(cbrRed.Color.R, Decimal)
+        nudRed.Value = cbrRed.Color.R
         ChangeRgb(cbrRed.Color)
     End Sub
 
@@ -1182,7 +1182,7 @@ Partial Public Class OneTouchBarSettingForm
     Private Sub cbrGreen_ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbrGreen.ColorChanged
         If cmbItem.SelectedIndex = -1 Then Return
 
-        nudGreen.Value = CType(cbrGreen.Color.G, Decimal)
+        nudGreen.Value = cbrGreen.Color.G
         ChangeRgb(cbrGreen.Color)
     End Sub
 
@@ -1195,7 +1195,7 @@ Partial Public Class OneTouchBarSettingForm
     Private Sub cbrBlue_ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbrBlue.ColorChanged
         If cmbItem.SelectedIndex = -1 Then Return
 
-        nudBlue.Value = CType(cbrBlue.Color.B, Decimal)
+        nudBlue.Value = cbrBlue.Color.B
         ChangeRgb(cbrBlue.Color)
     End Sub
 
@@ -1208,7 +1208,7 @@ Partial Public Class OneTouchBarSettingForm
     Private Sub cbrAlpha_ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbrAlpha.ColorChanged
         If cmbItem.SelectedIndex = -1 Then Return
 
-        nudAlpha.Value = CType(cbrAlpha.Color.A, Decimal)
+        nudAlpha.Value = cbrAlpha.Color.A
         ChangeAlpha(cbrAlpha.Color.A)
     End Sub
 
@@ -1350,7 +1350,7 @@ Partial Public Class OneTouchBarSettingForm
 
         ' The up-down and the bar both range from 0 to 255 alpha. This keeps the number in
         ' step with the bar.
-        nudBackImageAlpha.Value = CType(cbrBackImageAlpha.Color.A, Decimal)
+        nudBackImageAlpha.Value = cbrBackImageAlpha.Color.A
         ChangeImageAlpha()
     End Sub
 

@@ -95,7 +95,6 @@ Public Class VersionForm
             AddHandler VersionChecker.VersionChecked, AddressOf VersionChecker_VersionChecked
         End If
 
-        Dim cursorHandle As System.IntPtr = System.IntPtr.Zero
         Try
             ' Use the system hand cursor, and fall back to Cursors.Hand if loading it throws.
             picIcon.Cursor = New Cursor(Ralletor.Runtime.InteropServices.NativeMethodManaged.LoadHandCursor())
@@ -144,7 +143,7 @@ Public Class VersionForm
         Catch ex As Exception
         End Try
 
-        Ralletor.Windows.Forms.Upgrader.Upgreade(Ralletor.Windows.Forms.VersionChecker.GetVersionInfo, My.Resources.OneTouchKeyboard16, "" & My.Application.Info.ProductName & " のアップグレード")
+        Ralletor.Windows.Forms.Upgrader.Upgrade(Ralletor.Windows.Forms.VersionChecker.GetVersionInfo, My.Resources.OneTouchKeyboard16, "" & My.Application.Info.ProductName & " のアップグレード")
 
 
     End Sub

@@ -389,7 +389,7 @@ Namespace Plugin
 
 			' Any button other than the left one aborts the drag state.
 			If e.Button <> MouseButtons.Left Then
-				CancelVolumeFormDrag()
+				CancelNotifyFormDrag()
 				Return
 			End If
 
@@ -411,7 +411,7 @@ Namespace Plugin
 			If Not draging Then
 				' Small movements around the press point are ignored, so a plain click never shows
 				' the notify form.
-				If Not CanDragVolumeForm(e.Location) Then
+				If Not CanDragNotifyForm(e.Location) Then
 					Return
 				End If
 
@@ -436,18 +436,18 @@ Namespace Plugin
 		Private Sub picNotifyPointDrag_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picNotifyPointDrag.MouseUp
 
 			If e.Button <> MouseButtons.Left Then
-				CancelVolumeFormDrag()
+				CancelNotifyFormDrag()
 				Return
 			End If
 
 			If Not draging Then
-				CancelVolumeFormDrag()
+				CancelNotifyFormDrag()
 				Return
 			End If
 
 			' Drag state is reset before the form position is read, so later moves no longer
 			' reposition the form.
-			CancelVolumeFormDrag()
+			CancelNotifyFormDrag()
 
 			Dim notifyForm As NotifyStateForm = NotifyStateForm.GetInstance()
 			' The form's final screen position becomes the stored point.
@@ -513,14 +513,14 @@ Namespace Plugin
 
 		End Function
 
-		Private Sub CancelVolumeFormDrag()
+		Private Sub CancelNotifyFormDrag()
 			notifyFormDown = False
 			draging = False
 			dragPosition = Point.Empty
 			dragDiffPosition = Point.Empty
 		End Sub
 
-		Private Function CanDragVolumeForm(ByVal mouseLocation As Point) As Boolean
+		Private Function CanDragNotifyForm(ByVal mouseLocation As Point) As Boolean
 
 			Dim dragRect As New Rectangle(dragPosition.X - CInt(SystemInformation.DragSize.Width / 2), dragPosition.Y - CInt(SystemInformation.DragSize.Height / 2), SystemInformation.DragSize.Width, SystemInformation.DragSize.Height)
 			If dragRect.Contains(mouseLocation.X, mouseLocation.Y) Then
@@ -532,13 +532,11 @@ Namespace Plugin
 		End Function
 
 		Private Function PlusPoint(ByVal p1 As Point, ByVal p2 As Point) As Point
-			Dim result As New Point(p1.X + p2.X, p1.Y + p2.Y)
-			Return result
+			Return New Point(p1.X + p2.X, p1.Y + p2.Y)
 		End Function
 
 		Private Function MinusPoint(ByVal p1 As Point, ByVal p2 As Point) As Point
-			Dim result As New Point(p1.X - p2.X, p1.Y - p2.Y)
-			Return result
+			Return New Point(p1.X - p2.X, p1.Y - p2.Y)
 		End Function
 
 		''' <summary>
@@ -666,15 +664,12 @@ Namespace Plugin
 			End If
 
 			' 取得したディレクトリにアイコンパックが存在するかどうかをチェックする。
-			Dim tempLocation As New Ralletor.IO.IconLocation()
-
 			Try
 				' iconPackName is combined under the pack folder. An invalid name throws inside
 				' the Try and falls back to the default.
 				Dim tempFileName As String = Path.Combine(iconPackFolder, iconPackName)
 				If File.Exists(tempFileName) Then
-					tempLocation = New Ralletor.IO.IconLocation(tempFileName, iconIndex)
-					Return tempLocation
+					Return New Ralletor.IO.IconLocation(tempFileName, iconIndex)
 				End If
 			Catch ex As Exception
 				Return defaultLocation
