@@ -435,12 +435,7 @@ Namespace Plugin
 
 		Private Sub picNotifyPointDrag_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picNotifyPointDrag.MouseUp
 
-			If e.Button <> MouseButtons.Left Then
-				CancelNotifyFormDrag()
-				Return
-			End If
-
-			If Not draging Then
+			If e.Button <> MouseButtons.Left OrElse Not draging Then
 				CancelNotifyFormDrag()
 				Return
 			End If
