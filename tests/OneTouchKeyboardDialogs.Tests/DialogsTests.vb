@@ -201,6 +201,37 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
+    ''' On the favourites page, a category renamed in its letter case only keeps its commands under the new name, and one
+    ''' renamed to another category's name stays as it was.
+    ''' </summary>
+    <Fact()> _
+    Public Sub BookmarkCategoryRenameKeepsItsCommands()
+        TestApp.Start()
+        Dim answer As String = Nothing
+        Using host As New Form(), timer As New Timer With {.Interval = 20}
+            AddHandler timer.Tick, Sub()
+                                       For Each box As InputBox In Application.OpenForms.OfType(Of InputBox)().ToList()
+                                           box.InputValue = answer
+                                           box.DialogResult = DialogResult.OK
+                                       Next
+                                   End Sub
+            timer.Start()
+            Dim control As New BookmarkMenuParameterControl With {.Parameter = New Dictionary(Of String, String), .BookmarkParameter = New List(Of KeyValuePair(Of String, List(Of CommandSetting))) From { _
+                New KeyValuePair(Of String, List(Of CommandSetting))("ルート", New List(Of CommandSetting)), _
+                New KeyValuePair(Of String, List(Of CommandSetting))("Work", New List(Of CommandSetting) From {Rec("a")}), _
+                New KeyValuePair(Of String, List(Of CommandSetting))("Home", New List(Of CommandSetting))}}
+            host.Controls.Add(control)
+            host.Show()
+            TestApp.CallPrivate(control, "SelectCategoryListViewItem", 1)
+            For Each answer In {"work", "Home"}
+                TestApp.CallPrivate(control, "ShowCategoryEditForm")
+                Assert.Equal("ルート work Home", String.Join(" ", control.BookmarkParameter.Select(Function(c) c.Key)))
+                Assert.Equal("a", control.BookmarkParameter(1).Value.Single().Parameter("Text"))
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A command menu shown through the selector hands on the item chosen and then goes with its items' drop-downs,
     ''' whose windows would stay otherwise (Mono gives each drop-down one at once).
     ''' </summary>

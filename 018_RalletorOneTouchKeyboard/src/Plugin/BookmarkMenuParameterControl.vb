@@ -85,14 +85,13 @@ Public Class BookmarkMenuParameterControl
             If result = DialogResult.Cancel Then
                 Return
             End If
-            ' A new name matching a different existing category removes the selected category,
-            ' with its commands, instead of renaming it. Keeping the same name is a no-op.
+            ' A new name matching a different existing category leaves the selected category as it
+            ' is, as AddCategory ignores a duplicate. The key lookup ignores case, so a change of
+            ' letter case alone still renames.
             If lvwCategory.Items.ContainsKey(form.InputValue) Then
-                If form.InputValue = oldCategory Then
+                If String.Compare(form.InputValue, oldCategory, True) <> 0 Then
                     Return
                 End If
-                DeleteCategoryCore(lvwCategory.SelectedIndices(0))
-                Return
             End If
             lvwCategory.Items(lvwCategory.SelectedIndices(0)).Text = form.InputValue
             lvwCategory.Items(lvwCategory.SelectedIndices(0)).Name = form.InputValue
