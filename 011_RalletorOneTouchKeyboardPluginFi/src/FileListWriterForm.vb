@@ -282,43 +282,42 @@ Public Class FileListWriterForm
     End Sub
 
     Private Sub worker_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles worker.DoWork
-        ' FileMode.Create replaces an existing file before scanning, so a cancelled run still
-        ' loses its old content.
+        ' Counting comes first so allFileCount is set before CreateValues passes it to
+        ' Shell.GetOutputItem.
+        AnalysFileCount()
+
+        Dim headerList As List(Of String) = CreateHeader()
+        Dim values As List(Of List(Of String)) = CreateValues()
+        If cancelled Then
+            e.Cancel = True
+            Return
+        End If
+
+        Dim saveList As List(Of String) = Nothing
+        ' Any other OutputFormat, including an unknown one, falls back to
+        ' comma-separated.
+        Select Case True
+            Case param(FileListParameterKey.OutputFormat) = "タブ"
+                saveList = FormatSeparate(headerList, values, vbTab)
+            Case param(FileListParameterKey.OutputFormat) = "インデント"
+                saveList = FormatIndent(headerList, values)
+            Case Else
+                saveList = FormatSeparate(headerList, values, ",")
+        End Select
+        ' The format functions return Nothing when cancelled, so saveList is only
+        ' usable past this check.
+        If cancelled Then
+            e.Cancel = True
+            Return
+        End If
+
+        ' The write loop never checks cancellation, so the button is disabled first.
+        BeginInvoke(New MethodInvoker(AddressOf DisableCancelButton))
+        BeginInvoke(actionMessage, "ファイル リスト出力中")
+        ' Opened only now, so a cancelled or failed scan leaves an existing list as it was.
         Using fs As New FileStream(param(FileListParameterKey.Save), FileMode.Create)
             Dim ecd As Encoding = If(param.ContainsKey(FileListParameterKey.OutputUnicode), Encoding.Unicode, Encoding.GetEncoding(932))
             Using sw As New StreamWriter(fs, ecd)
-                ' Counting comes first so allFileCount is set before CreateValues passes it to
-                ' Shell.GetOutputItem.
-                AnalysFileCount()
-
-                Dim headerList As List(Of String) = CreateHeader()
-                Dim values As List(Of List(Of String)) = CreateValues()
-                If cancelled Then
-                    e.Cancel = True
-                    Return
-                End If
-
-                Dim saveList As List(Of String) = Nothing
-                ' Any other OutputFormat, including an unknown one, falls back to
-                ' comma-separated.
-                Select Case True
-                    Case param(FileListParameterKey.OutputFormat) = "タブ"
-                        saveList = FormatSeparate(headerList, values, vbTab)
-                    Case param(FileListParameterKey.OutputFormat) = "インデント"
-                        saveList = FormatIndent(headerList, values)
-                    Case Else
-                        saveList = FormatSeparate(headerList, values, ",")
-                End Select
-                ' The format functions return Nothing when cancelled, so saveList is only
-                ' usable past this check.
-                If cancelled Then
-                    e.Cancel = True
-                    Return
-                End If
-
-                ' The write loop never checks cancellation, so the button is disabled first.
-                BeginInvoke(New MethodInvoker(AddressOf DisableCancelButton))
-                BeginInvoke(actionMessage, "ファイル リスト出力中")
                 For Each line As String In saveList
                     sw.WriteLine(line)
                 Next

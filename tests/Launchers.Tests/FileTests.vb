@@ -13,12 +13,13 @@ Public Class FileTests
         Return path
     End Function
 
-    ''' <summary>Runs a command that works on a background worker and pumps messages until it reports.</summary>
-    Private Shared Function Run(className As String, param As Dictionary(Of String, String)) As ExecutedEventArgs
+    ''' <summary>Runs a command that works on a background worker (doing meanwhile, if given, right after it starts) and pumps messages until it reports.</summary>
+    Private Shared Function Run(className As String, param As Dictionary(Of String, String), Optional meanwhile As Action = Nothing) As ExecutedEventArgs
         Dim command = Create(FilePlugin, className)
         Dim result As ExecutedEventArgs = Nothing
         AddHandler command.Executed, Sub(sender, e) result = e
         command.Execute(param)
+        If meanwhile IsNot Nothing Then meanwhile()
         Dim until = DateTime.Now.AddSeconds(20)
         Do While result Is Nothing AndAlso DateTime.Now < until
             Application.DoEvents()
@@ -91,6 +92,13 @@ Public Class FileTests
         Dim lines = IO.File.ReadAllLines(output, System.Text.Encoding.Unicode)
         Assert.Equal("名前" & vbTab & "サイズ", lines(0))
         Assert.Equal({"a.txt" & vbTab & "1 バイト", "b.txt" & vbTab & "2 バイト"}, lines.Skip(1).OrderBy(Function(l) l))
+        ' Closing the progress window while it scans (300 more entries keep it busy) cancels the run, and the list
+        ' written before stays as it was.
+        For i = 1 To 300
+            IO.File.WriteAllText(IO.Path.Combine(dir, i & ".txt"), "")
+        Next
+        Assert.True(Run("FileList", param, Sub() Application.OpenForms("FileListWriterForm").Close()).Break)
+        Assert.Equal(lines, IO.File.ReadAllLines(output, System.Text.Encoding.Unicode))
     End Sub
 
     <Fact>
