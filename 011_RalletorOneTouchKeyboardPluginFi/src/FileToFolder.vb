@@ -157,6 +157,9 @@ Public Class FileToFolder
 		' 上書きするファイルが存在したか
 		Dim notOverride As Boolean = False
 
+		' 存在しないファイルがあったか
+		Dim notFound As Boolean = False
+
 		' パスまたはファイル名が長すぎて移動できないファイルが存在するか
 		Dim isLongName As Boolean = False
 
@@ -197,6 +200,8 @@ Public Class FileToFolder
 						' 上書きせずかつ移動先へ同じ名前のフォルダがない場合は移動する
 						If Not Directory.Exists(toFile) Then
 							FileIO.FileSystem.MoveDirectory(fromFile, toFile, canOverride)
+						Else
+							notOverride = True
 						End If
 					End If
 				Else
@@ -220,13 +225,15 @@ Public Class FileToFolder
 						' 上書きしない場合で移動先と移動元のファイル名が異なる場合は移動
 						If Not File.Exists(toFile) Then
 							FileIO.FileSystem.MoveFile(fromFile, toFile, canOverride)
+						Else
+							notOverride = True
 						End If
 					End If
 				End If
 
 			Catch ex As FileNotFoundException
 				' 移動が失敗した場合は戻り値に設定して返す
-				notOverride = True
+				notFound = True
 			Catch ex As PathTooLongException
 				' パスまたはファイル名が長すぎる
 				isLongName = True
@@ -239,7 +246,7 @@ Public Class FileToFolder
 			End Try
 		Next
 
-		e.Result = New FileToFolderResult(noMove, notOverride, isLongName, isError)
+		e.Result = New FileToFolderResult(noMove OrElse isError, notFound, isLongName, notOverride)
 	End Sub
 
 	''' <summary>

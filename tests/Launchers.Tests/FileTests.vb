@@ -48,12 +48,21 @@ Public Class FileTests
         IO.File.WriteAllText(IO.Path.Combine(source, "new.txt"), "new")
         IO.File.WriteAllText(IO.Path.Combine(source, "same.txt"), "source")
         IO.File.WriteAllText(IO.Path.Combine(target, "same.txt"), "target")
+        Dim balloon As String = Nothing
+        BalloonTip.Register(Sub(timeout, title, message, icon) balloon = message)
         Run("FileToFolder", New Dictionary(Of String, String) From {
             {ParameterKeys.FileDrop, CommandHelper.ToFileDrop(New List(Of String) From {source})}, {"1_MoveTo", target}})
         Assert.Equal("new", IO.File.ReadAllText(IO.Path.Combine(target, "new.txt")))
-        ' Without 上書きする an existing name is left as it is.
+        ' Without 上書きする an existing name is left as it is, and the balloon says so.
         Assert.Equal("target", IO.File.ReadAllText(IO.Path.Combine(target, "same.txt")))
         Assert.True(IO.File.Exists(IO.Path.Combine(source, "same.txt")))
+        Assert.Equal("上書きできないファイルが含まれています。", balloon)
+        ' A folder cannot be moved into itself: the other entries go, and the balloon tells of one that cannot be moved.
+        Dim inner = Directory.CreateDirectory(IO.Path.Combine(target, "inner")).FullName
+        Run("FileToFolder", New Dictionary(Of String, String) From {
+            {ParameterKeys.FileDrop, CommandHelper.ToFileDrop(New List(Of String) From {target})}, {"1_MoveTo", inner}})
+        Assert.True(IO.File.Exists(IO.Path.Combine(inner, "new.txt")))
+        Assert.Equal("移動できないファイルがあります。", balloon)
     End Sub
 
     <Fact>
