@@ -265,8 +265,9 @@ Public Class KillProcess
             End Try
 
             ' Only processes whose owner matches the current user name are listed; only the user
-            ' part is compared, without the domain.
-            If (procId_Name(target.Id) = userName) Then
+            ' part is compared, without the domain. A process started after the owners were read
+            ' has none and is left out.
+            If (procId_Name.ContainsKey(target.Id) AndAlso procId_Name(target.Id) = userName) Then
                 procList.Add(New ProcessData(target.Id, procId_Name(target.Id), procName, filePath))
             End If
         Next

@@ -39,14 +39,22 @@ Public Class SystemTests
         Assert.True(command.UseMenu(param))
         Dim selected As ToolStripItem = Nothing
         AddHandler command.MenuSelected, Sub(sender, e) selected = e.MenuItem
-        ' The menu fails when another program's process ends while it is built (Mono's ProcessName of an ended process
-        ' throws; the owners are read before the processes are listed): a busy machine's run is tried again.
-        Dim items As ToolStripItem() = Nothing, until = DateTime.Now.AddSeconds(30)
+        ' Own sleeps keep starting while the menu is built, some after it has read the owners and before it lists the
+        ' processes. The menu fails when another program's process ends while it is built (Mono's ProcessName of an ended
+        ' process throws): a busy machine's run is tried again.
+        Dim items As ToolStripItem() = Nothing, until = DateTime.Now.AddSeconds(30), starting As New List(Of Process)
         Do
+            Dim starter = Threading.Tasks.Task.Run(Sub()
+                                                       For i = 1 To 40
+                                                           starting.Add(Started(path, "60"))
+                                                           Threading.Thread.Sleep(5)
+                                                       Next
+                                                   End Sub)
             Try
                 items = command.CreateMenu(param)
-            Catch ex As Exception When (TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is KeyNotFoundException) AndAlso DateTime.Now < until
+            Catch ex As InvalidOperationException When DateTime.Now < until
             End Try
+            starter.Wait()
         Loop While items Is Nothing
         Assert.DoesNotContain(items, Function(i) CStr(i.Tag) = other.Id.ToString())
         items.Single(Function(i) CStr(i.Tag) = own.Id.ToString() AndAlso i.Text.StartsWith(name)).PerformClick()
@@ -56,6 +64,7 @@ Public Class SystemTests
         Assert.True(own.WaitForExit(5000))
         command.DeleteMenu(param)
         other.Kill()
+        starting.ForEach(Sub(p) p.Kill())
         IO.Directory.Delete(folder, True)
     End Sub
 
