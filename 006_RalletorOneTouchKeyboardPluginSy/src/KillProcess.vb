@@ -164,10 +164,15 @@ Public Class KillProcess
             ' パスが指定されている場合は一致した場合のみ
             If (path <> String.Empty) Then
                 ' Both sides are upper-cased, so "C:\Tools\App.exe" matches "c:\tools\app.exe";
-                ' MainModule.FileName is a full path, so the setting must be one too.
-                If (targetProcess.MainModule.FileName.ToUpper() <> path.ToUpper()) Then
+                ' MainModule.FileName is a full path, so the setting must be one too. A process whose
+                ' module cannot be read (another user's, or of another bitness) is passed over.
+                Try
+                    If (targetProcess.MainModule.FileName.ToUpper() <> path.ToUpper()) Then
+                        Continue For
+                    End If
+                Catch ex As Exception
                     Continue For
-                End If
+                End Try
             End If
 
             ' Kill does not wait for the process to exit, so OnExecuted below can fire while
