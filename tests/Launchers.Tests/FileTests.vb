@@ -13,12 +13,13 @@ Public Class FileTests
         Return path
     End Function
 
-    ''' <summary>Runs a command that works on a background worker and pumps messages until it reports.</summary>
-    Private Shared Function Run(className As String, param As Dictionary(Of String, String)) As ExecutedEventArgs
+    ''' <summary>Runs a command that works on a background worker (doing meanwhile, if given, right after it starts) and pumps messages until it reports.</summary>
+    Private Shared Function Run(className As String, param As Dictionary(Of String, String), Optional meanwhile As Action = Nothing) As ExecutedEventArgs
         Dim command = Create(FilePlugin, className)
         Dim result As ExecutedEventArgs = Nothing
         AddHandler command.Executed, Sub(sender, e) result = e
         command.Execute(param)
+        If meanwhile IsNot Nothing Then meanwhile()
         Dim until = DateTime.Now.AddSeconds(20)
         Do While result Is Nothing AndAlso DateTime.Now < until
             Application.DoEvents()
@@ -47,12 +48,21 @@ Public Class FileTests
         IO.File.WriteAllText(IO.Path.Combine(source, "new.txt"), "new")
         IO.File.WriteAllText(IO.Path.Combine(source, "same.txt"), "source")
         IO.File.WriteAllText(IO.Path.Combine(target, "same.txt"), "target")
+        Dim balloon As String = Nothing
+        BalloonTip.Register(Sub(timeout, title, message, icon) balloon = message)
         Run("FileToFolder", New Dictionary(Of String, String) From {
             {ParameterKeys.FileDrop, CommandHelper.ToFileDrop(New List(Of String) From {source})}, {"1_MoveTo", target}})
         Assert.Equal("new", IO.File.ReadAllText(IO.Path.Combine(target, "new.txt")))
-        ' Without 上書きする an existing name is left as it is.
+        ' Without 上書きする an existing name is left as it is, and the balloon says so.
         Assert.Equal("target", IO.File.ReadAllText(IO.Path.Combine(target, "same.txt")))
         Assert.True(IO.File.Exists(IO.Path.Combine(source, "same.txt")))
+        Assert.Equal("上書きできないファイルが含まれています。", balloon)
+        ' A folder cannot be moved into itself: the other entries go, and the balloon tells of one that cannot be moved.
+        Dim inner = Directory.CreateDirectory(IO.Path.Combine(target, "inner")).FullName
+        Run("FileToFolder", New Dictionary(Of String, String) From {
+            {ParameterKeys.FileDrop, CommandHelper.ToFileDrop(New List(Of String) From {target})}, {"1_MoveTo", inner}})
+        Assert.True(IO.File.Exists(IO.Path.Combine(inner, "new.txt")))
+        Assert.Equal("移動できないファイルがあります。", balloon)
     End Sub
 
     <Fact>
@@ -91,6 +101,13 @@ Public Class FileTests
         Dim lines = IO.File.ReadAllLines(output, System.Text.Encoding.Unicode)
         Assert.Equal("名前" & vbTab & "サイズ", lines(0))
         Assert.Equal({"a.txt" & vbTab & "1 バイト", "b.txt" & vbTab & "2 バイト"}, lines.Skip(1).OrderBy(Function(l) l))
+        ' Closing the progress window while it scans (300 more entries keep it busy) cancels the run, and the list
+        ' written before stays as it was.
+        For i = 1 To 300
+            IO.File.WriteAllText(IO.Path.Combine(dir, i & ".txt"), "")
+        Next
+        Assert.True(Run("FileList", param, Sub() Application.OpenForms("FileListWriterForm").Close()).Break)
+        Assert.Equal(lines, IO.File.ReadAllLines(output, System.Text.Encoding.Unicode))
     End Sub
 
     <Fact>
